@@ -10,7 +10,7 @@ Partial Public Class StudentDashboard
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents lblMainMessage As Global.EvroLor.API.EvroLorLabel
+    Protected WithEvents lblMainMessage As Global.EvroLor.Modules.MightyLMS.EvroLorLabel
 
     '''<summary>
     '''pnlMain control.

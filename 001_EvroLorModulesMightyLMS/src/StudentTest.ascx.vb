@@ -334,8 +334,7 @@ Public Class StudentTest
                 .CreatedByUser = UserId,
                 .CreatedDate = Date.Now.ToString()}
         'prepare for inserting new one
-        Dim infoTestAnswerSelected As SqlDataProvider.StudentTestAnswersInfo =
-            SqlDataProvider.StudentTestAnswersController.StudentTestAnswers_Insert(infoSelectedAnswer)
+        SqlDataProvider.StudentTestAnswersController.StudentTestAnswers_Insert(infoSelectedAnswer)
 
         If answerInfo.IsCorrectAnswer Then
             ' if selected an *correct* answer

@@ -7,7 +7,7 @@ Partial Public Class SysAdminManageCourse
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents lblMainMessage As Global.EvroLor.EvroLorLabel
+    Protected WithEvents lblMainMessage As Global.EvroLor.Modules.MightyLMS.EvroLorLabel
 
     '''<summary>
     '''pnlOuter control.
@@ -277,7 +277,7 @@ Partial Public Class SysAdminManageCourse
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents lblIsActiveMessage As Global.EvroLor.EvroLorLabel
+    Protected WithEvents lblIsActiveMessage As Global.EvroLor.Modules.MightyLMS.EvroLorLabel
 
     '''<summary>
     '''chkIsRetired control.

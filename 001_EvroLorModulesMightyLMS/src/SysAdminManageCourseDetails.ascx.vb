@@ -557,17 +557,17 @@ Partial Public Class SysAdminManageCourseDetails
                         Try
                             fiNetFileToBeDeleted.Delete()
                         Catch ex As Exception
-                            LogException(LogErrorLevel.IsError, "Could NOT delete the file [" & sNetFilePath & "] while deleted a Course Supplemental File for CourseID: " & _myInfo.CourseId.ToString, PortalSettings, UserId)
+                            LogException("SysAdminManageCourseDetails", "Could NOT delete the file [" & sNetFilePath & "] while deleted a Course Supplemental File for CourseID: " & _myInfo.CourseId.ToString, PortalSettings, UserId)
                         End Try
                     Else
-                        LogException(LogErrorLevel.IsError, "Could NOT delete the file [" & sNetFilePath & "] while deleted a Course File Supplemental for CourseID: " & _myInfo.CourseId.ToString, PortalSettings, UserId)
+                        LogException("SysAdminManageCourseDetails", "Could NOT delete the file [" & sNetFilePath & "] while deleted a Course File Supplemental for CourseID: " & _myInfo.CourseId.ToString, PortalSettings, UserId)
                     End If
                     ' Now Delete the actual record
                     Try
                         ' Delete Course Supplemental File Record
                         CourseSuppFilesController.CourseSuppFiles_Delete(myCourseSuppFile)
                     Catch ex As Exception
-                        LogException(LogErrorLevel.IsError, "Could NOT delete the Course Supplemental File record for CourseID: " & _myInfo.CourseId.ToString, PortalSettings, UserId)
+                        LogException("SysAdminManageCourseDetails", "Could NOT delete the Course Supplemental File record for CourseID: " & _myInfo.CourseId.ToString, PortalSettings, UserId)
                     End Try
                     ' Now reload all existing supplemental files to be safe
                     loadCourseSuppFiles()
@@ -633,10 +633,10 @@ Partial Public Class SysAdminManageCourseDetails
                             Try
                                 fiNetFileToBeDeleted.Delete()
                             Catch ex As Exception
-                                LogException(LogErrorLevel.IsError, "Could NOT delete the file [" & sNetFilePath & "] while deleted a Course File for CourseID: " & _myInfo.CourseId.ToString, PortalSettings, UserId)
+                                LogException("SysAdminManageCourseDetails", "Could NOT delete the file [" & sNetFilePath & "] while deleted a Course File for CourseID: " & _myInfo.CourseId.ToString, PortalSettings, UserId)
                             End Try
                         Else
-                            LogException(LogErrorLevel.IsError, "Could NOT delete the file [" & sNetFilePath & "] while deleted a Course File for CourseID: " & _myInfo.CourseId.ToString, PortalSettings, UserId)
+                            LogException("SysAdminManageCourseDetails", "Could NOT delete the file [" & sNetFilePath & "] while deleted a Course File for CourseID: " & _myInfo.CourseId.ToString, PortalSettings, UserId)
                         End If
                     End If
                     ' Now Delete the actual record
@@ -646,7 +646,7 @@ Partial Public Class SysAdminManageCourseDetails
                     Catch ex As Exception
                         ' A failed record delete is logged but not shown to the user. The reload
                         ' below then still lists the record.
-                        LogException(LogErrorLevel.IsError, "Could NOT delete the Course File record for CourseID: " & _myInfo.CourseId.ToString, PortalSettings, UserId)
+                        LogException("SysAdminManageCourseDetails", "Could NOT delete the Course File record for CourseID: " & _myInfo.CourseId.ToString, PortalSettings, UserId)
                     End Try
                     ' Now reload all existing course files to be safe
                     loadCourseFiles()
