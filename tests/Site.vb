@@ -1,0 +1,158 @@
+' Test helpers: a browser session on the running site (run.sh starts it) and the site's database.
+Imports System.Net
+Imports System.Net.Http
+Imports System.Text.RegularExpressions
+Imports MySqlConnector
+
+''' <summary>A page as the browser got it: its HTML and the values its form would post.</summary>
+Public Class WebPage
+    Public Property Url As String
+    Public Property Html As String
+    Public Property Fields As New Dictionary(Of String, String)
+
+    Private Shared ReadOnly Attr As New Regex("([\w:$\-]+)\s*=\s*""([^""]*)""", RegexOptions.Compiled)
+
+    Private Shared Function Attributes(tag As String) As Dictionary(Of String, String)
+        Dim d As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+        For Each m As Match In Attr.Matches(tag)
+            d(m.Groups(1).Value) = WebUtility.HtmlDecode(m.Groups(2).Value)
+        Next
+        Return d
+    End Function
+
+    ''' <summary>Reads the form's fields as a browser would post them (no buttons).</summary>
+    Public Sub New(url As String, html As String)
+        Me.Url = url : Me.Html = html
+        For Each m As Match In Regex.Matches(html, "<input\b[^>]*>", RegexOptions.IgnoreCase)
+            Dim a = Attributes(m.Value)
+            If Not a.ContainsKey("name") Then Continue For
+            Dim type = If(a.ContainsKey("type"), a("type").ToLowerInvariant(), "text")
+            Select Case type
+                Case "submit", "button", "image", "file", "reset"
+                Case "checkbox", "radio"
+                    If a.ContainsKey("checked") Then Fields(a("name")) = If(a.ContainsKey("value"), a("value"), "on")
+                Case Else
+                    Fields(a("name")) = If(a.ContainsKey("value"), a("value"), "")
+            End Select
+        Next
+        For Each m As Match In Regex.Matches(html, "<textarea\b([^>]*)>(.*?)</textarea>", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+            Dim a = Attributes(m.Groups(1).Value)
+            If a.ContainsKey("name") Then Fields(a("name")) = WebUtility.HtmlDecode(m.Groups(2).Value.TrimStart(ControlChars.Cr, ControlChars.Lf))
+        Next
+        For Each m As Match In Regex.Matches(html, "<select\b([^>]*)>(.*?)</select>", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+            Dim a = Attributes(m.Groups(1).Value)
+            If Not a.ContainsKey("name") Then Continue For
+            Dim first As String = Nothing
+            For Each o As Match In Regex.Matches(m.Groups(2).Value, "<option\b[^>]*>", RegexOptions.IgnoreCase)
+                Dim oa = Attributes(o.Value)
+                Dim v = If(oa.ContainsKey("value"), oa("value"), "")
+                If first Is Nothing Then first = v
+                If oa.ContainsKey("selected") Then first = v : Exit For
+            Next
+            If first IsNot Nothing Then Fields(a("name")) = first
+        Next
+    End Sub
+
+    ''' <summary>The full form name of the control whose id ends in the given id (e.g. "btnSave").</summary>
+    Public Function Name(id As String) As String
+        For Each m As Match In Regex.Matches(Html, "name=""([^""]*)""", RegexOptions.IgnoreCase)
+            Dim n = WebUtility.HtmlDecode(m.Groups(1).Value)
+            If n = id OrElse n.EndsWith("$" & id) Then Return n
+        Next
+        Throw New Xunit.Sdk.XunitException("No field " & id & " on " & Url)
+    End Function
+
+    ''' <summary>The text of the page without tags, for looking up what the user reads.</summary>
+    Public ReadOnly Property Text As String
+        Get
+            Dim t = Regex.Replace(Html, "<(script|style)\b.*?</\1>", " ", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+            t = Regex.Replace(t, "<[^>]+>", " ")
+            Return Regex.Replace(WebUtility.HtmlDecode(t), "\s+", " ")
+        End Get
+    End Property
+End Class
+
+''' <summary>A signed-in user's browser on the site.</summary>
+Public Class Browser
+    Public Shared ReadOnly BaseUrl As String = If(Environment.GetEnvironmentVariable("MLMS_BASE_URL"), "http://127.0.0.1:8080")
+    Private ReadOnly _cookies As New CookieContainer
+    Private ReadOnly _client As HttpClient
+
+    Public Sub New(Optional userName As String = Nothing)
+        _client = New HttpClient(New HttpClientHandler With {.CookieContainer = _cookies, .AllowAutoRedirect = True})
+        _client.Timeout = TimeSpan.FromMinutes(3)
+        If userName IsNot Nothing Then [Get]("/SignIn.aspx?user=" & userName)
+    End Sub
+
+    Private Function Read(resp As HttpResponseMessage) As WebPage
+        Dim html = resp.Content.ReadAsStringAsync().Result
+        If resp.StatusCode <> HttpStatusCode.OK Then
+            Throw New Xunit.Sdk.XunitException(CInt(resp.StatusCode) & " at " & resp.RequestMessage.RequestUri.ToString() & vbLf & html)
+        End If
+        Return New WebPage(resp.RequestMessage.RequestUri.ToString(), html)
+    End Function
+
+    ''' <summary>Opens a path of the site, e.g. "/Default.aspx?tabid=1&amp;mid=1&amp;ctl=Configuration".</summary>
+    Public Function [Get](path As String) As WebPage
+        Return Read(_client.GetAsync(If(path.StartsWith("http"), path, BaseUrl & path)).Result)
+    End Function
+
+    ''' <summary>Opens the module control with the given key.</summary>
+    Public Function Open(Optional key As String = "", Optional query As String = "") As WebPage
+        Return [Get]("/Default.aspx?tabid=1&mid=1" & If(key = "", "", "&ctl=" & key) & query)
+    End Function
+
+    ''' <summary>Posts the page's form back with the given values set (ids or full names) and the button clicked.</summary>
+    Public Function Post(page As WebPage, button As String, Optional values As IDictionary(Of String, String) = Nothing) As WebPage
+        Dim form As New Dictionary(Of String, String)(page.Fields)
+        If values IsNot Nothing Then
+            For Each kv In values
+                form(If(kv.Key.StartsWith("__"), kv.Key, page.Name(kv.Key))) = kv.Value
+            Next
+        End If
+        If button IsNot Nothing Then form(page.Name(button)) = "x"
+        Return Read(_client.PostAsync(page.Url, New FormUrlEncodedContent(form)).Result)
+    End Function
+
+    ''' <summary>Raises a postback event, as a LinkButton, a grid command or an AutoPostBack control does.</summary>
+    Public Function PostBack(page As WebPage, target As String, Optional argument As String = "",
+                             Optional values As IDictionary(Of String, String) = Nothing) As WebPage
+        Dim v As New Dictionary(Of String, String)
+        If values IsNot Nothing Then
+            For Each kv In values : v(kv.Key) = kv.Value : Next
+        End If
+        v("__EVENTTARGET") = If(target.Contains("$"), target, page.Name(target))
+        v("__EVENTARGUMENT") = argument
+        Return Post(page, Nothing, v)
+    End Function
+End Class
+
+''' <summary>The site's database, for setting up and checking what the jobs store.</summary>
+Public Module Db
+    Public ReadOnly ConnectionString As String = If(Environment.GetEnvironmentVariable("MLMS_DB"),
+        "Server=127.0.0.1;Port=3307;Database=mightylms;User ID=mlms;Password=mlms;")
+
+    Private Function Command(cn As MySqlConnection, sql As String, args As Object()) As MySqlCommand
+        Dim cmd As New MySqlCommand(sql, cn)
+        For i = 0 To args.Length - 1
+            cmd.Parameters.AddWithValue("@p" & i, If(args(i), DBNull.Value))
+        Next
+        Return cmd
+    End Function
+
+    ''' <summary>Runs SQL whose values are @p0, @p1 … and returns the first column of the first row.</summary>
+    Public Function Scalar(sql As String, ParamArray args As Object()) As Object
+        Using cn As New MySqlConnection(ConnectionString)
+            cn.Open()
+            Dim v = Command(cn, sql, args).ExecuteScalar()
+            Return If(v Is DBNull.Value, Nothing, v)
+        End Using
+    End Function
+
+    Public Function Execute(sql As String, ParamArray args As Object()) As Integer
+        Using cn As New MySqlConnection(ConnectionString)
+            cn.Open()
+            Return Command(cn, sql, args).ExecuteNonQuery()
+        End Using
+    End Function
+End Module
