@@ -7,11 +7,11 @@
     <asp:Panel ID="pnlInner" runat="server">
         <table>
             <tr>
-                <td><label for="<%= txtName.ClientID %>">Name</label></td>
+                <td>Name</td>
                 <td><asp:TextBox ID="txtName" runat="server" MaxLength="255" Columns="50" /></td>
             </tr>
             <tr>
-                <td><label for="<%= txtDesc.ClientID %>">Description</label></td>
+                <td>Description</td>
                 <td><asp:TextBox ID="txtDesc" runat="server" TextMode="MultiLine" Rows="4" Columns="50" /></td>
             </tr>
             <tr>
