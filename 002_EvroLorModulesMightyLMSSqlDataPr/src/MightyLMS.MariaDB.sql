@@ -11,10 +11,13 @@
 --   fills objects by column name.
 -- * The controllers send -1, "" and MinValue as NULL, so every column but the key is NULL-able.
 --   No foreign keys. _ModuleID and _UserID/_CourseAdminID/CreatedByUser refer to DNN.
--- * Dates are kept as text exactly as the code sends it (en-US, e.g. 12/15/2026 7:40:00 PM).
+-- * Dates are kept as text exactly as the code sends them (en-US, e.g. 12/15/2026 7:40:00 PM).
 -- * Inserts return the new key as their one scalar (SELECT LAST_INSERT_ID()).
 -- * Updates take the key first, then the Insert arguments in the same order.
 -- * Lists the screens renumber come back ordered by their number column.
+-- * Procedure names are spelled as the code spells them ("Evalutaions"; the table is
+--   EvroLorMLMS_Evaluations). Two names in the code are longer than MariaDB's 64-character
+--   limit; they are created under their first 64 characters (see those procedures).
 
 -- ---------------------------------------------------------------- tables
 
