@@ -1,0 +1,104 @@
+' Stand-in for DotNetNuke: the code of the host page Default.aspx. It puts one module control, chosen
+' by the control key "ctl", into the page, and shows the module messages above it.
+'   Default.aspx?tabid=N&mid=M&ctl=Key
+'   tabid: TabId (default 1); mid: ModuleId and TabModuleId (default 1);
+'   ctl: the control key; empty = SysAdminDashboard.ascx, else <Key>.ascx in
+'   ~/DesktopModules/EvroLor/MightyLMS/ (or the file the ModuleControls table names for the key).
+Imports System.Web
+Imports System.Web.UI
+Imports System.Web.UI.WebControls
+Imports DotNetNuke.Entities.Modules
+Imports DotNetNuke.Entities.Portals
+Imports DotNetNuke.Entities.Users
+
+Namespace DotNetNuke.Framework
+
+    Public Class DefaultPage
+        Inherits Page
+
+        Friend Const ModuleFolder As String = "~/DesktopModules/EvroLor/MightyLMS/"
+        Friend Const DefaultControl As String = "SysAdminDashboard.ascx"
+        Private Const JQueryFile As String = "~/Resources/Shared/Scripts/jquery/jquery.min.js"
+
+        Protected WithEvents sm As ScriptManager
+        Protected WithEvents MessagePane As PlaceHolder
+        Protected WithEvents ContentPane As PlaceHolder
+        Protected WithEvents UserName As Literal
+        Protected WithEvents SignInLink As HyperLink
+
+        ''' <summary>The module control of this request (Nothing when the key named none).</summary>
+        Protected Property ModuleControl As PortalModuleBase
+
+        Friend ReadOnly Property MessageArea As PlaceHolder
+            Get
+                Return MessagePane
+            End Get
+        End Property
+
+        Private Function QueryInt(name As String, fallback As Integer) As Integer
+            Dim n As Integer
+            If Integer.TryParse(Request.QueryString(name), n) Then Return n
+            Return fallback
+        End Function
+
+        ''' <summary>The .ascx file for the control key, or Nothing when there is none.</summary>
+        Private Function ControlFile(key As String) As String
+            If String.IsNullOrEmpty(key) Then Return DefaultControl
+            If Not Text.RegularExpressions.Regex.IsMatch(key, "^[A-Za-z0-9_]+$") Then Return Nothing
+            Dim file As String = key & ".ascx"
+            If IO.File.Exists(Server.MapPath(ModuleFolder & file)) Then Return file
+            Dim mapped As Object = DotNetNuke.Data.Db.Scalar("SELECT ControlSrc FROM ModuleControls WHERE ControlKey = ?", key)
+            If mapped IsNot Nothing AndAlso Not TypeOf mapped Is DBNull Then
+                file = CStr(mapped)
+                If IO.File.Exists(Server.MapPath(ModuleFolder & file)) Then Return file
+            End If
+            Return Nothing
+        End Function
+
+        Protected Overrides Sub OnInit(e As EventArgs)
+            MyBase.OnInit(e)
+            Dim user As UserInfo = CurrentUser.GetUser()
+            If UserName IsNot Nothing Then
+                UserName.Text = If(user.UserID < 0, "Anonymous", HttpUtility.HtmlEncode(user.DisplayName & " (" & user.Username & ", UserId " & user.UserID & ")"))
+            End If
+            If SignInLink IsNot Nothing Then
+                SignInLink.NavigateUrl = "~/SignIn.aspx?returnurl=" & HttpUtility.UrlEncode(Request.RawUrl)
+            End If
+
+            Dim key As String = If(Request.QueryString("ctl"), String.Empty).Trim()
+            Dim file As String = ControlFile(key)
+            If file Is Nothing Then
+                Response.StatusCode = 404
+                DotNetNuke.UI.Skins.Skin.AddModuleMessage(Me, "There is no module control for the key """ & HttpUtility.HtmlEncode(key) & """.",
+                                                          DotNetNuke.UI.Skins.Controls.ModuleMessage.ModuleMessageType.RedError)
+                Return
+            End If
+
+            Dim ctl As Control = LoadControl(ModuleFolder & file)
+            Dim moduleControl As PortalModuleBase = TryCast(ctl, PortalModuleBase)
+            Dim moduleId As Integer = QueryInt("mid", 1)
+            If moduleControl IsNot Nothing Then
+                ' Everything the control reads in its Init is set before it joins the page.
+                moduleControl.ModuleId = moduleId
+                moduleControl.TabId = QueryInt("tabid", 1)
+                moduleControl.TabModuleId = moduleId
+                moduleControl.PortalId = 0
+                moduleControl.UserInfo = user
+                moduleControl.PortalSettings = New PortalSettings(0)
+                moduleControl.LocalResourceFile = ModuleFolder & "App_LocalResources/" & file & ".resx"
+                ModuleControl = moduleControl
+            End If
+            ctl.ID = "ctr" & moduleId.ToString(System.Globalization.CultureInfo.InvariantCulture)
+            ContentPane.Controls.Add(ctl)
+        End Sub
+
+        Protected Overrides Sub OnPreRender(e As EventArgs)
+            MyBase.OnPreRender(e)
+            If Context.Items(jQuery.RequestedKey) IsNot Nothing AndAlso IO.File.Exists(Server.MapPath(JQueryFile)) Then
+                ClientScript.RegisterClientScriptInclude(GetType(DefaultPage), "jquery", ResolveUrl(JQueryFile))
+            End If
+        End Sub
+
+    End Class
+
+End Namespace
