@@ -26,9 +26,6 @@ Namespace DotNetNuke.Framework
         Protected WithEvents UserName As Literal
         Protected WithEvents SignInLink As HyperLink
 
-        ''' <summary>The module control of this request (Nothing when the key named none).</summary>
-        Protected Property ModuleControl As PortalModuleBase
-
         Friend ReadOnly Property MessageArea As PlaceHolder
             Get
                 Return MessagePane
@@ -43,9 +40,14 @@ Namespace DotNetNuke.Framework
 
         ''' <summary>The .ascx file for the control key, or Nothing when there is none.</summary>
         Private Function ControlFile(key As String) As String
-            If String.IsNullOrEmpty(key) Then Return DefaultControl
+            Dim file As String
+            If String.IsNullOrEmpty(key) Then
+                file = DefaultControl
+                If IO.File.Exists(Server.MapPath(ModuleFolder & file)) Then Return file
+                Return Nothing
+            End If
             If Not Text.RegularExpressions.Regex.IsMatch(key, "^[A-Za-z0-9_]+$") Then Return Nothing
-            Dim file As String = key & ".ascx"
+            file = key & ".ascx"
             If IO.File.Exists(Server.MapPath(ModuleFolder & file)) Then Return file
             Dim mapped As Object = DotNetNuke.Data.Db.Scalar("SELECT ControlSrc FROM ModuleControls WHERE ControlKey = ?", key)
             If mapped IsNot Nothing AndAlso Not TypeOf mapped Is DBNull Then
@@ -69,7 +71,7 @@ Namespace DotNetNuke.Framework
             Dim file As String = ControlFile(key)
             If file Is Nothing Then
                 Response.StatusCode = 404
-                DotNetNuke.UI.Skins.Skin.AddModuleMessage(Me, "There is no module control for the key """ & HttpUtility.HtmlEncode(key) & """.",
+                DotNetNuke.UI.Skins.Skin.AddModuleMessage(Me, "There is no module control for the key """ & HttpUtility.HtmlEncode(If(key = "", "(empty: " & DefaultControl & ")", key)) & """.",
                                                           DotNetNuke.UI.Skins.Controls.ModuleMessage.ModuleMessageType.RedError)
                 Return
             End If
@@ -86,7 +88,6 @@ Namespace DotNetNuke.Framework
                 moduleControl.UserInfo = user
                 moduleControl.PortalSettings = New PortalSettings(0)
                 moduleControl.LocalResourceFile = ModuleFolder & "App_LocalResources/" & file & ".resx"
-                ModuleControl = moduleControl
             End If
             ctl.ID = "ctr" & moduleId.ToString(System.Globalization.CultureInfo.InvariantCulture)
             ContentPane.Controls.Add(ctl)

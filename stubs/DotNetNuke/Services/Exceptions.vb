@@ -20,7 +20,13 @@ Namespace DotNetNuke.Services.Exceptions
                 c = c.Parent
             End While
             Dim settings As PortalSettings = If(hostModule IsNot Nothing, hostModule.PortalSettings, New PortalSettings(0))
-            Dim where As String = If(ctrl Is Nothing, "(no control)", ctrl.GetType().FullName)
+            Dim where As String = "(no control)"
+            If ctrl IsNot Nothing Then
+                ' A control compiled from markup (namespace ASP) is named by its code-behind class.
+                Dim t As Type = ctrl.GetType()
+                If t.Namespace = "ASP" AndAlso t.BaseType IsNot Nothing Then t = t.BaseType
+                where = t.FullName
+            End If
             Try
                 Call New EventLogController().AddLog("Module load exception in " & where, If(exc Is Nothing, "", exc.ToString()),
                                                      settings, CurrentUser.GetUser().UserID, EventLogController.EventLogType.MODULE_LOAD_EXCEPTION)
