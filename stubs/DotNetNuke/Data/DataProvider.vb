@@ -1,6 +1,7 @@
 ' Stand-in for DotNetNuke: DotNetNuke.Data.DataProvider.
 ' Runs the module's stored procedures on MariaDB through MySqlConnector as "CALL name(?, ?, ...)"
-' with the values bound by position. The connection string is the one named "SiteSqlServer".
+' with the values bound by position. The connection string is the one named "SiteSqlServer" (a process
+' without a web.config, such as the tests, takes it from the environment variable MLMS_DB).
 Imports System.Configuration
 Imports MySqlConnector
 
@@ -57,10 +58,11 @@ Namespace DotNetNuke.Data
 
         Friend Shared Function OpenConnection() As MySqlConnection
             Dim setting As ConnectionStringSettings = ConfigurationManager.ConnectionStrings(ConnectionStringName)
-            If setting Is Nothing OrElse String.IsNullOrEmpty(setting.ConnectionString) Then
+            Dim connectionString As String = If(setting Is Nothing, Environment.GetEnvironmentVariable("MLMS_DB"), setting.ConnectionString)
+            If String.IsNullOrEmpty(connectionString) Then
                 Throw New ConfigurationErrorsException("The connection string """ & ConnectionStringName & """ is not configured.")
             End If
-            Dim cn As New MySqlConnection(setting.ConnectionString)
+            Dim cn As New MySqlConnection(connectionString)
             cn.Open()
             Return cn
         End Function
@@ -70,6 +72,8 @@ Namespace DotNetNuke.Data
             If String.IsNullOrEmpty(procedureName) OrElse Not System.Text.RegularExpressions.Regex.IsMatch(procedureName, "^[A-Za-z0-9_]+$") Then
                 Throw New ArgumentException("Not a procedure name: " & procedureName, NameOf(procedureName))
             End If
+            ' MariaDB names are at most 64 characters; longer names of the code stand under their first 64.
+            If procedureName.Length > 64 Then procedureName = procedureName.Substring(0, 64)
             If values Is Nothing Then values = New Object() {}
             Dim marks As String = String.Join(", ", Enumerable.Repeat("?", values.Length))
             Return Command(cn, "CALL `" & procedureName & "`(" & marks & ")", values)
