@@ -18,7 +18,7 @@
             <asp:BoundField DataField="EvalName" HeaderText="Name" />
             <asp:BoundField DataField="EvalDesc" HeaderText="Description" />
             <asp:TemplateField HeaderText="Default">
-                <ItemTemplate><%# IIf(CBool(Eval("IsDefault")), "Yes", "No") %></ItemTemplate>
+                <ItemTemplate><%# If(CBool(Eval("IsDefault")), "Yes", "No") %></ItemTemplate>
             </asp:TemplateField>
         </Columns>
     </asp:GridView>

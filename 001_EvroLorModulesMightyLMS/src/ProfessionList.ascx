@@ -18,7 +18,7 @@
             <asp:BoundField DataField="ProfessionName" HeaderText="Profession" />
             <asp:BoundField DataField="ProfessionDesc" HeaderText="Description" />
             <asp:TemplateField HeaderText="Eligible for CEUs">
-                <ItemTemplate><%# IIf(CBool(Eval("IsEligibleForCEUs")), "Yes", "No") %></ItemTemplate>
+                <ItemTemplate><%# If(CBool(Eval("IsEligibleForCEUs")), "Yes", "No") %></ItemTemplate>
             </asp:TemplateField>
         </Columns>
     </asp:GridView>

@@ -1,0 +1,323 @@
+Imports System.Net
+Imports System.Text.RegularExpressions
+Imports EvroLor.Modules.MightyLMS.SqlDataProvider
+
+''' <summary>
+''' Issue 7: the portal administrator keeps the evaluations (with their questions), the professions and the
+''' facilities. Everything runs in a module of its own (ModuleId = TabModuleId = 707), so its default
+''' evaluation, misc captions and facility types touch no one else's.
+''' </summary>
+Public Class AdminListsTests
+
+    Private Const Mid As Integer = 707
+
+    Private Shared Function Tag() As String
+        Return "m7" & Guid.NewGuid().ToString("N").Substring(0, 8)
+    End Function
+
+    Private Shared Function Admin() As Browser
+        Return New Browser("admin")
+    End Function
+
+    ''' <summary>The screen with the given key in this module, as the dashboard's links open it.</summary>
+    Private Shared Function Screen(b As Browser, key As String, Optional query As String = "") As WebPage
+        Return b.Get("/Default.aspx?tabid=1&mid=" & Mid & "&ctl=" & key & query)
+    End Function
+
+    ''' <summary>The postback name of a link or image button, e.g. "ctr707$btnReturn" for "btnReturn".</summary>
+    Private Shared Function Target(page As WebPage, id As String) As String
+        Dim html = WebUtility.HtmlDecode(page.Html)
+        Dim m = Regex.Match(html, "__doPostBack\('([^']*\$" & id & ")'")
+        If Not m.Success Then m = Regex.Match(html, "name=""([^""]*\$" & id & ")""")
+        If Not m.Success Then Throw New Xunit.Sdk.XunitException("No button " & id & " on " & page.Url)
+        Return m.Groups(1).Value
+    End Function
+
+    ''' <summary>The name of the image button <paramref name="id"/> in the grid row that shows <paramref name="rowText"/>.</summary>
+    Private Shared Function RowButton(page As WebPage, id As String, rowText As String) As String
+        For Each row As Match In Regex.Matches(page.Html, "<tr\b.*?</tr>", RegexOptions.Singleline Or RegexOptions.IgnoreCase)
+            If Not WebUtility.HtmlDecode(row.Value).Contains(rowText) Then Continue For
+            Dim m = Regex.Match(row.Value, "name=""([^""]*\$" & id & ")""")
+            If m.Success Then Return WebUtility.HtmlDecode(m.Groups(1).Value)
+        Next
+        Throw New Xunit.Sdk.XunitException("No row with " & rowText & " and " & id & " on " & page.Url)
+    End Function
+
+    Private Shared Function Click(b As Browser, page As WebPage, id As String, Optional values As IDictionary(Of String, String) = Nothing) As WebPage
+        Return b.PostBack(page, Target(page, id), "", values)
+    End Function
+
+    Private Shared Function ClickRow(b As Browser, page As WebPage, id As String, rowText As String) As WebPage
+        Return b.PostBack(page, RowButton(page, id, rowText))
+    End Function
+
+    Private Shared Function Values(ParamArray pairs As String()) As Dictionary(Of String, String)
+        Dim d As New Dictionary(Of String, String)
+        For i = 0 To pairs.Length - 1 Step 2
+            d(pairs(i)) = pairs(i + 1)
+        Next
+        Return d
+    End Function
+
+    Private Shared Function Key(page As WebPage) As String
+        Return Regex.Match(page.Url, "[?&]ctl=([^&]*)").Groups(1).Value
+    End Function
+
+    Private Shared Function EvalId(name As String) As Integer
+        Return CInt(Db.Scalar("SELECT EvaluationID FROM EvroLorMLMS_Evaluations WHERE _ModuleID = @p0 AND EvalName = @p1", Mid, name))
+    End Function
+
+    Private Shared Function IsDefault(evaluationId As Integer) As Boolean
+        Return CBool(Db.Scalar("SELECT IsDefault FROM EvroLorMLMS_Evaluations WHERE EvaluationID = @p0", evaluationId))
+    End Function
+
+    ''' <summary>Adds an evaluation through the list and the editor, which then stays open on it.</summary>
+    Private Shared Function AddEvaluation(b As Browser, name As String, Optional isDefault As Boolean = False) As WebPage
+        Dim page = Click(b, Screen(b, "EvaluationList", "&ReturnToUserControl=1"), "btnNewEvaluation")
+        Assert.Equal("EvaluationEditor", Key(page))
+        If isDefault Then page = Click(b, page, "chkIsDefault", Values("txtName", name, "chkIsDefault", "on"))
+        Return Click(b, page, "btnUpdate", Values("txtName", name, "txtDesc", "About " & name))
+    End Function
+
+    Private Shared Function FacilityTypeId(name As String) As Integer
+        Dim id = Db.Scalar("SELECT MIN(FacilityTypeID) FROM EvroLorMLMS_FacilityTypes WHERE _ModuleID = @p0 AND FacilityTYpe = @p1", Mid, name)
+        If id IsNot Nothing Then Return CInt(id)
+        Dim t As New FacilityTypesInfo With {._ModuleID = Mid, .FacilityTYpe = name, .CreatedByUser = 1, .CreatedDate = Date.Now.ToString()}
+        FacilityTypesController.FacilityTypes_Insert(t)
+        Return t.FacilityTypeID
+    End Function
+
+    Private Shared Sub SetSetting(name As String, value As String)
+        Db.Execute("INSERT INTO TabModuleSettings (TabModuleID, SettingName, SettingValue) VALUES (@p0, @p1, @p2) " &
+                   "ON DUPLICATE KEY UPDATE SettingValue = @p2", Mid, name, value)
+    End Sub
+
+    ' ------------------------------------------------------------------ evaluations
+
+    <Fact>
+    Public Sub AdminAddsEditsAndDeletesAnEvaluation()
+        Dim b = Admin()
+        Dim name = "Eval " & Tag()
+        Dim page = AddEvaluation(b, name)
+        Assert.Contains("Evaluation [" & name & "] Added", page.Text)
+        ' The editor stays on the new evaluation, now in edit mode with its (empty) question list.
+        Assert.Contains("Add a New Question", page.Text)
+        Dim id = EvalId(name)
+        Assert.Equal("About " & name, Db.Scalar("SELECT EvalDesc FROM EvroLorMLMS_Evaluations WHERE EvaluationID = @p0", id))
+        Assert.False(IsDefault(id))
+
+        page = ClickRow(b, Screen(b, "EvaluationList", "&ReturnToUserControl=1"), "imgbtnEdit", name)
+        Assert.Equal("EvaluationEditor", Key(page))
+        Assert.Equal(name, page.Fields(page.Name("txtName")))
+        page = Click(b, page, "btnUpdate", Values("txtName", name & " v2", "txtDesc", "Changed"))
+        Assert.Equal("EvaluationList", Key(page))
+        Assert.Contains("Evaluation [" & name & " v2] Updated", page.Text)
+        Assert.Equal("Changed", Db.Scalar("SELECT EvalDesc FROM EvroLorMLMS_Evaluations WHERE EvaluationID = @p0", id))
+
+        page = ClickRow(b, page, "imgbtnDelete", name & " v2")
+        Assert.Contains("[" & name & " v2] Deleted", page.Text)
+        Assert.DoesNotContain(name, page.Text.Replace("[" & name & " v2] Deleted", ""))
+        Assert.Equal(0, CInt(Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_Evaluations WHERE EvaluationID = @p0", id)))
+    End Sub
+
+    <Fact>
+    Public Sub MakingAnEvaluationTheDefaultClearsThePreviousDefault()
+        Dim b = Admin()
+        Dim first = "Eval " & Tag(), second = "Eval " & Tag()
+        AddEvaluation(b, first, isDefault:=True)
+        Dim page = Click(b, Screen(b, "EvaluationList", "&ReturnToUserControl=1"), "btnNewEvaluation")
+        ' Ticking the box posts back and arms a prompt that names the evaluation that loses the flag.
+        page = Click(b, page, "chkIsDefault", Values("txtName", second, "chkIsDefault", "on"))
+        Assert.Contains("[" & first & "] will no longer be the default evaluation", WebUtility.HtmlDecode(page.Html))
+        page = Click(b, page, "btnUpdate")
+        Assert.Contains("Evaluation [" & second & "] Added", page.Text)
+        Assert.False(IsDefault(EvalId(first)))
+        Assert.True(IsDefault(EvalId(second)))
+        Assert.Equal(1, CInt(Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_Evaluations WHERE _ModuleID = @p0 AND IsDefault = 1", Mid)))
+        Assert.Equal(second, EvaluationsController.Evaluations_SelectDefault(Mid).EvalName)
+
+        ' The same through an edit; saving the default again keeps it the default.
+        page = ClickRow(b, Screen(b, "EvaluationList"), "imgbtnEdit", first)
+        page = Click(b, page, "btnUpdate", Values("chkIsDefault", "on"))
+        Assert.Contains("Evaluation [" & first & "] Updated", page.Text)
+        page = Click(b, ClickRow(b, page, "imgbtnEdit", first), "btnUpdate")
+        Assert.Equal(first, EvaluationsController.Evaluations_SelectDefault(Mid).EvalName)
+        Assert.False(IsDefault(EvalId(second)))
+    End Sub
+
+    <Fact>
+    Public Sub AdminAddsEditsReordersAndDeletesQuestionsOfAnEvaluation()
+        Dim b = Admin()
+        Dim name = "Eval " & Tag()
+        Dim page = Click(b, AddEvaluation(b, name), "lnkbtnAddNewQuestion")
+        Assert.Equal("EvalQuestionEditor", Key(page))
+        Assert.Contains("for Evaluation [" & name & "]", page.Text)
+        page = Click(b, page, "btnAddUpdateQuestion", Values("txtQuestionText", "Was it clear?", "chkStayAfterAdd", "on"))
+        Assert.Contains("Question#1 added.", page.Text)
+        page = Click(b, page, "btnAddUpdateQuestion", Values("txtQuestionText", "Was it useful?", "chkStayAfterAdd", "on"))
+        page = Click(b, page, "btnAddUpdateQuestion", Values("txtQuestionText", "Was it long enough?", "chkStayAfterAdd", ""))
+        Assert.Equal("EvaluationEditor", Key(page))
+        Dim id = EvalId(name)
+        Dim number = Function(text As String) CInt(Db.Scalar(
+            "SELECT EvalQuestionNumber FROM EvroLorMLMS_EvalQuestions WHERE _EvaluationID = @p0 AND EvalQuestionText = @p1", id, text))
+        Assert.Equal(3, number("Was it long enough?"))
+
+        ' Up moves the third question to second place; its neighbour moves down.
+        page = ClickRow(b, page, "imgbtnQuestionUp", "Was it long enough?")
+        Assert.Equal({1, 2, 3}, {number("Was it clear?"), number("Was it long enough?"), number("Was it useful?")})
+        Assert.True(page.Text.IndexOf("Was it long enough?") < page.Text.IndexOf("Was it useful?"))
+        page = ClickRow(b, page, "imgbtnQuestionDown", "Was it clear?")
+        Assert.Equal({1, 2, 3}, {number("Was it long enough?"), number("Was it clear?"), number("Was it useful?")})
+
+        page = ClickRow(b, page, "imgbtnQuestionEdit", "Was it useful?")
+        Assert.Equal("EvalQuestionEditor", Key(page))
+        Assert.Equal("Was it useful?", page.Fields(page.Name("txtQuestionText")).Trim())
+        page = Click(b, page, "btnAddUpdateQuestion", Values("txtQuestionText", "Was it worth your time?"))
+        Assert.Equal("EvaluationEditor", Key(page))
+        Assert.Equal(3, number("Was it worth your time?"))
+
+        page = ClickRow(b, page, "imgbtnQuestionDelete", "Was it clear?")
+        Assert.DoesNotContain("Was it clear?", page.Text)
+        Assert.Equal(2, CInt(Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_EvalQuestions WHERE _EvaluationID = @p0", id)))
+
+        ' Deleting the evaluation takes its questions with it.
+        ClickRow(b, Screen(b, "EvaluationList"), "imgbtnDelete", name)
+        Assert.Equal(0, CInt(Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_EvalQuestions WHERE _EvaluationID = @p0", id)))
+    End Sub
+
+    ' ------------------------------------------------------------------ professions
+
+    <Fact>
+    Public Sub AdminAddsEditsAndDeletesAProfessionWithTheMiscFieldsItRequires()
+        SetSetting("MightyLmsStudentProfileMisc1", "Licence number")
+        SetSetting("MightyLmsStudentProfileMisc2", "")
+        SetSetting("MightyLmsStudentProfileMisc3", "Badge number")
+        SetSetting("MightyLmsStudentProfileMisc4", "")
+        Dim b = Admin()
+        Dim name = "Nurse " & Tag()
+        Dim page = Click(b, Screen(b, "ProfessionList", "&ReturnToUserControl=1"), "btnNewProfession")
+        Assert.Equal("ProfessionEditor", Key(page))
+        ' The captions come from the settings; a misc field without a caption is not offered.
+        Assert.Contains("Licence number", page.Text)
+        Assert.Contains("Badge number", page.Text)
+        Assert.DoesNotContain("chkMisc2", page.Html)
+        Assert.DoesNotContain("chkMisc4", page.Html)
+
+        page = Click(b, page, "btnAddUpdate", Values("txtProfessionName", name, "txtProfessionDesc", "Registered",
+                                                      "chkElibibleForCEUs", "on", "chkMisc3", "on"))
+        Assert.Equal("ProfessionList", Key(page))
+        Assert.Contains("Profession [" & name & "] added", page.Text)
+        Dim p = ProfessionsController.Professions_SelectAll(Mid).Single(Function(x) x.ProfessionName = name)
+        Assert.Equal({True, False, False, True, False}, {p.IsEligibleForCEUs, p.IsMisc1Required, p.IsMisc2Required, p.IsMisc3Required, p.IsMisc4Required})
+
+        page = ClickRow(b, page, "imgbtnEdit", name)
+        Assert.Equal(name, page.Fields(page.Name("txtProfessionName")))
+        Assert.True(page.Fields.ContainsKey(page.Name("chkMisc3")))
+        Assert.False(page.Fields.ContainsKey(page.Name("chkMisc1")))
+        page = Click(b, page, "btnAddUpdate", Values("txtProfessionName", name & " RN", "chkMisc1", "on", "chkMisc3", ""))
+        Assert.Contains("Profession [" & name & " RN] updated", page.Text)
+        p = ProfessionsController.Professions_SelectByID(p.ProfessionID)
+        Assert.Equal(name & " RN", p.ProfessionName)
+        Assert.Equal({True, False, False}, {p.IsMisc1Required, p.IsMisc2Required, p.IsMisc3Required})
+
+        page = ClickRow(b, page, "imgbtnDelete", name & " RN")
+        Assert.Contains("Profession [" & name & " RN] Deleted", page.Text)
+        Assert.Null(ProfessionsController.Professions_SelectByID(p.ProfessionID))
+    End Sub
+
+    ' ------------------------------------------------------------------ facilities
+
+    <Fact>
+    Public Sub AdminAddsEditsAndDeletesAFacilityOfAFacilityType()
+        Dim hospital = FacilityTypeId("M7 Hospital"), clinic = FacilityTypeId("M7 Clinic")
+        Dim b = Admin()
+        Dim name = "St Mary " & Tag()
+        Dim page = Click(b, Screen(b, "FacilityList", "&ReturnToUserControl=1"), "btnNewFacility")
+        Assert.Equal("FacilityEditor", Key(page))
+        Assert.Contains("M7 Clinic", page.Text)
+        page = Click(b, page, "btnAddUpdate", Values("txtFacilityName", name, "ddlFacilityType", clinic.ToString()))
+        Assert.Equal("FacilityList", Key(page))
+        Assert.Contains(name, page.Text)
+        Dim f = FacilitiesController.Facilities_SelectAll(Mid).Single(Function(x) x.FacilityName = name)
+        Assert.Equal(clinic, f._FacilityTypeID)
+
+        page = ClickRow(b, page, "imgbtnEdit", name)
+        Assert.Equal(name, page.Fields(page.Name("txtFacilityName")))
+        Assert.Equal(clinic.ToString(), page.Fields(page.Name("ddlFacilityType")))
+        page = Click(b, page, "btnAddUpdate", Values("txtFacilityName", name & " Hospital", "ddlFacilityType", hospital.ToString()))
+        Assert.Equal("FacilityList", Key(page))
+        f = FacilitiesController.Facilities_SelectByID(f.FacilityID)
+        Assert.Equal({name & " Hospital", hospital.ToString()}, {f.FacilityName, f._FacilityTypeID.ToString()})
+
+        page = ClickRow(b, page, "imgbtnDelete", name & " Hospital")
+        Assert.Contains("Facility [" & name & " Hospital] Deleted", page.Text)
+        Assert.Null(FacilitiesController.Facilities_SelectByID(f.FacilityID))
+    End Sub
+
+    <Fact>
+    Public Sub AFacilityOrProfessionInUseByAStudentIsNotDeleted()
+        Dim used = "Used " & Tag()
+        Dim f As New FacilitiesInfo With {._ModuleID = Mid, ._FacilityTypeID = FacilityTypeId("M7 Hospital"), .FacilityName = used,
+            .CreatedByUser = 2, .CreatedDate = Date.Now.ToString()}
+        FacilitiesController.Facilities_Insert(f)
+        Dim p As New ProfessionsInfo With {._ModuleID = Mid, .ProfessionName = used, .CreatedByUser = 2, .CreatedDate = Date.Now.ToString()}
+        ProfessionsController.Professions_Insert(p)
+        StudentsController.Students_Insert(New StudentsInfo With {._ModuleID = Mid, ._UserID = 6, ._FacilityID = f.FacilityID,
+            ._ProfessionID = p.ProfessionID, .IsActive = True, .CreatedByUser = 6, .CreatedDate = Date.Now.ToString()})
+        Dim b = Admin()
+
+        Dim page = ClickRow(b, Screen(b, "FacilityList", "&ReturnToUserControl=1"), "imgbtnDelete", used)
+        Assert.Contains("Sorry, Unable to delete the Facility named [" & used & "], probably because there are one or more Students associated with it", page.Text)
+        Assert.NotNull(FacilitiesController.Facilities_SelectByID(f.FacilityID))
+
+        page = ClickRow(b, Screen(b, "ProfessionList", "&ReturnToUserControl=1"), "imgbtnDelete", used)
+        Assert.Contains("Sorry, Unable to delete the Profession named [" & used & "], probably because there are one or more Students associated with it", page.Text)
+        Assert.NotNull(ProfessionsController.Professions_SelectByID(p.ProfessionID))
+    End Sub
+
+    ' ------------------------------------------------------------------ harmless mistakes and the way back
+
+    <Fact>
+    Public Sub AnEmptyProfessionOrFacilityNameIsRefused()
+        Dim b = Admin()
+        Dim professions = ProfessionsController.Professions_SelectAll(Mid).Count
+        Dim page = Click(b, Screen(b, "ProfessionList", "&ReturnToUserControl=1"), "btnNewProfession")
+        Assert.DoesNotContain("The profession name is required.", page.Text)
+        page = Click(b, page, "btnAddUpdate", Values("txtProfessionName", "", "txtProfessionDesc", "No name"))
+        Assert.Equal("ProfessionEditor", Key(page))
+        Assert.Contains("The profession name is required.", page.Text)
+        Assert.Equal(professions, ProfessionsController.Professions_SelectAll(Mid).Count)
+
+        FacilityTypeId("M7 Hospital")
+        Dim facilities = FacilitiesController.Facilities_SelectAll(Mid).Count
+        page = Click(b, Screen(b, "FacilityList", "&ReturnToUserControl=1"), "btnNewFacility")
+        page = Click(b, page, "btnAddUpdate", Values("txtFacilityName", ""))
+        Assert.Equal("FacilityEditor", Key(page))
+        Assert.Contains("The facility name is required.", page.Text)
+        Assert.Equal(facilities, FacilitiesController.Facilities_SelectAll(Mid).Count)
+    End Sub
+
+    <Fact>
+    Public Sub ReturnGoesBackToTheScreenThatSentYou()
+        Dim b = Admin()
+        ' Question editor -> evaluation editor -> evaluation list.
+        Dim page = Click(b, AddEvaluation(b, "Eval " & Tag()), "lnkbtnAddNewQuestion")
+        page = Click(b, page, "btnReturn")
+        Assert.Equal("EvaluationEditor", Key(page))
+        Assert.Contains("Add a New Question", page.Text)
+        page = Click(b, page, "btnReturn")
+        Assert.Equal("EvaluationList", Key(page))
+        ' Profession and facility editors -> their lists.
+        page = Click(b, Click(b, Screen(b, "ProfessionList"), "btnNewProfession"), "btnReturn")
+        Assert.Equal("ProfessionList", Key(page))
+        page = Click(b, Click(b, Screen(b, "FacilityList"), "btnNewFacility"), "btnReturn")
+        Assert.Equal("FacilityList", Key(page))
+        ' A list returns to the screen its caller named: the dashboard's links send 1, the default view.
+        For Each list In {"EvaluationList", "ProfessionList", "FacilityList"}
+            page = Click(b, Screen(b, list, "&ReturnToUserControl=1"), "btnReturn")
+            Assert.Equal("", Key(page))
+            Assert.Contains("mid=" & Mid, page.Url)
+        Next
+    End Sub
+
+End Class
