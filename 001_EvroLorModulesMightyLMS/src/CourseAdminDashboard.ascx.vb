@@ -38,10 +38,10 @@ Partial Class CourseAdminDashboard
                 Return
             End If
             '
-            ' If course administrator, redirect to Course Admin Dashboard
+            ' If course administrator, display the course list
             ' 
             If PortalSecurity.IsInRole("MightyLMS Course Administrators") And Not UserInfo.IsSuperUser Then
-                Navigator.RedirectToUserControlByKey(Navigator.UserControlKeyType.CourseAdminDashboard)
+                If Not IsPostBack Then loadCourses()
                 Return
             End If
             '
@@ -131,6 +131,8 @@ Partial Class CourseAdminDashboard
                 '
                 Navigator.RedirectToUserControlByKey(navigator.UserControlKeyType.SysAdminManageCourse)
             Case "deletecourse"
+                CoursesController.Courses_Delete(commandCourse)
+                loadCourses()
         End Select
     End Sub
 

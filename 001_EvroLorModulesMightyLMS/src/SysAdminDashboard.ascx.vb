@@ -620,8 +620,9 @@ Partial Public Class SysAdminDashboard
                     'redirect to the Manage Course Details user control
                     navigator.RedirectToUserControlByKey(navigator.UserControlKeyType.SysAdminManageCourse)
 
-                ' Nothing is done for this command.
                 Case "deletecourse"
+                    CoursesController.Courses_Delete(course)
+                    loadCourses()
 
             End Select
 
