@@ -95,7 +95,10 @@ case "${1:-}" in
     site_start && started_site=1
     export MLMS_BASE_URL="http://127.0.0.1:$HTTP_PORT" MLMS_DB="Server=127.0.0.1;Port=$DB_PORT;Database=mightylms;User ID=mlms;Password=mlms;" \
       MLMS_MAIL_DIR="$RUN/mail" MLMS_SITE_DIR="$SITE"
-    dotnet test "$ROOT/tests/MightyLMS.Tests.vbproj" -nologo
+    rc=0
+    dotnet test "$ROOT/tests/MightyLMS.Tests.vbproj" -nologo | tee "$RUN/test.log" || rc=$?
+    sed -n 's/.*Failed: *\([0-9]*\), Passed: *\([0-9]*\),.*/tests: \2 passed, \1 failed/p' "$RUN/test.log"
+    exit $rc
     ;;
   start)
     install; build
