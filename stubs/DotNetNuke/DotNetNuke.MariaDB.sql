@@ -99,12 +99,6 @@ CREATE TABLE IF NOT EXISTS Lists (
   UNIQUE KEY UX_Lists_Entry (ListName, ParentKey, `Value`, PortalID)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
 
--- Control keys whose .ascx file is not named <key>.ascx (the host page tries <key>.ascx first).
-CREATE TABLE IF NOT EXISTS ModuleControls (
-  ControlKey VARCHAR(50)  NOT NULL PRIMARY KEY,
-  ControlSrc VARCHAR(256) NOT NULL
-) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
-
 INSERT INTO Users (UserID, Username, FirstName, LastName, DisplayName, Email, IsSuperUser, CreatedOnDate) VALUES
   (1, 'host',  'Host',  'Account', 'SuperUser Account', 'host@example.com',  1, NOW()),
   (2, 'admin', 'Admin', 'Account', 'Administrator Account', 'admin@example.com', 0, NOW()),
@@ -137,11 +131,6 @@ INSERT INTO HostSettings (SettingName, SettingValue) VALUES
   ('SMTPUsername', ''),
   ('SMTPPassword', '')
 ON DUPLICATE KEY UPDATE SettingValue = VALUES(SettingValue);
-
-INSERT INTO ModuleControls (ControlKey, ControlSrc) VALUES
-  ('TestAnswerEditor', 'ascx.TestAnswerEditor.ascx'),
-  ('FileUploader', 'uploadFile.ascx')
-ON DUPLICATE KEY UPDATE ControlSrc = VALUES(ControlSrc);
 
 -- Countries, and regions keyed by their country as ParentKey 'Country.<code>'.
 INSERT INTO Lists (ListName, `Value`, `Text`, ParentKey, PortalID, SortOrder) VALUES

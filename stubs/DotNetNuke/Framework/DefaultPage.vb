@@ -3,7 +3,7 @@
 '   Default.aspx?tabid=N&mid=M&ctl=Key
 '   tabid: TabId (default 1); mid: ModuleId and TabModuleId (default 1);
 '   ctl: the control key; empty = SysAdminDashboard.ascx, else <Key>.ascx in
-'   ~/DesktopModules/EvroLor/MightyLMS/ (or the file the ModuleControls table names for the key).
+'   ~/DesktopModules/EvroLor/MightyLMS/.
 Imports System.Web
 Imports System.Web.UI
 Imports System.Web.UI.WebControls
@@ -49,11 +49,6 @@ Namespace DotNetNuke.Framework
             If Not Text.RegularExpressions.Regex.IsMatch(key, "^[A-Za-z0-9_]+$") Then Return Nothing
             file = key & ".ascx"
             If IO.File.Exists(Server.MapPath(ModuleFolder & file)) Then Return file
-            Dim mapped As Object = DotNetNuke.Data.Db.Scalar("SELECT ControlSrc FROM ModuleControls WHERE ControlKey = ?", key)
-            If mapped IsNot Nothing AndAlso Not TypeOf mapped Is DBNull Then
-                file = CStr(mapped)
-                If IO.File.Exists(Server.MapPath(ModuleFolder & file)) Then Return file
-            End If
             Return Nothing
         End Function
 
