@@ -94,13 +94,14 @@ Public Class DatetimeChooser
 
             ' find the item in the hour drop down list that matches the hour.
             Dim li As ListItem = ddlHour.Items.FindByValue(hour.ToString)
-            ' If no item matches, the hour list is left as it was.
-            If Not li Is Nothing Then li.Selected = True
+            ' If no item matches, the hour list is left as it was. SelectedIndex also clears the
+            ' item selected before (e.g. the one posted back), so only one item is selected.
+            If Not li Is Nothing Then ddlHour.SelectedIndex = ddlHour.Items.IndexOf(li)
 
             ' find the item in the minute drop down list that matches the minute.
             li = ddlMinute.Items.FindByValue(minute.ToString("00"))
             ' Minute values are two digits, matching the "00" to "59" entries from loadMinutes.
-            If Not li Is Nothing Then li.Selected = True
+            If Not li Is Nothing Then ddlMinute.SelectedIndex = ddlMinute.Items.IndexOf(li)
         End Set
     End Property
     Public Property SelectedDateAndTime() As DateTime
