@@ -1,10 +1,13 @@
 ' STAND-IN for Aspose.Pdf (a paid library that needs a licence key): only the members the module calls.
+' A table is a stack of rows; the cells of a row share the width of the page between its margins.
 Imports System.Collections.Generic
 
 Namespace Aspose.Pdf
 
     Public Enum AlignmentType
         Left
+        Center
+        Right
     End Enum
 
     Public Class Color
@@ -41,6 +44,21 @@ Namespace Aspose.Pdf
 
     Public Class Row
         Public ReadOnly Property Cells As New Cells
+        ''' <summary>Height in points; 0 lets the row take the height of its tallest cell.</summary>
+        Public Property FixedRowHeight As Single
+    End Class
+
+    Public Class Rows
+        Inherits List(Of Row)
+        Public Overloads Function Add() As Row
+            Dim r As New Row
+            MyBase.Add(r)
+            Return r
+        End Function
+    End Class
+
+    Public Class Table
+        Public ReadOnly Property Rows As New Rows
     End Class
 
 End Namespace
