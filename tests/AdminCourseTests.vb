@@ -291,9 +291,10 @@ Public Class AdminCourseTests
         Dim page = Click(admin, OpenM(admin, Mid), "btnAddNewCourse")
         page = Click(admin, page, "lnkbtnAddLocation")
         Assert.Contains("ctl=LocationEditor", page.Url)
-        page = Click(admin, page, "btnAddUpdateLocation", Vals("txtLocationName", location, "txtCity", "Springfield"))
+        page = Click(admin, page, "btnAddUpdateLocation", Vals("txtLocationName", location, "txtCity", "Springfield", "txtState", "IL"))
         Assert.Contains("ctl=SysAdminManageCourse", page.Url)
         Dim locationId = CInt(Db.Scalar("SELECT LocationID FROM EvroLorMLMS_Locations WHERE LocationName = @p0 AND _ModuleID = @p1", location, Mid))
+        Assert.Equal("IL", CStr(Db.Scalar("SELECT State FROM EvroLorMLMS_Locations WHERE LocationID = @p0", locationId)))
 
         page = SaveNewCourse(admin, page, number, "First aid", location)
         Assert.Contains("Course Added", page.Text)

@@ -117,6 +117,7 @@ Public Class LocationEditor
             .Address1 = txtAddress1.Text.Trim
             .Address2 = txtAddress2.Text.Trim
             .City = txtCity.Text.Trim
+            .State = txtState.Text.Trim
             .PostalCode = txtPostalCode.Text.Trim
             .Country = txtCountry.Text.Trim
             .Phone1 = txtPhone1.Text.Trim
