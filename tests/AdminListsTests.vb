@@ -312,11 +312,17 @@ Public Class AdminListsTests
         Assert.Equal("ProfessionList", Key(page))
         page = Click(b, Click(b, Screen(b, "FacilityList"), "btnNewFacility"), "btnReturn")
         Assert.Equal("FacilityList", Key(page))
-        ' A list returns to the screen its caller named: the dashboard's links send 1, the default view.
-        For Each list In {"EvaluationList", "ProfessionList", "FacilityList"}
-            page = Click(b, Screen(b, list, "&ReturnToUserControl=1"), "btnReturn")
+        ' The dashboard's links open the lists, whose Return goes back to the dashboard. The first visit to
+        ' this module's dashboard may be its first-run setup.
+        Dim dashboard = "/Default.aspx?tabid=1&mid=" & Mid
+        b.Get(dashboard)
+        page = b.Get(dashboard)
+        For Each link In {"lnkbtnAdminEvaluations:EvaluationList", "lnkbtnAdminProfessions:ProfessionList", "lnkbtnAdminFacilities:FacilityList"}
+            page = Click(b, page, link.Split(":"c)(0))
+            Assert.Equal(link.Split(":"c)(1), Key(page))
+            page = Click(b, page, "btnReturn")
             Assert.Equal("", Key(page))
-            Assert.Contains("mid=" & Mid, page.Url)
+            Assert.Contains("Manage Facilities", page.Text)
         Next
     End Sub
 
