@@ -4,8 +4,7 @@ Public Class courseStudentCounts
     Inherits System.Web.UI.UserControl
 
     ''' <summary>
-    ''' -1 means unset (a course being added); the counts are then not fetched. The parent must
-    ''' assign it before Load.
+    ''' -1 means unset. The parent must assign it before Load or the counts are fetched for -1.
     ''' </summary>
     Private _courseId As Integer = -1
     Public Property CourseId() As Integer
@@ -20,7 +19,7 @@ Public Class courseStudentCounts
     Protected Sub Page_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' Labels are filled only on first load. Their text is kept in view state, so showing
         ' or hiding the panel does not query again.
-        If Not IsPostBack AndAlso _courseId > -1 Then
+        If Not IsPostBack Then
             Dim attendeeCounts As CourseAttendees = CoursesController.Courses_GetCourseStudentCounts(_courseId)
             lblCompletedCourse.Text = attendeeCounts.CompletedCourseCount.ToString
             lblCompletedEvaluation.Text = attendeeCounts.EvaluationCompletedCount.ToString

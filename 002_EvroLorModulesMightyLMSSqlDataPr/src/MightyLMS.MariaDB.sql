@@ -1121,21 +1121,21 @@ CREATE PROCEDURE EvroLorMLMS_Courses_GetCourseStudentCounts(
     IN p_CourseID INT
 )
 BEGIN
-    SELECT c.CourseID,
+    -- One row always, with zero counts for a course that has no students or does not exist yet.
+    SELECT p_CourseID AS CourseID,
            COUNT(cs.CourseStudentID) AS RegisteredCount,
-           SUM(CASE WHEN cs.IsSignedCompleted = 1 THEN 1 ELSE 0 END) AS CompletedCourseCount,
-           SUM(CASE WHEN cs.IsTestCompleted = 1 THEN 1 ELSE 0 END) AS CompletedTestCount,
-           SUM(CASE WHEN cs.IsTestCompleted = 1 AND cs.HasPassed = 1 THEN 1 ELSE 0 END) AS PassedTestCount,
-           SUM(CASE WHEN cs.IsTestCompleted = 1 AND COALESCE(cs.HasPassed, 0) = 0 THEN 1 ELSE 0 END) AS FailedTestCount,
-           SUM(CASE WHEN cs.IsEvalCompleted = 1 THEN 1 ELSE 0 END) AS EvaluationCompletedCount,
-           COALESCE(c.MaxAttendees, 0) AS MaxAttendees,
-           CASE WHEN COALESCE(c.MaxAttendees, 0) > 0
-                THEN GREATEST(c.MaxAttendees - COUNT(cs.CourseStudentID), 0)
+           COALESCE(SUM(cs.IsSignedCompleted = 1), 0) AS CompletedCourseCount,
+           COALESCE(SUM(cs.IsTestCompleted = 1), 0) AS CompletedTestCount,
+           COALESCE(SUM(cs.IsTestCompleted = 1 AND cs.HasPassed = 1), 0) AS PassedTestCount,
+           COALESCE(SUM(cs.IsTestCompleted = 1 AND COALESCE(cs.HasPassed, 0) = 0), 0) AS FailedTestCount,
+           COALESCE(SUM(cs.IsEvalCompleted = 1), 0) AS EvaluationCompletedCount,
+           COALESCE(MAX(c.MaxAttendees), 0) AS MaxAttendees,
+           CASE WHEN COALESCE(MAX(c.MaxAttendees), 0) > 0
+                THEN GREATEST(MAX(c.MaxAttendees) - COUNT(cs.CourseStudentID), 0)
                 ELSE 0 END AS SeatsAvailableCount
-    FROM EvroLorMLMS_Courses c
-    LEFT JOIN EvroLorMLMS_CourseStudents cs ON cs._CourseID = c.CourseID
-    WHERE c.CourseID = p_CourseID
-    GROUP BY c.CourseID, c.MaxAttendees;
+    FROM (SELECT p_CourseID AS CourseID) x
+    LEFT JOIN EvroLorMLMS_Courses c ON c.CourseID = x.CourseID
+    LEFT JOIN EvroLorMLMS_CourseStudents cs ON cs._CourseID = x.CourseID;
 END//
 
 -- ================================================================ EvalQuestions
