@@ -322,7 +322,7 @@ Partial Public Class StudentProfile
             studentInfo.City = txtCity.Text
             ' The student record stores the display text of state and country, not the list
             ' values.
-            studentInfo.State = ddlState.SelectedItem.Text
+            studentInfo.State = If(ddlState.Items.Count > 1, ddlState.SelectedItem.Text, txtState.Text)
             studentInfo.Country = ddlCountry.SelectedItem.Text
             studentInfo.Zip = txtZip.Text
             studentInfo.Phone = txtPhone.Text
