@@ -1,0 +1,385 @@
+' Issue 6: the system administrator's jobs on a course's test questions, answers, files and links
+' (SysAdminManageCourseDetails and the screens it opens), driven over HTTP as the portal administrator.
+Imports System.IO
+Imports System.Net.Http
+Imports System.Reflection
+Imports System.Text.RegularExpressions
+Imports EvroLor.Modules.MightyLMS.SqlDataProvider
+
+Public Class CourseContentTests
+
+    ''' <summary>This class's own module instance: its courses, and the upload setting, belong to it alone.</summary>
+    Private Const Mid As Integer = 606
+    Private Shared ReadOnly Seq As New Random()
+
+#Region "Helpers"
+
+    ''' <summary>A course of this module with a unique number, made through the data layer.</summary>
+    Private Shared Function NewCourse(Optional testRequired As Boolean = True) As CoursesInfo
+        Dim number As String = "M6-" & Date.Now.ToString("HHmmss") & "-" & Seq.Next(1000, 9999).ToString()
+        Dim c As New CoursesInfo With {._ModuleID = Mid, ._CourseTypeID = 1, ._EvaluationID = -1, ._CourseAdminID = 2,
+            ._LocationID = -1, .CEUs = 1, .CourseName = "Content course " & number, .CourseIDNumber = number,
+            .CourseDesc = "", .MaxAttendees = 10, .MinNumberQuestions = 1, .MaxNumberQuestions = 5, .NumQuestionsToAsk = 1,
+            .IsTestRequired = testRequired, ._PassCriteriaTypeID = 1, .PassCriteriaValue = 50,
+            .CourseStartDate = Date.Today.ToString(), .CourseEndDate = Date.Today.AddYears(1).ToString(),
+            .RetirementDate = Date.Today.AddYears(2).ToString(), .CreatedByUser = 2, .CreatedDate = Date.Now.ToString()}
+        CoursesController.Courses_Insert(c)
+        Return c
+    End Function
+
+    Private Shared Function NewQuestion(courseId As Integer, number As Integer, text As String) As TestQuestionsInfo
+        Dim q As New TestQuestionsInfo With {._CourseID = courseId, .TestQuestionNumber = number, .TestQuestionText = text,
+            .CreatedByUser = 2, .CreatedDate = Date.Now.ToString()}
+        TestQuestionsController.TestQuestions_Insert(q)
+        Return q
+    End Function
+
+    Private Shared Function NewAnswer(questionId As Integer, number As Integer, text As String, correct As Boolean) As TestAnswersInfo
+        Dim a As New TestAnswersInfo With {._TestQuestionID = questionId, .TestAnswerNumber = number, .TestAnswerText = text,
+            .IsCorrectAnswer = correct, .CreatedByUser = 2, .CreatedDate = Date.Now.ToString()}
+        TestAnswersController.TestAnswers_Insert(a)
+        Return a
+    End Function
+
+    ''' <summary>Signs in the portal administrator and opens the course's questions and files screen.</summary>
+    Private Shared Function OpenDetails(courseId As Integer, ByRef b As Browser) As WebPage
+        If b Is Nothing Then
+            b = New Browser()
+            Try : b.Get("/SignIn.aspx?user=admin") : Catch : End Try
+        End If
+        Return b.Get("/m6try.aspx?mid=" & Mid & "&course=" & courseId & "&students=" & If(courseStudentCount(courseId) > 0, "1", "0"))
+    End Function
+
+    Private Shared Function courseStudentCount(courseId As Integer) As Integer
+        Return CInt(Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_CourseStudents WHERE _CourseID = @p0", courseId))
+    End Function
+
+    ''' <summary>The postback target of the n-th LinkButton (or tree, list, …) whose id ends in the given id.</summary>
+    Private Shared Function Target(page As WebPage, id As String, Optional nth As Integer = 0) As String
+        Dim found As New List(Of String)
+        For Each m As Match In Regex.Matches(page.Html, "__doPostBack\((?:&#39;|')([^&']+)(?:&#39;|')")
+            If (m.Groups(1).Value = id OrElse m.Groups(1).Value.EndsWith("$" & id)) AndAlso Not found.Contains(m.Groups(1).Value) Then found.Add(m.Groups(1).Value)
+        Next
+        If nth >= found.Count Then Throw New Xunit.Sdk.XunitException("No link " & id & " #" & nth & " on " & page.Url)
+        Return found(nth)
+    End Function
+
+    Private Shared Function Click(b As Browser, page As WebPage, id As String, Optional nth As Integer = 0,
+                                  Optional values As IDictionary(Of String, String) = Nothing) As WebPage
+        Return b.PostBack(page, Target(page, id, nth), "", values)
+    End Function
+
+    ''' <summary>Clicks the n-th image button whose id ends in the given id, as a browser posts it (name.x, name.y).</summary>
+    Private Shared Function ClickImage(b As Browser, page As WebPage, id As String, Optional nth As Integer = 0) As WebPage
+        Dim names = ImageNames(page, id)
+        Dim form As New WebPage(page.Url, page.Html)
+        form.Fields(names(nth) & ".x") = "4" : form.Fields(names(nth) & ".y") = "4"
+        Return b.Post(form, Nothing)
+    End Function
+
+    Private Shared Function ImageNames(page As WebPage, id As String) As List(Of String)
+        Dim names As New List(Of String)
+        For Each m As Match In Regex.Matches(page.Html, "<input[^>]*type=""image""[^>]*>")
+            Dim n = Regex.Match(m.Value, "name=""([^""]+)""").Groups(1).Value
+            If n.EndsWith("$" & id) Then names.Add(n)
+        Next
+        Return names
+    End Function
+
+    ''' <summary>Clicks a LinkButton on a page with a file field, posting the form as multipart with the file.</summary>
+    Private Shared Function Upload(b As Browser, page As WebPage, button As String, values As IDictionary(Of String, String),
+                                   fileName As String, content As Byte()) As WebPage
+        Dim client = CType(GetType(Browser).GetField("_client", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(b), HttpClient)
+        Dim form As New MultipartFormDataContent()
+        Dim fields As New Dictionary(Of String, String)(page.Fields)
+        For Each kv In values : fields(page.Name(kv.Key)) = kv.Value : Next
+        fields("__EVENTTARGET") = Target(page, button)
+        fields("__EVENTARGUMENT") = ""
+        For Each kv In fields : form.Add(New StringContent(kv.Value), kv.Key) : Next
+        form.Add(New ByteArrayContent(content), page.Name("FileUpload1"), fileName)
+        Dim resp = client.PostAsync(page.Url, form).Result
+        Dim html = resp.Content.ReadAsStringAsync().Result
+        Assert.True(resp.IsSuccessStatusCode, html)
+        Return New WebPage(resp.RequestMessage.RequestUri.ToString(), html)
+    End Function
+
+    Private Shared Function Dict(ParamArray pairs As String()) As Dictionary(Of String, String)
+        Dim d As New Dictionary(Of String, String)
+        For i = 0 To pairs.Length - 1 Step 2 : d(pairs(i)) = pairs(i + 1) : Next
+        Return d
+    End Function
+
+    ''' <summary>The texts of the links with the given id in a grid, in row order.</summary>
+    Private Shared Function LinkTexts(page As WebPage, id As String) As List(Of String)
+        Dim r As New List(Of String)
+        For Each m As Match In Regex.Matches(page.Html, "<a id=""[^""]*_" & id & "[^""]*""[^>]*>([^<]*)</a>")
+            r.Add(Net.WebUtility.HtmlDecode(m.Groups(1).Value))
+        Next
+        Return r
+    End Function
+
+    Private Shared Function Hrefs(page As WebPage, id As String) As List(Of String)
+        Dim r As New List(Of String)
+        For Each m As Match In Regex.Matches(page.Html, "<a id=""[^""]*_" & id & "[^""]*""[^>]*href=""([^""]*)""")
+            r.Add(Net.WebUtility.HtmlDecode(m.Groups(1).Value))
+        Next
+        Return r
+    End Function
+
+    Private Shared Function Column(sql As String, ParamArray args As Object()) As String
+        Return CStr(Db.Scalar(sql, args))
+    End Function
+
+    Private Shared Sub AllowExtensions(list As String)
+        Db.Execute("INSERT INTO TabModuleSettings (TabModuleID, SettingName, SettingValue) VALUES (@p0, 'MightyLmsCourseFileUploadExt', @p1) " &
+                   "ON DUPLICATE KEY UPDATE SettingValue = VALUES(SettingValue)", Mid, list)
+    End Sub
+
+    Private Shared ReadOnly Property UploadFolder As String
+        Get
+            Dim site = If(Environment.GetEnvironmentVariable("MLMS_SITE_DIR"), "")
+            Return Path.Combine(site, "Portals", "0", "eLearningCourseFiles")
+        End Get
+    End Property
+
+#End Region
+
+    <Fact>
+    Public Sub QuestionTreeShowsQuestionsWithTheirAnswersAndExpandsAndCollapses()
+        Dim c = NewCourse()
+        Dim q1 = NewQuestion(c.CourseID, 1, "Which gas do plants take in?")
+        NewAnswer(q1.TestQuestionID, 1, "Oxygen", False)
+        NewAnswer(q1.TestQuestionID, 2, "Carbon dioxide", True)
+        Dim q2 = NewQuestion(c.CourseID, 2, "Which gas do we breathe out?")
+        NewAnswer(q2.TestQuestionID, 1, "Helium", False)
+
+        Dim b As Browser = Nothing
+        Dim page = OpenDetails(c.CourseID, b)
+        Assert.Contains(c.CourseIDNumber, page.Text)
+        Dim tree = Function(p As WebPage) Regex.Match(p.Html, "id=""[^""]*tvQuestions"".*?tvQuestions_SkipLink", RegexOptions.Singleline).Value
+        Dim t = tree(page)
+        Assert.Contains("#1 Which gas do plants take in?", t)
+        Assert.Contains("#2 Carbon dioxide", t)
+        ' The question with a correct answer and the one without get their own icons, the correct answer its own.
+        Assert.Contains("images/actions/testquestion.gif", t)
+        Assert.Contains("images/actions/testQuestiNoAns.gif", t)
+        Assert.Contains("images/actions/testanswercorrect.gif", t)
+        ' The tree starts collapsed: the answers are there but hidden.
+        Assert.DoesNotContain("display:block", t)
+
+        page = Click(b, page, "lnkbtnExpandAll")
+        Assert.Equal(2, Regex.Matches(tree(page), "display:block").Count)
+        page = Click(b, page, "lnkbtnCollapseAll")
+        Assert.DoesNotContain("display:block", tree(page))
+
+        page = Click(b, page, "lnkbtnShowLegend")
+        Assert.Contains("Question with NO correct Answer yet", page.Text)
+    End Sub
+
+    <Fact>
+    Public Sub AddEditReorderAndDeleteTestQuestions()
+        Dim c = NewCourse()
+        Dim b As Browser = Nothing
+        Dim page = OpenDetails(c.CourseID, b)
+
+        page = Click(b, page, "lnkbtnAddNewQuestion")
+        Assert.Contains("Add a New Question", page.Text)
+        page = Click(b, page, "btnAddUpdateQuestion", values:=Dict("txtQuestionText", "What is 2 + 2?", "chkStayAfterAdd", "on"))
+        Assert.Contains("Question#1 added.", page.Text)
+        page.Fields.Remove(page.Name("chkStayAfterAdd"))
+        page = Click(b, page, "btnAddUpdateQuestion", values:=Dict("txtQuestionText", "What is 3 + 3?"))
+        Assert.Contains("SysAdminManageCourseDetails", page.Url)
+        Dim q1 = CInt(Db.Scalar("SELECT TestQuestionID FROM EvroLorMLMS_TestQuestions WHERE _CourseID = @p0 AND TestQuestionNumber = 1", c.CourseID))
+        Dim q2 = CInt(Db.Scalar("SELECT TestQuestionID FROM EvroLorMLMS_TestQuestions WHERE _CourseID = @p0 AND TestQuestionNumber = 2", c.CourseID))
+        Assert.Equal("What is 3 + 3?", Column("SELECT TestQuestionText FROM EvroLorMLMS_TestQuestions WHERE TestQuestionID = @p0", q2))
+
+        ' Edit from the tree: the first question node opens the editor with its text.
+        page = b.PostBack(page, Target(page, "tvQuestions"), "sel|0")
+        Assert.Contains("Update this Question", page.Text)
+        page = Click(b, page, "btnAddUpdateQuestion", values:=Dict("txtQuestionText", "What is two plus two?"))
+        Assert.Equal("What is two plus two?", Column("SELECT TestQuestionText FROM EvroLorMLMS_TestQuestions WHERE TestQuestionID = @p0", q1))
+
+        ' Move the second question up in the list, then delete the first question of the list.
+        page = Click(b, page, "lnkbtnQuestionUp", 1)
+        Assert.Equal(1, CInt(Db.Scalar("SELECT TestQuestionNumber FROM EvroLorMLMS_TestQuestions WHERE TestQuestionID = @p0", q2)))
+        Assert.Equal(2, CInt(Db.Scalar("SELECT TestQuestionNumber FROM EvroLorMLMS_TestQuestions WHERE TestQuestionID = @p0", q1)))
+        page = ClickImage(b, page, "imgbtnQuestionDelete", 0)
+        Assert.Equal(0, CInt(Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_TestQuestions WHERE TestQuestionID = @p0", q2)))
+        ' The list drops it (the tree above is built on the first load only).
+        Assert.DoesNotContain("What is 3 + 3?", Regex.Match(page.Html, "gvQuestionList.*?</table>", RegexOptions.Singleline).Value)
+        Assert.Contains("What is two plus two?", Regex.Match(page.Html, "gvQuestionList.*?</table>", RegexOptions.Singleline).Value)
+    End Sub
+
+    <Fact>
+    Public Sub AddEditReorderAndDeleteAnswersWithOneCorrectAnswer()
+        Dim c = NewCourse()
+        Dim q = NewQuestion(c.CourseID, 1, "Which is a primary colour?")
+        Dim b As Browser = Nothing
+        Dim page = OpenDetails(c.CourseID, b)
+
+        page = b.PostBack(page, Target(page, "tvQuestions"), "sel|0")
+        Assert.Contains("no Correct Answer has yet been specified", page.Text)
+        page = Click(b, page, "btnAddUpdateAnswer")
+        Assert.Contains("Add a New Answer", page.Text)
+        page = Click(b, page, "btnAddUpdateAnswer", values:=Dict("txtAnswer", "Red", "chkIsCorrectAnswer", "on", "chkStayAfterAdd", "on"))
+        Assert.Contains("Answer#1 added.", page.Text)
+        page = Click(b, page, "btnAddUpdateAnswer", values:=Dict("txtAnswer", "Green"))
+        page.Fields.Remove(page.Name("chkStayAfterAdd"))
+        page = Click(b, page, "btnAddUpdateAnswer", values:=Dict("txtAnswer", "Blue", "chkIsCorrectAnswer", "on"))
+        ' Back on the question editor, with its answers listed.
+        Assert.Contains("Update this Question", page.Text)
+        Dim id = Function(text As String) CInt(Db.Scalar("SELECT TestAnswerID FROM EvroLorMLMS_TestAnswers WHERE _TestQuestionID = @p0 AND TestAnswerText = @p1", q.TestQuestionID, text))
+        Dim correct = Function() Column("SELECT GROUP_CONCAT(TestAnswerText) FROM EvroLorMLMS_TestAnswers WHERE _TestQuestionID = @p0 AND IsCorrectAnswer = 1", q.TestQuestionID)
+        ' Marking Blue correct cleared Red.
+        Assert.Equal("Blue", correct())
+
+        ' Edit Red from the answer list and mark it correct again: Blue is cleared.
+        page = ClickImage(b, page, "imgbtnAnswerEdit", 0)
+        Assert.Contains("Update this Answer", page.Text)
+        page = Click(b, page, "btnAddUpdateAnswer", values:=Dict("txtAnswer", "Red!", "chkIsCorrectAnswer", "on"))
+        Assert.Equal("Red!", correct())
+
+        ' Move Green down, then delete Blue (now second).
+        page = Click(b, page, "lnkbtnAnswerDown", 1)
+        Assert.Equal(3, CInt(Db.Scalar("SELECT TestAnswerNumber FROM EvroLorMLMS_TestAnswers WHERE TestAnswerID = @p0", id("Green"))))
+        Assert.Equal(2, CInt(Db.Scalar("SELECT TestAnswerNumber FROM EvroLorMLMS_TestAnswers WHERE TestAnswerID = @p0", id("Blue"))))
+        page = ClickImage(b, page, "imgbtnAnswerDelete", 1)
+        Assert.Equal("Red!,Green", Column("SELECT GROUP_CONCAT(TestAnswerText ORDER BY TestAnswerNumber) FROM EvroLorMLMS_TestAnswers WHERE _TestQuestionID = @p0", q.TestQuestionID))
+        Assert.DoesNotContain("Blue", page.Text)
+    End Sub
+
+    <Fact>
+    Public Sub UploadCourseAndSupplementalFilesOpenReorderAndDeleteThem()
+        AllowExtensions("pdf,.TXT,swf")
+        Dim c = NewCourse()
+        Dim b As Browser = Nothing
+        Dim page = OpenDetails(c.CourseID, b)
+
+        page = Click(b, page, "lnkbtnUploadCourseFile")
+        Assert.Contains(".pdf, .TXT, .swf", page.Text)
+        page = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Lesson one", "txtFileDesc", "Read first"), "lesson1.pdf", Text.Encoding.ASCII.GetBytes("%PDF-1.4 lesson one"))
+        Assert.Contains("SysAdminManageCourseDetails", page.Url)
+        page = Click(b, page, "lnkbtnUploadCourseFile")
+        page = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Lesson two"), "Lesson2.TXT", Text.Encoding.ASCII.GetBytes("lesson two"))
+        ' An external address as a course file.
+        page = Click(b, page, "lnkbtnUploadCourseFile")
+        page = b.PostBack(page, page.Name("rbFileType") & "$1", "", Dict("rbFileType", "2"))
+        page = Click(b, page, "btnSaveURL", values:=Dict("txtFileTitle", "Reference", "txtExternalURL", "https://example.org/reference"))
+        Assert.Equal(New List(Of String) From {"Lesson one", "Lesson two", "Reference"}, LinkTexts(page, "gvCourseFileList_ctl\d+_lnkCourseFile"))
+        Assert.Equal("https://example.org/reference", Hrefs(page, "gvCourseFileList_ctl\d+_lnkCourseFile")(2))
+
+        ' The file landed in the portal's upload folder under a new name, and its link opens it.
+        Dim stored = Column("SELECT WebFileSystemFileName FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0 AND FileTitle = 'Lesson one'", c.CourseID)
+        Assert.Equal("lesson1.pdf", Column("SELECT FileName FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0 AND FileTitle = 'Lesson one'", c.CourseID))
+        Assert.True(File.Exists(Path.Combine(UploadFolder, stored)), stored)
+        Dim link = Hrefs(page, "gvCourseFileList_ctl\d+_lnkCourseFile")(0)
+        Assert.EndsWith("Portals/0/eLearningCourseFiles/" & stored, link)
+        Assert.Contains("%PDF-1.4 lesson one", b.Get("/" & link.TrimStart("/"c)).Html)
+
+        ' Reorder and delete: Lesson two moves up, then the external one and Lesson one go.
+        page = Click(b, page, "lnkbtnCourseFileUp", 1)
+        Assert.Equal(New List(Of String) From {"Lesson two", "Lesson one", "Reference"}, LinkTexts(page, "gvCourseFileList_ctl\d+_lnkCourseFile"))
+        page = ClickImage(b, page, "imgbtnCourseFileDelete", 2)
+        page = ClickImage(b, page, "imgbtnCourseFileDelete", 1)
+        Assert.Equal(New List(Of String) From {"Lesson two"}, LinkTexts(page, "gvCourseFileList_ctl\d+_lnkCourseFile"))
+        Assert.False(File.Exists(Path.Combine(UploadFolder, stored)))
+        Assert.Equal(1, CInt(Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0", c.CourseID)))
+
+        ' Supplemental files: no choice of an address, same upload, reorder and delete.
+        page = Click(b, page, "lnkbtnUploadSupplementalCourseFile")
+        Assert.DoesNotContain("Link an External URL", page.Text)
+        page = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Glossary"), "glossary.txt", Text.Encoding.ASCII.GetBytes("glossary"))
+        page = Click(b, page, "lnkbtnUploadSupplementalCourseFile")
+        page = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Answers sheet"), "sheet.pdf", Text.Encoding.ASCII.GetBytes("%PDF sheet"))
+        Assert.Equal(New List(Of String) From {"Glossary", "Answers sheet"}, LinkTexts(page, "lnkCourseSuppFile"))
+        Assert.Equal("glossary", b.Get("/" & Hrefs(page, "lnkCourseSuppFile")(0).TrimStart("/"c)).Html)
+        page = Click(b, page, "lnkbtnSuppDown", 0)
+        Assert.Equal(New List(Of String) From {"Answers sheet", "Glossary"}, LinkTexts(page, "lnkCourseSuppFile"))
+        Dim glossary = Column("SELECT WebFileSystemFileName FROM EvroLorMLMS_CourseSuppFiles WHERE _CourseID = @p0 AND FileTitle = 'Glossary'", c.CourseID)
+        page = ClickImage(b, page, "imgbtnSuppDelete", 1)
+        Assert.Equal(New List(Of String) From {"Answers sheet"}, LinkTexts(page, "lnkCourseSuppFile"))
+        Assert.False(File.Exists(Path.Combine(UploadFolder, glossary)))
+    End Sub
+
+    <Fact>
+    Public Sub UploadRefusesAnExtensionNotAllowedAndAFlashFileWithoutItsSize()
+        AllowExtensions("pdf,.TXT,swf")
+        Dim c = NewCourse()
+        Dim b As Browser = Nothing
+        Dim page = OpenDetails(c.CourseID, b)
+        page = Click(b, page, "lnkbtnUploadCourseFile")
+
+        Dim refused = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Tool"), "tool.exe", New Byte() {77, 90})
+        Assert.Contains("FileUploader", refused.Url)
+        Assert.Contains("has a file extension that is not permitted", refused.Text)
+        Assert.Contains("[exe]", refused.Text)
+        ' A name that only contains an allowed extension is no allowed extension.
+        refused = Upload(b, refused, "btnUpload", Dict("txtFileTitle", "Tool"), "tool.pdf.exe", New Byte() {77, 90})
+        Assert.Contains("not permitted", refused.Text)
+
+        refused = Upload(b, refused, "btnUpload", Dict("txtFileTitle", "Film", "txtPlayerWidth", "640"), "film.swf", New Byte() {70, 87, 83})
+        Assert.Contains("you must provide a width and height", refused.Text)
+        Assert.Equal(0, CInt(Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0", c.CourseID)))
+
+        page = Upload(b, refused, "btnUpload", Dict("txtFileTitle", "Film", "txtPlayerWidth", "640", "txtPlayerHeight", "480"), "film.swf", New Byte() {70, 87, 83})
+        Assert.Contains("SysAdminManageCourseDetails", page.Url)
+        Assert.Equal("640x480", Column("SELECT CONCAT(PlayerWidth, 'x', PlayerHeight) FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0", c.CourseID))
+    End Sub
+
+    <Fact>
+    Public Sub AddReorderAndDeleteCourseLinks()
+        Dim c = NewCourse()
+        Dim b As Browser = Nothing
+        Dim page = OpenDetails(c.CourseID, b)
+
+        page = Click(b, page, "lnkbtnAddLink")
+        Assert.Contains("Add a New Course Link", page.Text)
+        page = Click(b, page, "btnAddUpdate", values:=Dict("txtLinkTitle", "Atlas", "txtLinkURL", "https://example.org/atlas", "chkStayAfterAdd", "on"))
+        Assert.Contains("Course Link [Atlas] added.", page.Text)
+        page.Fields.Remove(page.Name("chkStayAfterAdd"))
+        page = Click(b, page, "btnAddUpdate", values:=Dict("txtLinkTitle", "Globe", "txtLinkURL", "https://example.org/globe", "txtLinkDesc", "A round map"))
+        Assert.Contains("SysAdminManageCourseDetails", page.Url)
+        Assert.Equal(New List(Of String) From {"Atlas", "Globe"}, LinkTexts(page, "lnkCourseLink"))
+        Assert.Equal("https://example.org/globe", Hrefs(page, "lnkCourseLink")(1))
+        Assert.Contains("A round map", page.Text)
+
+        page = Click(b, page, "lnkbtnLinkUp", 1)
+        Assert.Equal(New List(Of String) From {"Globe", "Atlas"}, LinkTexts(page, "lnkCourseLink"))
+        Assert.Equal("Globe,Atlas", Column("SELECT GROUP_CONCAT(LinkTitle ORDER BY LinkNumber) FROM EvroLorMLMS_CourseLinks WHERE _CourseID = @p0", c.CourseID))
+        page = ClickImage(b, page, "imgbtnLinkDelete", 0)
+        Assert.Equal(New List(Of String) From {"Atlas"}, LinkTexts(page, "lnkCourseLink"))
+        Assert.Equal("Atlas", Column("SELECT GROUP_CONCAT(LinkTitle) FROM EvroLorMLMS_CourseLinks WHERE _CourseID = @p0", c.CourseID))
+    End Sub
+
+    <Fact>
+    Public Sub ACourseWithRegisteredStudentsRefusesChangesToItsQuestionsAnswersAndFiles()
+        Dim c = NewCourse()
+        Dim q = NewQuestion(c.CourseID, 1, "Is the course locked?")
+        NewAnswer(q.TestQuestionID, 1, "Yes", True)
+        Dim f As New CourseFilesInfo With {._CourseID = c.CourseID, .FileNumber = 1, .FileTitle = "Locked file", .IsExternalURL = True,
+            .ExternalURL = "https://example.org/locked", .CreatedByUser = 2, .CreatedDate = Date.Now.ToString()}
+        CourseFilesController.CourseFiles_Insert(f)
+        CourseStudentsController.CourseStudents_Insert(New CourseStudentsInfo With {._CourseID = c.CourseID, ._StudentID = 60601,
+            .DateStarted = Date.Now.ToString(), .CreatedByUser = 2, .CreatedDate = Date.Now.ToString()})
+        Dim b As Browser = Nothing
+        Dim page = OpenDetails(c.CourseID, b)
+
+        Assert.Contains("Students have already registered for this Course. 1 students have registered thus far.", page.Text)
+        Assert.Matches("id=""[^""]*_lnkbtnAddNewQuestion"" class=""aspNetDisabled""", page.Html)
+        Assert.Empty(ImageNames(page, "imgbtnCourseFileDelete"))
+        Assert.Empty(ImageNames(page, "imgbtnQuestionDelete"))
+        Assert.Empty(ImageNames(page, "imgbtnQuestionEdit"))
+
+        Dim question = b.PostBack(page, Target(page, "tvQuestions"), "sel|0")
+        Assert.Contains("View Question", question.Text)
+        Assert.Matches("id=""[^""]*_btnAddUpdateQuestion"" class=""aspNetDisabled""", question.Html)
+        Assert.Matches("id=""[^""]*_btnAddUpdateAnswer"" class=""aspNetDisabled""", question.Html)
+        Assert.Empty(ImageNames(question, "imgbtnAnswerDelete"))
+
+        Dim answer = b.PostBack(page, Target(page, "tvQuestions"), "sel|0_0")
+        Assert.Contains("View this Answer", answer.Text)
+        Assert.Matches("readonly=""ReadOnly""[^>]*_txtAnswer", answer.Html)
+        Assert.Equal(1, CInt(Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0", c.CourseID)))
+    End Sub
+
+End Class
