@@ -8,21 +8,45 @@ Imports EvroLor.Modules.MightyLMS.SqlDataProvider
 
 Public Class CourseContentTests
 
-    ''' <summary>This class's own module instance: its courses, and the upload setting, belong to it alone.</summary>
-    Private Const Mid As Integer = 606
+    ''' <summary>This class's own module instance, unique to the run: its courses and its upload setting are its own.</summary>
+    Private Shared ReadOnly Mid As Integer = 60006 + New Random().Next(0, 5000) * 10
     Private Shared ReadOnly Seq As New Random()
+    Private Shared ReadOnly SetupLock As New Object
+    Private Shared _courseAdminId As Integer
 
 #Region "Helpers"
 
-    ''' <summary>A course of this module with a unique number, made through the data layer.</summary>
+    ''' <summary>The module as an administrator leaves it after the first visit, with a course administrator
+    ''' (whom each course names) and the file extensions that the tests upload allowed.</summary>
+    Private Shared Function CourseAdmin() As Integer
+        SyncLock SetupLock
+            If _courseAdminId = 0 Then
+                Call New Browser("admin").Get("/Default.aspx?tabid=1&mid=" & Mid)
+                Db.Execute("INSERT IGNORE INTO Users (Username, FirstName, LastName, DisplayName, Email, IsSuperUser, CreatedOnDate) " &
+                           "VALUES ('m6cadmin', 'M6', 'Admin', 'M6 Course Admin', 'm6cadmin@example.com', 0, NOW())")
+                Call New Browser().Get("/SignIn.aspx?roleuser=m6cadmin&role=" & Uri.EscapeDataString("MightyLMS Course Administrators"))
+                Db.Execute("INSERT INTO TabModuleSettings (TabModuleID, SettingName, SettingValue) VALUES (@p0, 'MightyLmsCourseFileUploadExt', 'pdf,.TXT,swf') " &
+                           "ON DUPLICATE KEY UPDATE SettingValue = VALUES(SettingValue)", Mid)
+                _courseAdminId = CInt(Db.Scalar("SELECT UserID FROM Users WHERE Username = 'm6cadmin'"))
+            End If
+            Return _courseAdminId
+        End SyncLock
+    End Function
+
+    ''' <summary>A course of this module with a unique number, on the module's seeded type, location and pass criteria.</summary>
     Private Shared Function NewCourse(Optional testRequired As Boolean = True) As CoursesInfo
-        Dim number As String = "M6-" & Date.Now.ToString("HHmmss") & "-" & Seq.Next(1000, 9999).ToString()
-        Dim c As New CoursesInfo With {._ModuleID = Mid, ._CourseTypeID = 1, ._EvaluationID = -1, ._CourseAdminID = 2,
-            ._LocationID = -1, .CEUs = 1, .CourseName = "Content course " & number, .CourseIDNumber = number,
-            .CourseDesc = "", .MaxAttendees = 10, .MinNumberQuestions = 1, .MaxNumberQuestions = 5, .NumQuestionsToAsk = 1,
-            .IsTestRequired = testRequired, ._PassCriteriaTypeID = 1, .PassCriteriaValue = 50,
-            .CourseStartDate = Date.Today.ToString(), .CourseEndDate = Date.Today.AddYears(1).ToString(),
-            .RetirementDate = Date.Today.AddYears(2).ToString(), .CreatedByUser = 2, .CreatedDate = Date.Now.ToString()}
+        Dim seeded = Function(sql As String) CInt(Db.Scalar(sql & " AND _ModuleID = @p0", Mid))
+        Dim admin = CourseAdmin()
+        Dim number As String = "M6-" & Mid & "-" & Seq.Next(10000, 99999).ToString()
+        Dim c As New CoursesInfo With {._ModuleID = Mid, ._EvaluationID = -1, ._CourseAdminID = admin,
+            ._CourseTypeID = seeded("SELECT CourseTypeID FROM EvroLorMLMS_CourseTypes WHERE CourseType = 'Classroom'"),
+            ._LocationID = seeded("SELECT LocationID FROM EvroLorMLMS_Locations WHERE LocationName = 'Online'"),
+            ._PassCriteriaTypeID = seeded("SELECT PassCriteriaTypeID FROM EvroLorMLMS_PassCriteriaTypes WHERE CriteriaName = 'Percentage Correct'"),
+            .CEUs = 1, .CourseName = "Content course " & number, .CourseIDNumber = number, .CourseDesc = "",
+            .MaxAttendees = 10, .MinNumberQuestions = 1, .MaxNumberQuestions = 5, .NumQuestionsToAsk = 1,
+            .IsTestRequired = testRequired, .PassCriteriaValue = 50,
+            .CourseStartDate = Date.Now.ToString(), .CourseEndDate = Date.Now.AddYears(1).ToString(),
+            .RetirementDate = Date.Now.AddYears(2).ToString(), .CreatedByUser = 2, .CreatedDate = Date.Now.ToString()}
         CoursesController.Courses_Insert(c)
         Return c
     End Function
@@ -41,17 +65,22 @@ Public Class CourseContentTests
         Return a
     End Function
 
-    ''' <summary>Signs in the portal administrator and opens the course's questions and files screen.</summary>
-    Private Shared Function OpenDetails(courseId As Integer, ByRef b As Browser) As WebPage
-        If b Is Nothing Then
-            b = New Browser()
-            Try : b.Get("/SignIn.aspx?user=admin") : Catch : End Try
-        End If
-        Return b.Get("/m6try.aspx?mid=" & Mid & "&course=" & courseId & "&students=" & If(courseStudentCount(courseId) > 0, "1", "0"))
+    ''' <summary>The course's Edit Course screen, opened from the course grid as the portal administrator.</summary>
+    Private Shared Function OpenCourse(c As CoursesInfo, ByRef b As Browser) As WebPage
+        If b Is Nothing Then b = New Browser("admin")
+        Dim grid = b.Get("/Default.aspx?tabid=1&mid=" & Mid)
+        For Each r As Match In Regex.Matches(grid.Html, "<tr\b(?:(?!<tr\b).)*?</tr>", RegexOptions.Singleline)
+            If r.Value.Contains(">" & c.CourseIDNumber & "<") Then Return b.PostBack(grid, Target(New WebPage(grid.Url, r.Value), "lnkbtnEditCourse"))
+        Next
+        Throw New Xunit.Sdk.XunitException("No course " & c.CourseIDNumber & " in the course grid")
     End Function
 
-    Private Shared Function courseStudentCount(courseId As Integer) As Integer
-        Return CInt(Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_CourseStudents WHERE _CourseID = @p0", courseId))
+    ''' <summary>Edit Course, then "Questions and Files": the course's questions, answers, files and links.</summary>
+    Private Shared Function OpenDetails(c As CoursesInfo, ByRef b As Browser) As WebPage
+        Dim page = OpenCourse(c, b)
+        page = Click(b, page, "btnViewQuestionsFiles")
+        Assert.Contains("SysAdminManageCourseDetails", page.Url)
+        Return page
     End Function
 
     ''' <summary>The postback target of the n-th LinkButton (or tree, list, …) whose id ends in the given id.</summary>
@@ -130,11 +159,6 @@ Public Class CourseContentTests
         Return CStr(Db.Scalar(sql, args))
     End Function
 
-    Private Shared Sub AllowExtensions(list As String)
-        Db.Execute("INSERT INTO TabModuleSettings (TabModuleID, SettingName, SettingValue) VALUES (@p0, 'MightyLmsCourseFileUploadExt', @p1) " &
-                   "ON DUPLICATE KEY UPDATE SettingValue = VALUES(SettingValue)", Mid, list)
-    End Sub
-
     Private Shared ReadOnly Property UploadFolder As String
         Get
             Dim site = If(Environment.GetEnvironmentVariable("MLMS_SITE_DIR"), "")
@@ -154,7 +178,7 @@ Public Class CourseContentTests
         NewAnswer(q2.TestQuestionID, 1, "Helium", False)
 
         Dim b As Browser = Nothing
-        Dim page = OpenDetails(c.CourseID, b)
+        Dim page = OpenDetails(c, b)
         Assert.Contains(c.CourseIDNumber, page.Text)
         Dim tree = Function(p As WebPage) Regex.Match(p.Html, "id=""[^""]*tvQuestions"".*?tvQuestions_SkipLink", RegexOptions.Singleline).Value
         Dim t = tree(page)
@@ -180,7 +204,7 @@ Public Class CourseContentTests
     Public Sub AddEditReorderAndDeleteTestQuestions()
         Dim c = NewCourse()
         Dim b As Browser = Nothing
-        Dim page = OpenDetails(c.CourseID, b)
+        Dim page = OpenDetails(c, b)
 
         page = Click(b, page, "lnkbtnAddNewQuestion")
         Assert.Contains("Add a New Question", page.Text)
@@ -215,7 +239,7 @@ Public Class CourseContentTests
         Dim c = NewCourse()
         Dim q = NewQuestion(c.CourseID, 1, "Which is a primary colour?")
         Dim b As Browser = Nothing
-        Dim page = OpenDetails(c.CourseID, b)
+        Dim page = OpenDetails(c, b)
 
         page = b.PostBack(page, Target(page, "tvQuestions"), "sel|0")
         Assert.Contains("no Correct Answer has yet been specified", page.Text)
@@ -250,10 +274,9 @@ Public Class CourseContentTests
 
     <Fact>
     Public Sub UploadCourseAndSupplementalFilesOpenReorderAndDeleteThem()
-        AllowExtensions("pdf,.TXT,swf")
         Dim c = NewCourse()
         Dim b As Browser = Nothing
-        Dim page = OpenDetails(c.CourseID, b)
+        Dim page = OpenDetails(c, b)
 
         page = Click(b, page, "lnkbtnUploadCourseFile")
         Assert.Contains(".pdf, .TXT, .swf", page.Text)
@@ -303,10 +326,9 @@ Public Class CourseContentTests
 
     <Fact>
     Public Sub UploadRefusesAnExtensionNotAllowedAndAFlashFileWithoutItsSize()
-        AllowExtensions("pdf,.TXT,swf")
         Dim c = NewCourse()
         Dim b As Browser = Nothing
-        Dim page = OpenDetails(c.CourseID, b)
+        Dim page = OpenDetails(c, b)
         page = Click(b, page, "lnkbtnUploadCourseFile")
 
         Dim refused = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Tool"), "tool.exe", New Byte() {77, 90})
@@ -330,7 +352,7 @@ Public Class CourseContentTests
     Public Sub AddReorderAndDeleteCourseLinks()
         Dim c = NewCourse()
         Dim b As Browser = Nothing
-        Dim page = OpenDetails(c.CourseID, b)
+        Dim page = OpenDetails(c, b)
 
         page = Click(b, page, "lnkbtnAddLink")
         Assert.Contains("Add a New Course Link", page.Text)
@@ -362,7 +384,7 @@ Public Class CourseContentTests
         CourseStudentsController.CourseStudents_Insert(New CourseStudentsInfo With {._CourseID = c.CourseID, ._StudentID = 60601,
             .DateStarted = Date.Now.ToString(), .CreatedByUser = 2, .CreatedDate = Date.Now.ToString()})
         Dim b As Browser = Nothing
-        Dim page = OpenDetails(c.CourseID, b)
+        Dim page = OpenDetails(c, b)
 
         Assert.Contains("Students have already registered for this Course. 1 students have registered thus far.", page.Text)
         Assert.Matches("id=""[^""]*_lnkbtnAddNewQuestion"" class=""aspNetDisabled""", page.Html)
@@ -380,6 +402,38 @@ Public Class CourseContentTests
         Assert.Contains("View this Answer", answer.Text)
         Assert.Matches("readonly=""ReadOnly""[^>]*_txtAnswer", answer.Html)
         Assert.Equal(1, CInt(Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0", c.CourseID)))
+    End Sub
+
+    <Fact>
+    Public Sub CourseCanBeMadeActiveOnceItHasAFileAndWhenATestIsRequiredAnsweredQuestions()
+        Dim c = NewCourse(testRequired:=True)
+        Dim b As Browser = Nothing
+        Dim activeBox = Function(p As WebPage) Regex.Match(p.Html, "<input[^>]*_chkIsActive""[^>]*>").Value
+
+        Dim page = OpenCourse(c, b)
+        Assert.Contains("disabled", activeBox(page))
+        Assert.Contains("You must provide at least ONE Course File as well as the Course Questions and Answers", page.Text)
+
+        ' A file alone is not enough while the test is required.
+        page = Click(b, Click(b, page, "btnViewQuestionsFiles"), "lnkbtnUploadCourseFile")
+        page = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Only file"), "only.pdf", Text.Encoding.ASCII.GetBytes("%PDF only"))
+        page = Click(b, page, "btnReturn")
+        Assert.Contains("ctl=SysAdminManageCourse&", page.Url & "&")
+        Assert.Contains("disabled", activeBox(page))
+
+        ' A question with an answer: the box opens, and saving it makes the course active.
+        NewAnswer(NewQuestion(c.CourseID, 1, "Ready?").TestQuestionID, 1, "Yes", True)
+        page = Click(b, Click(b, page, "btnViewQuestionsFiles"), "btnReturn")
+        Assert.DoesNotContain("disabled", activeBox(page))
+        page = Click(b, page, "btnSave", values:=Dict("chkIsActive", "on"))
+        Assert.Contains("Course Updated", page.Text)
+        Assert.True(CBool(Db.Scalar("SELECT IsActive FROM EvroLorMLMS_Courses WHERE CourseID = @p0", c.CourseID)))
+
+        ' Without a test, one file is enough.
+        Dim noTest = NewCourse(testRequired:=False)
+        CourseFilesController.CourseFiles_Insert(New CourseFilesInfo With {._CourseID = noTest.CourseID, .FileNumber = 1, .FileTitle = "Link",
+            .IsExternalURL = True, .ExternalURL = "https://example.org/", .CreatedByUser = 2, .CreatedDate = Date.Now.ToString()})
+        Assert.DoesNotContain("disabled", activeBox(OpenCourse(noTest, b)))
     End Sub
 
 End Class
