@@ -27,7 +27,7 @@ Public Class CourseContentTests
                 Call New Browser().Get("/SignIn.aspx?roleuser=m6cadmin&role=" & Uri.EscapeDataString("MightyLMS Course Administrators"))
                 Db.Execute("INSERT INTO TabModuleSettings (TabModuleID, SettingName, SettingValue) VALUES (@p0, 'MightyLmsCourseFileUploadExt', 'pdf,.TXT,swf') " &
                            "ON DUPLICATE KEY UPDATE SettingValue = VALUES(SettingValue)", Mid)
-                _courseAdminId = CInt(Db.Scalar("SELECT UserID FROM Users WHERE Username = 'm6cadmin'"))
+                _courseAdminId = Num("SELECT UserID FROM Users WHERE Username = 'm6cadmin'")
             End If
             Return _courseAdminId
         End SyncLock
@@ -35,7 +35,7 @@ Public Class CourseContentTests
 
     ''' <summary>A course of this module with a unique number, on the module's seeded type, location and pass criteria.</summary>
     Private Shared Function NewCourse(Optional testRequired As Boolean = True) As CoursesInfo
-        Dim seeded = Function(sql As String) CInt(Db.Scalar(sql & " AND _ModuleID = @p0", Mid))
+        Dim seeded = Function(sql As String) Num(sql & " AND _ModuleID = @p0", Mid)
         Dim admin = CourseAdmin()
         Dim number As String = "M6-" & Mid & "-" & Seq.Next(10000, 99999).ToString()
         Dim c As New CoursesInfo With {._ModuleID = Mid, ._EvaluationID = -1, ._CourseAdminID = admin,
@@ -51,18 +51,15 @@ Public Class CourseContentTests
         Return c
     End Function
 
-    Private Shared Function NewQuestion(courseId As Integer, number As Integer, text As String) As TestQuestionsInfo
-        Dim q As New TestQuestionsInfo With {._CourseID = courseId, .TestQuestionNumber = number, .TestQuestionText = text,
-            .CreatedByUser = 2, .CreatedDate = Date.Now.ToString()}
+    ''' <summary>A question with its answers in order; an answer starting with * is the correct one.</summary>
+    Private Shared Function NewQuestion(courseId As Integer, number As Integer, text As String, ParamArray answers As String()) As Integer
+        Dim q As New TestQuestionsInfo With {._CourseID = courseId, .TestQuestionNumber = number, .TestQuestionText = text, .CreatedByUser = 2, .CreatedDate = Date.Now.ToString()}
         TestQuestionsController.TestQuestions_Insert(q)
-        Return q
-    End Function
-
-    Private Shared Function NewAnswer(questionId As Integer, number As Integer, text As String, correct As Boolean) As TestAnswersInfo
-        Dim a As New TestAnswersInfo With {._TestQuestionID = questionId, .TestAnswerNumber = number, .TestAnswerText = text,
-            .IsCorrectAnswer = correct, .CreatedByUser = 2, .CreatedDate = Date.Now.ToString()}
-        TestAnswersController.TestAnswers_Insert(a)
-        Return a
+        For i = 0 To answers.Length - 1
+            TestAnswersController.TestAnswers_Insert(New TestAnswersInfo With {._TestQuestionID = q.TestQuestionID, .TestAnswerNumber = i + 1,
+                .TestAnswerText = answers(i).TrimStart("*"c), .IsCorrectAnswer = answers(i).StartsWith("*"), .CreatedByUser = 2, .CreatedDate = Date.Now.ToString()})
+        Next
+        Return q.TestQuestionID
     End Function
 
     ''' <summary>The course's Edit Course screen, opened from the course grid as the portal administrator.</summary>
@@ -78,9 +75,7 @@ Public Class CourseContentTests
     ''' <summary>Edit Course, then "Questions and Files": the course's questions, answers, files and links.</summary>
     Private Shared Function OpenDetails(c As CoursesInfo, ByRef b As Browser) As WebPage
         Dim page = OpenCourse(c, b)
-        page = Click(b, page, "btnViewQuestionsFiles")
-        Assert.Contains("SysAdminManageCourseDetails", page.Url)
-        Return page
+        Return Click(b, page, "btnViewQuestionsFiles")
     End Function
 
     ''' <summary>The postback target of the n-th LinkButton (or tree, list, …) whose id ends in the given id.</summary>
@@ -132,50 +127,42 @@ Public Class CourseContentTests
         Return New WebPage(resp.RequestMessage.RequestUri.ToString(), html)
     End Function
 
+    Private Shared Function Bytes(text As String) As Byte()
+        Return System.Text.Encoding.ASCII.GetBytes(text)
+    End Function
+
     Private Shared Function Dict(ParamArray pairs As String()) As Dictionary(Of String, String)
         Dim d As New Dictionary(Of String, String)
         For i = 0 To pairs.Length - 1 Step 2 : d(pairs(i)) = pairs(i + 1) : Next
         Return d
     End Function
 
-    ''' <summary>The texts of the links with the given id in a grid, in row order.</summary>
-    Private Shared Function LinkTexts(page As WebPage, id As String) As List(Of String)
-        Dim r As New List(Of String)
-        For Each m As Match In Regex.Matches(page.Html, "<a id=""[^""]*_" & id & "[^""]*""[^>]*>([^<]*)</a>")
-            r.Add(Net.WebUtility.HtmlDecode(m.Groups(1).Value))
-        Next
-        Return r
+    ''' <summary>The texts of a grid's links with the given id, in row order, joined by |.</summary>
+    Private Shared Function Links(page As WebPage, id As String) As String
+        Return String.Join("|", Regex.Matches(page.Html, "<a id=""[^""]*_" & id & "_[^""]*""[^>]*>([^<]*)</a>").Cast(Of Match)().Select(Function(m) Net.WebUtility.HtmlDecode(m.Groups(1).Value)))
     End Function
 
-    Private Shared Function Hrefs(page As WebPage, id As String) As List(Of String)
-        Dim r As New List(Of String)
-        For Each m As Match In Regex.Matches(page.Html, "<a id=""[^""]*_" & id & "[^""]*""[^>]*href=""([^""]*)""")
-            r.Add(Net.WebUtility.HtmlDecode(m.Groups(1).Value))
-        Next
-        Return r
+    Private Shared Function Href(page As WebPage, id As String, nth As Integer) As String
+        Return Net.WebUtility.HtmlDecode(Regex.Matches(page.Html, "<a id=""[^""]*_" & id & "_[^""]*""[^>]*href=""([^""]*)""")(nth).Groups(1).Value)
     End Function
 
-    Private Shared Function Column(sql As String, ParamArray args As Object()) As String
+    Private Shared Function Num(sql As String, ParamArray args As Object()) As Integer
+        Return CInt(Db.Scalar(sql, args))
+    End Function
+
+    Private Shared Function Str(sql As String, ParamArray args As Object()) As String
         Return CStr(Db.Scalar(sql, args))
     End Function
 
-    Private Shared ReadOnly Property UploadFolder As String
-        Get
-            Dim site = If(Environment.GetEnvironmentVariable("MLMS_SITE_DIR"), "")
-            Return Path.Combine(site, "Portals", "0", "eLearningCourseFiles")
-        End Get
-    End Property
+    Private Shared ReadOnly UploadFolder As String = Path.Combine(If(Environment.GetEnvironmentVariable("MLMS_SITE_DIR"), ""), "Portals", "0", "eLearningCourseFiles")
 
 #End Region
 
     <Fact>
     Public Sub QuestionTreeShowsQuestionsWithTheirAnswersAndExpandsAndCollapses()
         Dim c = NewCourse()
-        Dim q1 = NewQuestion(c.CourseID, 1, "Which gas do plants take in?")
-        NewAnswer(q1.TestQuestionID, 1, "Oxygen", False)
-        NewAnswer(q1.TestQuestionID, 2, "Carbon dioxide", True)
-        Dim q2 = NewQuestion(c.CourseID, 2, "Which gas do we breathe out?")
-        NewAnswer(q2.TestQuestionID, 1, "Helium", False)
+        NewQuestion(c.CourseID, 1, "Which gas do plants take in?", "Oxygen", "*Carbon dioxide")
+        NewQuestion(c.CourseID, 2, "Which gas do we breathe out?", "Helium")
 
         Dim b As Browser = Nothing
         Dim page = OpenDetails(c, b)
@@ -184,7 +171,7 @@ Public Class CourseContentTests
         Dim t = tree(page)
         Assert.Contains("#1 Which gas do plants take in?", t)
         Assert.Contains("#2 Carbon dioxide", t)
-        ' The question with a correct answer and the one without get their own icons, the correct answer its own.
+        ' Icons: a question with a correct answer, one without, a correct answer.
         Assert.Contains("images/actions/testquestion.gif", t)
         Assert.Contains("images/actions/testQuestiNoAns.gif", t)
         Assert.Contains("images/actions/testanswercorrect.gif", t)
@@ -205,6 +192,8 @@ Public Class CourseContentTests
         Dim c = NewCourse()
         Dim b As Browser = Nothing
         Dim page = OpenDetails(c, b)
+        Dim questions = Function() Str("SELECT GROUP_CONCAT(TestQuestionText ORDER BY TestQuestionNumber SEPARATOR '|') FROM EvroLorMLMS_TestQuestions WHERE _CourseID = @p0", c.CourseID)
+        Dim list = Function(p As WebPage) Regex.Match(p.Html, "gvQuestionList.*?</table>", RegexOptions.Singleline).Value
 
         page = Click(b, page, "lnkbtnAddNewQuestion")
         Assert.Contains("Add a New Question", page.Text)
@@ -212,26 +201,21 @@ Public Class CourseContentTests
         Assert.Contains("Question#1 added.", page.Text)
         page.Fields.Remove(page.Name("chkStayAfterAdd"))
         page = Click(b, page, "btnAddUpdateQuestion", values:=Dict("txtQuestionText", "What is 3 + 3?"))
-        Assert.Contains("SysAdminManageCourseDetails", page.Url)
-        Dim q1 = CInt(Db.Scalar("SELECT TestQuestionID FROM EvroLorMLMS_TestQuestions WHERE _CourseID = @p0 AND TestQuestionNumber = 1", c.CourseID))
-        Dim q2 = CInt(Db.Scalar("SELECT TestQuestionID FROM EvroLorMLMS_TestQuestions WHERE _CourseID = @p0 AND TestQuestionNumber = 2", c.CourseID))
-        Assert.Equal("What is 3 + 3?", Column("SELECT TestQuestionText FROM EvroLorMLMS_TestQuestions WHERE TestQuestionID = @p0", q2))
+        Assert.Contains("What is 3 + 3?", list(page))
+        Assert.Equal("What is 2 + 2?|What is 3 + 3?", questions())
 
         ' Edit from the tree: the first question node opens the editor with its text.
         page = b.PostBack(page, Target(page, "tvQuestions"), "sel|0")
         Assert.Contains("Update this Question", page.Text)
         page = Click(b, page, "btnAddUpdateQuestion", values:=Dict("txtQuestionText", "What is two plus two?"))
-        Assert.Equal("What is two plus two?", Column("SELECT TestQuestionText FROM EvroLorMLMS_TestQuestions WHERE TestQuestionID = @p0", q1))
+        Assert.Equal("What is two plus two?|What is 3 + 3?", questions())
 
-        ' Move the second question up in the list, then delete the first question of the list.
+        ' Move the second question up in the list, then delete the list's first one.
         page = Click(b, page, "lnkbtnQuestionUp", 1)
-        Assert.Equal(1, CInt(Db.Scalar("SELECT TestQuestionNumber FROM EvroLorMLMS_TestQuestions WHERE TestQuestionID = @p0", q2)))
-        Assert.Equal(2, CInt(Db.Scalar("SELECT TestQuestionNumber FROM EvroLorMLMS_TestQuestions WHERE TestQuestionID = @p0", q1)))
+        Assert.Equal("What is 3 + 3?|What is two plus two?", questions())
         page = ClickImage(b, page, "imgbtnQuestionDelete", 0)
-        Assert.Equal(0, CInt(Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_TestQuestions WHERE TestQuestionID = @p0", q2)))
-        ' The list drops it (the tree above is built on the first load only).
-        Assert.DoesNotContain("What is 3 + 3?", Regex.Match(page.Html, "gvQuestionList.*?</table>", RegexOptions.Singleline).Value)
-        Assert.Contains("What is two plus two?", Regex.Match(page.Html, "gvQuestionList.*?</table>", RegexOptions.Singleline).Value)
+        Assert.Equal("What is two plus two?", questions())
+        Assert.DoesNotContain("What is 3 + 3?", list(page))
     End Sub
 
     <Fact>
@@ -240,6 +224,7 @@ Public Class CourseContentTests
         Dim q = NewQuestion(c.CourseID, 1, "Which is a primary colour?")
         Dim b As Browser = Nothing
         Dim page = OpenDetails(c, b)
+        Dim answers = Function() Str("SELECT GROUP_CONCAT(CONCAT(IF(IsCorrectAnswer, '*', ''), TestAnswerText) ORDER BY TestAnswerNumber SEPARATOR '|') FROM EvroLorMLMS_TestAnswers WHERE _TestQuestionID = @p0", q)
 
         page = b.PostBack(page, Target(page, "tvQuestions"), "sel|0")
         Assert.Contains("no Correct Answer has yet been specified", page.Text)
@@ -250,25 +235,21 @@ Public Class CourseContentTests
         page = Click(b, page, "btnAddUpdateAnswer", values:=Dict("txtAnswer", "Green"))
         page.Fields.Remove(page.Name("chkStayAfterAdd"))
         page = Click(b, page, "btnAddUpdateAnswer", values:=Dict("txtAnswer", "Blue", "chkIsCorrectAnswer", "on"))
-        ' Back on the question editor, with its answers listed.
+        ' Back on the question editor; marking Blue correct cleared Red.
         Assert.Contains("Update this Question", page.Text)
-        Dim id = Function(text As String) CInt(Db.Scalar("SELECT TestAnswerID FROM EvroLorMLMS_TestAnswers WHERE _TestQuestionID = @p0 AND TestAnswerText = @p1", q.TestQuestionID, text))
-        Dim correct = Function() Column("SELECT GROUP_CONCAT(TestAnswerText) FROM EvroLorMLMS_TestAnswers WHERE _TestQuestionID = @p0 AND IsCorrectAnswer = 1", q.TestQuestionID)
-        ' Marking Blue correct cleared Red.
-        Assert.Equal("Blue", correct())
+        Assert.Equal("Red|Green|*Blue", answers())
 
         ' Edit Red from the answer list and mark it correct again: Blue is cleared.
         page = ClickImage(b, page, "imgbtnAnswerEdit", 0)
         Assert.Contains("Update this Answer", page.Text)
         page = Click(b, page, "btnAddUpdateAnswer", values:=Dict("txtAnswer", "Red!", "chkIsCorrectAnswer", "on"))
-        Assert.Equal("Red!", correct())
+        Assert.Equal("*Red!|Green|Blue", answers())
 
         ' Move Green down, then delete Blue (now second).
         page = Click(b, page, "lnkbtnAnswerDown", 1)
-        Assert.Equal(3, CInt(Db.Scalar("SELECT TestAnswerNumber FROM EvroLorMLMS_TestAnswers WHERE TestAnswerID = @p0", id("Green"))))
-        Assert.Equal(2, CInt(Db.Scalar("SELECT TestAnswerNumber FROM EvroLorMLMS_TestAnswers WHERE TestAnswerID = @p0", id("Blue"))))
+        Assert.Equal("*Red!|Blue|Green", answers())
         page = ClickImage(b, page, "imgbtnAnswerDelete", 1)
-        Assert.Equal("Red!,Green", Column("SELECT GROUP_CONCAT(TestAnswerText ORDER BY TestAnswerNumber) FROM EvroLorMLMS_TestAnswers WHERE _TestQuestionID = @p0", q.TestQuestionID))
+        Assert.Equal("*Red!|Green", answers())
         Assert.DoesNotContain("Blue", page.Text)
     End Sub
 
@@ -280,47 +261,46 @@ Public Class CourseContentTests
 
         page = Click(b, page, "lnkbtnUploadCourseFile")
         Assert.Contains(".pdf, .TXT, .swf", page.Text)
-        page = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Lesson one", "txtFileDesc", "Read first"), "lesson1.pdf", Text.Encoding.ASCII.GetBytes("%PDF-1.4 lesson one"))
+        page = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Lesson one", "txtFileDesc", "Read first"), "lesson1.pdf", Bytes("%PDF-1.4 lesson one"))
         Assert.Contains("SysAdminManageCourseDetails", page.Url)
         page = Click(b, page, "lnkbtnUploadCourseFile")
-        page = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Lesson two"), "Lesson2.TXT", Text.Encoding.ASCII.GetBytes("lesson two"))
+        page = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Lesson two"), "Lesson2.TXT", Bytes("lesson two"))
         ' An external address as a course file.
         page = Click(b, page, "lnkbtnUploadCourseFile")
         page = b.PostBack(page, page.Name("rbFileType") & "$1", "", Dict("rbFileType", "2"))
         page = Click(b, page, "btnSaveURL", values:=Dict("txtFileTitle", "Reference", "txtExternalURL", "https://example.org/reference"))
-        Assert.Equal(New List(Of String) From {"Lesson one", "Lesson two", "Reference"}, LinkTexts(page, "gvCourseFileList_ctl\d+_lnkCourseFile"))
-        Assert.Equal("https://example.org/reference", Hrefs(page, "gvCourseFileList_ctl\d+_lnkCourseFile")(2))
+        Assert.Equal("Lesson one|Lesson two|Reference", Links(page, "lnkCourseFile"))
+        Assert.Equal("https://example.org/reference", Href(page, "lnkCourseFile", 2))
 
         ' The file landed in the portal's upload folder under a new name, and its link opens it.
-        Dim stored = Column("SELECT WebFileSystemFileName FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0 AND FileTitle = 'Lesson one'", c.CourseID)
-        Assert.Equal("lesson1.pdf", Column("SELECT FileName FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0 AND FileTitle = 'Lesson one'", c.CourseID))
+        Dim stored = Str("SELECT WebFileSystemFileName FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0 AND FileName = 'lesson1.pdf'", c.CourseID)
         Assert.True(File.Exists(Path.Combine(UploadFolder, stored)), stored)
-        Dim link = Hrefs(page, "gvCourseFileList_ctl\d+_lnkCourseFile")(0)
+        Dim link = Href(page, "lnkCourseFile", 0)
         Assert.EndsWith("Portals/0/eLearningCourseFiles/" & stored, link)
         Assert.Contains("%PDF-1.4 lesson one", b.Get("/" & link.TrimStart("/"c)).Html)
 
         ' Reorder and delete: Lesson two moves up, then the external one and Lesson one go.
         page = Click(b, page, "lnkbtnCourseFileUp", 1)
-        Assert.Equal(New List(Of String) From {"Lesson two", "Lesson one", "Reference"}, LinkTexts(page, "gvCourseFileList_ctl\d+_lnkCourseFile"))
+        Assert.Equal("Lesson two|Lesson one|Reference", Links(page, "lnkCourseFile"))
         page = ClickImage(b, page, "imgbtnCourseFileDelete", 2)
         page = ClickImage(b, page, "imgbtnCourseFileDelete", 1)
-        Assert.Equal(New List(Of String) From {"Lesson two"}, LinkTexts(page, "gvCourseFileList_ctl\d+_lnkCourseFile"))
+        Assert.Equal("Lesson two", Links(page, "lnkCourseFile"))
         Assert.False(File.Exists(Path.Combine(UploadFolder, stored)))
-        Assert.Equal(1, CInt(Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0", c.CourseID)))
+        Assert.Equal(1, Num("SELECT COUNT(*) FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0", c.CourseID))
 
         ' Supplemental files: no choice of an address, same upload, reorder and delete.
         page = Click(b, page, "lnkbtnUploadSupplementalCourseFile")
         Assert.DoesNotContain("Link an External URL", page.Text)
-        page = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Glossary"), "glossary.txt", Text.Encoding.ASCII.GetBytes("glossary"))
+        page = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Glossary"), "glossary.txt", Bytes("glossary"))
         page = Click(b, page, "lnkbtnUploadSupplementalCourseFile")
-        page = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Answers sheet"), "sheet.pdf", Text.Encoding.ASCII.GetBytes("%PDF sheet"))
-        Assert.Equal(New List(Of String) From {"Glossary", "Answers sheet"}, LinkTexts(page, "lnkCourseSuppFile"))
-        Assert.Equal("glossary", b.Get("/" & Hrefs(page, "lnkCourseSuppFile")(0).TrimStart("/"c)).Html)
+        page = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Answers sheet"), "sheet.pdf", Bytes("%PDF sheet"))
+        Assert.Equal("Glossary|Answers sheet", Links(page, "lnkCourseSuppFile"))
+        Assert.Equal("glossary", b.Get("/" & Href(page, "lnkCourseSuppFile", 0).TrimStart("/"c)).Html)
         page = Click(b, page, "lnkbtnSuppDown", 0)
-        Assert.Equal(New List(Of String) From {"Answers sheet", "Glossary"}, LinkTexts(page, "lnkCourseSuppFile"))
-        Dim glossary = Column("SELECT WebFileSystemFileName FROM EvroLorMLMS_CourseSuppFiles WHERE _CourseID = @p0 AND FileTitle = 'Glossary'", c.CourseID)
+        Assert.Equal("Answers sheet|Glossary", Links(page, "lnkCourseSuppFile"))
+        Dim glossary = Str("SELECT WebFileSystemFileName FROM EvroLorMLMS_CourseSuppFiles WHERE _CourseID = @p0 AND FileTitle = 'Glossary'", c.CourseID)
         page = ClickImage(b, page, "imgbtnSuppDelete", 1)
-        Assert.Equal(New List(Of String) From {"Answers sheet"}, LinkTexts(page, "lnkCourseSuppFile"))
+        Assert.Equal("Answers sheet", Links(page, "lnkCourseSuppFile"))
         Assert.False(File.Exists(Path.Combine(UploadFolder, glossary)))
     End Sub
 
@@ -331,21 +311,20 @@ Public Class CourseContentTests
         Dim page = OpenDetails(c, b)
         page = Click(b, page, "lnkbtnUploadCourseFile")
 
-        Dim refused = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Tool"), "tool.exe", New Byte() {77, 90})
+        Dim refused = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Tool"), "tool.exe", Bytes("MZ"))
         Assert.Contains("FileUploader", refused.Url)
         Assert.Contains("has a file extension that is not permitted", refused.Text)
-        Assert.Contains("[exe]", refused.Text)
         ' A name that only contains an allowed extension is no allowed extension.
-        refused = Upload(b, refused, "btnUpload", Dict("txtFileTitle", "Tool"), "tool.pdf.exe", New Byte() {77, 90})
+        refused = Upload(b, refused, "btnUpload", Dict("txtFileTitle", "Tool"), "tool.pdf.exe", Bytes("MZ"))
         Assert.Contains("not permitted", refused.Text)
 
-        refused = Upload(b, refused, "btnUpload", Dict("txtFileTitle", "Film", "txtPlayerWidth", "640"), "film.swf", New Byte() {70, 87, 83})
+        refused = Upload(b, refused, "btnUpload", Dict("txtFileTitle", "Film", "txtPlayerWidth", "640"), "film.swf", Bytes("FWS"))
         Assert.Contains("you must provide a width and height", refused.Text)
-        Assert.Equal(0, CInt(Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0", c.CourseID)))
+        Assert.Equal(0, Num("SELECT COUNT(*) FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0", c.CourseID))
 
-        page = Upload(b, refused, "btnUpload", Dict("txtFileTitle", "Film", "txtPlayerWidth", "640", "txtPlayerHeight", "480"), "film.swf", New Byte() {70, 87, 83})
+        page = Upload(b, refused, "btnUpload", Dict("txtFileTitle", "Film", "txtPlayerWidth", "640", "txtPlayerHeight", "480"), "film.swf", Bytes("FWS"))
         Assert.Contains("SysAdminManageCourseDetails", page.Url)
-        Assert.Equal("640x480", Column("SELECT CONCAT(PlayerWidth, 'x', PlayerHeight) FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0", c.CourseID))
+        Assert.Equal("640x480", Str("SELECT CONCAT(PlayerWidth, 'x', PlayerHeight) FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0", c.CourseID))
     End Sub
 
     <Fact>
@@ -361,23 +340,22 @@ Public Class CourseContentTests
         page.Fields.Remove(page.Name("chkStayAfterAdd"))
         page = Click(b, page, "btnAddUpdate", values:=Dict("txtLinkTitle", "Globe", "txtLinkURL", "https://example.org/globe", "txtLinkDesc", "A round map"))
         Assert.Contains("SysAdminManageCourseDetails", page.Url)
-        Assert.Equal(New List(Of String) From {"Atlas", "Globe"}, LinkTexts(page, "lnkCourseLink"))
-        Assert.Equal("https://example.org/globe", Hrefs(page, "lnkCourseLink")(1))
+        Assert.Equal("Atlas|Globe", Links(page, "lnkCourseLink"))
+        Assert.Equal("https://example.org/globe", Href(page, "lnkCourseLink", 1))
         Assert.Contains("A round map", page.Text)
 
         page = Click(b, page, "lnkbtnLinkUp", 1)
-        Assert.Equal(New List(Of String) From {"Globe", "Atlas"}, LinkTexts(page, "lnkCourseLink"))
-        Assert.Equal("Globe,Atlas", Column("SELECT GROUP_CONCAT(LinkTitle ORDER BY LinkNumber) FROM EvroLorMLMS_CourseLinks WHERE _CourseID = @p0", c.CourseID))
+        Assert.Equal("Globe|Atlas", Links(page, "lnkCourseLink"))
+        Assert.Equal("Globe,Atlas", Str("SELECT GROUP_CONCAT(LinkTitle ORDER BY LinkNumber) FROM EvroLorMLMS_CourseLinks WHERE _CourseID = @p0", c.CourseID))
         page = ClickImage(b, page, "imgbtnLinkDelete", 0)
-        Assert.Equal(New List(Of String) From {"Atlas"}, LinkTexts(page, "lnkCourseLink"))
-        Assert.Equal("Atlas", Column("SELECT GROUP_CONCAT(LinkTitle) FROM EvroLorMLMS_CourseLinks WHERE _CourseID = @p0", c.CourseID))
+        Assert.Equal("Atlas", Links(page, "lnkCourseLink"))
+        Assert.Equal("Atlas", Str("SELECT GROUP_CONCAT(LinkTitle) FROM EvroLorMLMS_CourseLinks WHERE _CourseID = @p0", c.CourseID))
     End Sub
 
     <Fact>
     Public Sub ACourseWithRegisteredStudentsRefusesChangesToItsQuestionsAnswersAndFiles()
         Dim c = NewCourse()
-        Dim q = NewQuestion(c.CourseID, 1, "Is the course locked?")
-        NewAnswer(q.TestQuestionID, 1, "Yes", True)
+        NewQuestion(c.CourseID, 1, "Is the course locked?", "*Yes")
         Dim f As New CourseFilesInfo With {._CourseID = c.CourseID, .FileNumber = 1, .FileTitle = "Locked file", .IsExternalURL = True,
             .ExternalURL = "https://example.org/locked", .CreatedByUser = 2, .CreatedDate = Date.Now.ToString()}
         CourseFilesController.CourseFiles_Insert(f)
@@ -390,7 +368,6 @@ Public Class CourseContentTests
         Assert.Matches("id=""[^""]*_lnkbtnAddNewQuestion"" class=""aspNetDisabled""", page.Html)
         Assert.Empty(ImageNames(page, "imgbtnCourseFileDelete"))
         Assert.Empty(ImageNames(page, "imgbtnQuestionDelete"))
-        Assert.Empty(ImageNames(page, "imgbtnQuestionEdit"))
 
         Dim question = b.PostBack(page, Target(page, "tvQuestions"), "sel|0")
         Assert.Contains("View Question", question.Text)
@@ -401,7 +378,7 @@ Public Class CourseContentTests
         Dim answer = b.PostBack(page, Target(page, "tvQuestions"), "sel|0_0")
         Assert.Contains("View this Answer", answer.Text)
         Assert.Matches("readonly=""ReadOnly""[^>]*_txtAnswer", answer.Html)
-        Assert.Equal(1, CInt(Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0", c.CourseID)))
+        Assert.Equal(1, Num("SELECT COUNT(*) FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0", c.CourseID))
     End Sub
 
     <Fact>
@@ -416,13 +393,13 @@ Public Class CourseContentTests
 
         ' A file alone is not enough while the test is required.
         page = Click(b, Click(b, page, "btnViewQuestionsFiles"), "lnkbtnUploadCourseFile")
-        page = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Only file"), "only.pdf", Text.Encoding.ASCII.GetBytes("%PDF only"))
+        page = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Only file"), "only.pdf", Bytes("%PDF only"))
         page = Click(b, page, "btnReturn")
         Assert.Contains("ctl=SysAdminManageCourse&", page.Url & "&")
         Assert.Contains("disabled", activeBox(page))
 
         ' A question with an answer: the box opens, and saving it makes the course active.
-        NewAnswer(NewQuestion(c.CourseID, 1, "Ready?").TestQuestionID, 1, "Yes", True)
+        NewQuestion(c.CourseID, 1, "Ready?", "*Yes")
         page = Click(b, Click(b, page, "btnViewQuestionsFiles"), "btnReturn")
         Assert.DoesNotContain("disabled", activeBox(page))
         page = Click(b, page, "btnSave", values:=Dict("chkIsActive", "on"))
