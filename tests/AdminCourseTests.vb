@@ -237,31 +237,22 @@ Public Class AdminCourseTests
 
     <Fact>
     Public Sub ConfigurationUploadsCertificateBackgroundImage()
-        Dim raw As New HttpClient(New HttpClientHandler With {.CookieContainer = New CookieContainer})
-        raw.GetAsync(Browser.BaseUrl & "/SignIn.aspx?user=admin").Wait()
-        Dim url = Browser.BaseUrl & "/Default.aspx?tabid=1&mid=" & ConfigMid & "&ctl=Configuration"
-        Dim upload = Function(fileName As String, type As String, bytes As Byte()) As String
-                         Dim page As New WebPage(url, raw.GetStringAsync(url).Result)
-                         Dim content As New MultipartFormDataContent()
-                         For Each kv In page.Fields : content.Add(New StringContent(kv.Value), kv.Key) : Next
-                         content.Add(New StringContent("Upload"), page.Name("btnUpload"))
-                         Dim file As New ByteArrayContent(bytes)
-                         file.Headers.ContentType = New Headers.MediaTypeHeaderValue(type)
-                         content.Add(file, page.Name("fileUploadCertBkgdImage"), fileName)
-                         Return New WebPage(url, raw.PostAsync(url, content).Result.Content.ReadAsStringAsync().Result).Text
+        Dim admin As New Browser("admin")
+        Dim upload = Function(fileName As String, bytes As Byte()) As String
+                         Return admin.Upload(OpenM(admin, ConfigMid, "Configuration"), "fileUploadCertBkgdImage", fileName, bytes, "btnUpload").Text
                      End Function
         ' A 1x1 PNG.
         Dim png = Convert.FromBase64String("iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mNk+M9QDwADhgGAWjR9awAAAABJRU5ErkJggg==")
         Dim name = Tag.ToLowerInvariant() & "-seal.png"
 
-        Assert.Contains("Must be valid JPG, GIF or PNG file", upload(Tag & ".txt", "text/plain", {65, 66}))
+        Assert.Contains("Must be valid JPG, GIF or PNG file", upload(Tag & ".txt", {65, 66}))
         Assert.Null(Setting(ConfigMid, "MightyLmsCertBackgroundImage"))
 
-        Assert.Contains("Background image successfully uploaded", upload(name, "image/png", png))
+        Assert.Contains("Background image successfully uploaded", upload(name, png))
         Dim stored = "~/DesktopModules/EvroLor/MightyLMS/images/studentCertificate/" & name
         Assert.Equal(stored, Setting(ConfigMid, "MightyLmsCertBackgroundImage"))
-        Assert.Equal(png, raw.GetByteArrayAsync(Browser.BaseUrl & stored.Substring(1)).Result)
-        Dim again As New WebPage(url, raw.GetStringAsync(url).Result)
+        Assert.Equal(png, admin.Download(stored.Substring(1)).Item1)
+        Dim again = OpenM(admin, ConfigMid, "Configuration")
         Assert.Contains("studentCertificate/" & name, again.Html)                ' the current-image link
         Assert.DoesNotContain("(none)", again.Text)
     End Sub

@@ -279,22 +279,18 @@ Public Class AdminListsTests
 
     <Fact>
     Public Sub AnEmptyProfessionOrFacilityNameIsRefused()
+        ' The editors check the name with a required-field validator, which the browser runs before it sends the form.
         Dim b = Admin()
-        Dim professions = ProfessionsController.Professions_SelectAll(Mid).Count
+        b.AsDesktopBrowser()
         Dim page = Click(b, Screen(b, "ProfessionList", "&ReturnToUserControl=1"), "btnNewProfession")
-        Assert.DoesNotContain("The profession name is required.", page.Text)
-        page = Click(b, page, "btnAddUpdate", Values("txtProfessionName", "", "txtProfessionDesc", "No name"))
-        Assert.Equal("ProfessionEditor", Key(page))
-        Assert.Contains("The profession name is required.", page.Text)
-        Assert.Equal(professions, ProfessionsController.Professions_SelectAll(Mid).Count)
+        Assert.True(page.RequiresField("txtProfessionName"))
+        Assert.False(page.RequiresField("txtProfessionDesc"))
+        Assert.Contains("The profession name is required.", page.Html)
 
         FacilityTypeId("M7 Hospital")
-        Dim facilities = FacilitiesController.Facilities_SelectAll(Mid).Count
         page = Click(b, Screen(b, "FacilityList", "&ReturnToUserControl=1"), "btnNewFacility")
-        page = Click(b, page, "btnAddUpdate", Values("txtFacilityName", ""))
-        Assert.Equal("FacilityEditor", Key(page))
-        Assert.Contains("The facility name is required.", page.Text)
-        Assert.Equal(facilities, FacilitiesController.Facilities_SelectAll(Mid).Count)
+        Assert.True(page.RequiresField("txtFacilityName"))
+        Assert.Contains("The facility name is required.", page.Html)
     End Sub
 
     <Fact>

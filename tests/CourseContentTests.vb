@@ -2,7 +2,6 @@
 ' (SysAdminManageCourseDetails and the screens it opens), driven over HTTP as the portal administrator.
 Imports System.IO
 Imports System.Net.Http
-Imports System.Reflection
 Imports System.Text.RegularExpressions
 Imports EvroLor.Modules.MightyLMS.SqlDataProvider
 
@@ -113,18 +112,9 @@ Public Class CourseContentTests
     ''' <summary>Clicks a LinkButton on a page with a file field, posting the form as multipart with the file.</summary>
     Private Shared Function Upload(b As Browser, page As WebPage, button As String, values As IDictionary(Of String, String),
                                    fileName As String, content As Byte()) As WebPage
-        Dim client = CType(GetType(Browser).GetField("_client", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(b), HttpClient)
-        Dim form As New MultipartFormDataContent()
-        Dim fields As New Dictionary(Of String, String)(page.Fields)
-        For Each kv In values : fields(page.Name(kv.Key)) = kv.Value : Next
+        Dim fields As New Dictionary(Of String, String)(values)
         fields("__EVENTTARGET") = Target(page, button)
-        fields("__EVENTARGUMENT") = ""
-        For Each kv In fields : form.Add(New StringContent(kv.Value), kv.Key) : Next
-        form.Add(New ByteArrayContent(content), page.Name("FileUpload1"), fileName)
-        Dim resp = client.PostAsync(page.Url, form).Result
-        Dim html = resp.Content.ReadAsStringAsync().Result
-        Assert.True(resp.IsSuccessStatusCode, html)
-        Return New WebPage(resp.RequestMessage.RequestUri.ToString(), html)
+        Return b.Upload(page, "FileUpload1", fileName, content, Nothing, fields)
     End Function
 
     Private Shared Function Bytes(text As String) As Byte()

@@ -62,6 +62,18 @@ Public Class WebPage
         Throw New Xunit.Sdk.XunitException("No field " & id & " on " & Url)
     End Function
 
+    ''' <summary>Whether a desktop browser refuses to send the form with this field empty: a required-field
+    ''' validator is bound to it in the page's script (pages carry it for Browser.AsDesktopBrowser).</summary>
+    Public Function RequiresField(id As String) As Boolean
+        Dim clientId = Name(id).Replace("$", "_")
+        For Each m As Match In Regex.Matches(Html, "(\w+)\.controltovalidate = """ & Regex.Escape(clientId) & """")
+            Dim validator = m.Groups(1).Value
+            If Html.Contains(validator & ".evaluationfunction = ""RequiredFieldValidatorEvaluateIsValid""") AndAlso
+               Not Html.Contains(validator & ".enabled = ""False""") Then Return True
+        Next
+        Return False
+    End Function
+
     ''' <summary>The text of the page without tags, for looking up what the user reads.</summary>
     Public ReadOnly Property Text As String
         Get
@@ -92,6 +104,17 @@ Public Class Browser
         Return New WebPage(resp.RequestMessage.RequestUri.ToString(), html)
     End Function
 
+    ''' <summary>From now on sends a desktop browser's User-Agent, so that pages carry their client-side form checks.</summary>
+    Public Sub AsDesktopBrowser()
+        _client.DefaultRequestHeaders.UserAgent.ParseAdd("Mozilla/5.0 (X11; Linux x86_64; rv:128.0) Gecko/20100101 Firefox/128.0")
+    End Sub
+
+    ''' <summary>The bytes and content type of a path of the site, e.g. a file a screen links to.</summary>
+    Public Function Download(path As String) As Tuple(Of Byte(), String)
+        Dim resp = _client.GetAsync(If(path.StartsWith("http"), path, BaseUrl & path)).Result
+        Return Tuple.Create(resp.Content.ReadAsByteArrayAsync().Result, If(resp.Content.Headers.ContentType?.MediaType, ""))
+    End Function
+
     ''' <summary>Opens a path of the site, e.g. "/Default.aspx?tabid=1&amp;mid=1&amp;ctl=Configuration".</summary>
     Public Function [Get](path As String) As WebPage
         Return Read(_client.GetAsync(If(path.StartsWith("http"), path, BaseUrl & path)).Result)
@@ -104,14 +127,32 @@ Public Class Browser
 
     ''' <summary>Posts the page's form back with the given values set (ids or full names) and the button clicked.</summary>
     Public Function Post(page As WebPage, button As String, Optional values As IDictionary(Of String, String) = Nothing) As WebPage
-        Dim form As New Dictionary(Of String, String)(page.Fields)
+        Return Read(_client.PostAsync(page.Url, New FormUrlEncodedContent(Form(page, button, values))).Result)
+    End Function
+
+    Private Shared Function Form(page As WebPage, button As String, values As IDictionary(Of String, String)) As Dictionary(Of String, String)
+        Dim fields As New Dictionary(Of String, String)(page.Fields)
         If values IsNot Nothing Then
             For Each kv In values
-                form(If(kv.Key.StartsWith("__"), kv.Key, page.Name(kv.Key))) = kv.Value
+                fields(If(kv.Key.StartsWith("__"), kv.Key, page.Name(kv.Key))) = kv.Value
             Next
         End If
-        If button IsNot Nothing Then form(page.Name(button)) = "x"
-        Return Read(_client.PostAsync(page.Url, New FormUrlEncodedContent(form)).Result)
+        If button IsNot Nothing Then fields(page.Name(button)) = "x"
+        Return fields
+    End Function
+
+    ''' <summary>Posts the form as a browser does with a file chosen in the file field (id), clicking the button
+    ''' (or, with button Nothing, raising the __EVENTTARGET given in values).</summary>
+    Public Function Upload(page As WebPage, fileField As String, fileName As String, content As Byte(), button As String,
+                           Optional values As IDictionary(Of String, String) = Nothing) As WebPage
+        Dim multipart As New MultipartFormDataContent()
+        For Each kv In Form(page, button, values)
+            multipart.Add(New StringContent(kv.Value), kv.Key)
+        Next
+        Dim file As New ByteArrayContent(content)
+        file.Headers.ContentType = New Headers.MediaTypeHeaderValue(System.Web.MimeMapping.GetMimeMapping(fileName))
+        multipart.Add(file, page.Name(fileField), fileName)
+        Return Read(_client.PostAsync(page.Url, multipart).Result)
     End Function
 
     ''' <summary>Raises a postback event, as a LinkButton, a grid command or an AutoPostBack control does.</summary>

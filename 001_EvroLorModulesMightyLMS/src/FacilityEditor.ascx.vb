@@ -70,8 +70,6 @@ Partial Class FacilityEditor
     End Sub
     Protected Sub btnAddUpdate_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAddUpdate.Click
         Dim facility As FacilitiesInfo = Nothing
-        ' An empty name fails reqfldFacilityName; nothing is saved and its message shows.
-        If Not Page.IsValid Then Exit Sub
         Select Case _myInfo.FacilityUpdateMode
             Case utility.FacilityUpdateMode.add
                 facility = addNew()

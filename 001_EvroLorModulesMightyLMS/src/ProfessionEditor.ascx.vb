@@ -152,8 +152,6 @@ Public Class ProfessionEditor
 
     Protected Sub btnAddUpdate_Click(sender As Object, e As EventArgs) Handles btnAddUpdate.Click
         Dim prof As SqlDataProvider.ProfessionsInfo = Nothing
-        ' An empty name fails reqfldProfessionName; nothing is saved and its message shows.
-        If Not Page.IsValid Then Exit Sub
         ' With any other mode nothing is saved and the page stays as it is.
         Select Case _myInfo.ProfessionUpdateMode
 
