@@ -31,6 +31,10 @@ Public Class ProfessionList
 
 		Try
 
+			' Set the module message visibility to False (by "hiding" it) 
+			' (that way, if the user clicks a Navigation link, any previous Module Message will not be displayed ...
+			HideModuleMessage()
+
 			'----------------------------------------------------------------------------------------
 			' - Has the calling UserControl asked us to return to a particular User Control,
 			'   other than the System Admin Dashboard ?
