@@ -32,6 +32,7 @@ build() {
   dotnet build "$ROOT/001_EvroLorModulesMightyLMS/src/EvroLorModulesMightyLMS.vbproj" -nologo -v q \
     -o "$SITE/bin" -p:SiteDir="$SITE/"
   cp -r "$ROOT/stubs/site/." "$SITE/"
+  rm -f "$SITE/vbnc" "$SITE/nginx.conf"
   sed -i "s|@DB_PORT@|$DB_PORT|; s|@MAIL_DIR@|$RUN/mail|" "$SITE/web.config"
   sed "s|@RUN@|$RUN|g; s|@SITE@|$SITE|g; s|@HTTP_PORT@|$HTTP_PORT|; s|@FCGI_PORT@|$FCGI_PORT|" \
     "$ROOT/stubs/site/nginx.conf" > "$RUN/nginx.conf"
@@ -49,7 +50,7 @@ db_start() {
       --skip-test-db >"$RUN/db-install.log" 2>&1
   fi
   mariadbd --no-defaults --user=root --datadir="$RUN/db" --socket="$DB_SOCK" --port="$DB_PORT" \
-    --bind-address=127.0.0.1 --pid-file="$RUN/mysqld.pid" --log-error="$RUN/mysqld.log" &
+    --bind-address=127.0.0.1 --pid-file="$RUN/mysqld.pid" --log-error="$RUN/mysqld.log" >/dev/null 2>&1 &
   wait_for db_running 120
   sql -e "CREATE USER IF NOT EXISTS 'mlms'@'127.0.0.1' IDENTIFIED BY 'mlms'; GRANT ALL ON mightylms.* TO 'mlms'@'127.0.0.1';"
 }
@@ -67,12 +68,12 @@ site_running() { curl -s -o /dev/null "http://127.0.0.1:$HTTP_PORT/SignIn.aspx";
 site_start() {
   site_running && return 1
   echo "== starting the site on http://127.0.0.1:$HTTP_PORT/"
-  PATH="$SITE:$PATH" TMPDIR="$RUN/tmp" fastcgi-mono-server4 --applications=/:"$SITE" \
+  PATH="$ROOT/stubs/site:$PATH" TMPDIR="$RUN/tmp" fastcgi-mono-server4 --applications=/:"$SITE" \
     --socket=tcp:127.0.0.1:"$FCGI_PORT" >"$RUN/fcgi.log" 2>&1 &
   echo $! > "$RUN/fcgi.pid"
   wait_for "(exec 3<>/dev/tcp/127.0.0.1/$FCGI_PORT) 2>/dev/null" 120
   mkdir -p "$RUN/nginx-body"
-  nginx -c "$RUN/nginx.conf" -e "$RUN/nginx-error.log" &
+  nginx -c "$RUN/nginx.conf" -e "$RUN/nginx-error.log" >/dev/null 2>&1 &
   wait_for "curl -s -o /dev/null -m 120 http://127.0.0.1:$HTTP_PORT/SignIn.aspx" 240
 }
 
