@@ -2,7 +2,6 @@
 ' settings, and courses, driven over HTTP as the signed-in user. Each group of tests opens its own module
 ' instance (mid), unique to the run, so that the data and the settings it sees are its own.
 Imports System.Net
-Imports System.Net.Http
 Imports System.Text.RegularExpressions
 Imports EvroLor.Modules.MightyLMS.SqlDataProvider
 
@@ -22,45 +21,12 @@ Public Class AdminCourseTests
 
 #Region " Helpers "
 
-    Private Shared Function OpenM(b As Browser, mid As Integer, Optional key As String = "") As WebPage
-        Return b.Get("/Default.aspx?tabid=1&mid=" & mid & If(key = "", "", "&ctl=" & key))
-    End Function
-
-    ''' <summary>The postback target (full UniqueID) of a LinkButton or AutoPostBack control whose id ends in id.</summary>
-    Private Shared Function Target(html As String, id As String) As String
-        Dim m = Regex.Match(html, "(?:&#39;|&quot;|'|"")([\w$]*\$" & Regex.Escape(id) & ")(?:&#39;|&quot;|'|"")")
-        If Not m.Success Then Throw New Xunit.Sdk.XunitException("No postback target " & id)
-        Return m.Groups(1).Value
-    End Function
-
-    Private Shared Function Click(b As Browser, page As WebPage, id As String, Optional values As IDictionary(Of String, String) = Nothing) As WebPage
-        Return b.PostBack(page, Target(page.Html, id), "", values)
-    End Function
-
-    ''' <summary>Clicks the control id in the grid row that shows the cell text.</summary>
-    Private Shared Function ClickInRow(b As Browser, page As WebPage, cellText As String, id As String) As WebPage
-        For Each r As Match In Regex.Matches(page.Html, "<tr\b(?:(?!<tr\b).)*?</tr>", RegexOptions.Singleline)
-            If r.Value.Contains(">" & cellText & "<") Then Return b.PostBack(page, Target(r.Value, id))
-        Next
-        Throw New Xunit.Sdk.XunitException("No row " & cellText & " on " & page.Url)
-    End Function
-
     Private Shared Function OptionValue(page As WebPage, text As String) As String
         Return Regex.Match(page.Html, "<option\b[^>]*value=""([^""]*)""[^>]*>" & Regex.Escape(WebUtility.HtmlEncode(text)) & "</option>").Groups(1).Value
     End Function
 
-    Private Shared Function Vals(ParamArray kv As String()) As Dictionary(Of String, String)
-        Dim d As New Dictionary(Of String, String)
-        For i = 0 To kv.Length - 1 Step 2 : d(kv(i)) = kv(i + 1) : Next
-        Return d
-    End Function
-
     Private Shared Function Setting(mid As Integer, name As String) As String
         Return TryCast(Db.Scalar("SELECT SettingValue FROM TabModuleSettings WHERE TabModuleID = @p0 AND SettingName = @p1", mid, name), String)
-    End Function
-
-    Private Shared Function CountOf(sql As String, ParamArray args As Object()) As Integer
-        Return CInt(Db.Scalar(sql, args))
     End Function
 
     Private Shared Function CourseId(number As String) As Integer
@@ -69,10 +35,9 @@ Public Class AdminCourseTests
 
     ''' <summary>A registered user of the stand-in that no other test uses.</summary>
     Private Shared Function EnsureUser(userName As String, displayName As String) As Integer
-        Db.Execute("INSERT IGNORE INTO Users (Username, FirstName, LastName, DisplayName, Email, IsSuperUser, CreatedOnDate) VALUES (@p0, 'M5', @p1, @p1, @p2, 0, NOW())",
-                   userName, displayName, userName & "@example.com")
-        Call New Browser().Get("/SignIn.aspx?roleuser=" & userName & "&role=" & Uri.EscapeDataString("Registered Users"))
-        Return CInt(Db.Scalar("SELECT UserID FROM Users WHERE Username = @p0", userName))
+        Dim id = Db.EnsureUser(userName, displayName, "M5", displayName)
+        Browser.AddToRole(userName, "Registered Users")
+        Return id
     End Function
 
     Private Shared Sub AddProfession(mid As Integer)
@@ -96,9 +61,9 @@ Public Class AdminCourseTests
     Private Shared Function CourseModule() As Integer
         SyncLock SetupLock
             If Not _ready Then
-                OpenM(New Browser("admin"), Mid)
+                Call New Browser("admin").Open(Mid)
                 _courseAdminId = EnsureUser(CourseAdminUser, "M5 Course Admin")
-                Call New Browser().Get("/SignIn.aspx?roleuser=" & CourseAdminUser & "&role=" & Uri.EscapeDataString(CourseAdminRole))
+                Browser.AddToRole(CourseAdminUser, CourseAdminRole)
                 AddProfession(Mid) : AddFacility(Mid) : AddEvaluation(Mid)
                 _ready = True
             End If
@@ -112,12 +77,12 @@ Public Class AdminCourseTests
         Assert.Contains("New Course", page.Text)
         Dim classroom = Regex.Match(page.Html, "<input id=""([^""]*optlstType_\d+)""[^>]*name=""([^""]*)""[^>]*value=""(\d+)""[^>]*/><label[^>]*>Classroom</label>")
         Assert.True(classroom.Success, "no Classroom course type")
-        page = b.PostBack(page, classroom.Groups(1).Value.Replace("_", "$"), "", Vals("optlstType", classroom.Groups(3).Value))
+        page = b.PostBack(page, classroom.Groups(1).Value.Replace("_", "$"), "", Values("optlstType", classroom.Groups(3).Value))
         Assert.Equal("0", page.Fields(page.Name("txtMaxAttendees")))
-        Dim v = Vals("txtNumber", number, "txtName", name, "txtDescription", "Course " & name, "txtMaxAttendees", "20",
-                     "txtCEUs", "1.5", "txtPassCriteriaValue", "70", "ddlCourseAdmin", CourseModule().ToString())
+        Dim v = Values("txtNumber", number, "txtName", name, "txtDescription", "Course " & name, "txtMaxAttendees", "20",
+                       "txtCEUs", "1.5", "txtPassCriteriaValue", "70", "ddlCourseAdmin", CourseModule().ToString())
         If location IsNot Nothing Then v("ddlLocations") = OptionValue(page, location)
-        Return Click(b, page, "btnSave", v)
+        Return b.Click(page, "btnSave", v)
     End Function
 
     ''' <summary>A course put straight into module Mid, on its seeded location, course type and pass criteria.</summary>
@@ -140,7 +105,7 @@ Public Class AdminCourseTests
     <Fact>
     Public Sub FirstRunSetupRunsOnceAndSendsUsersWithoutRoleToProfile()
         Dim admin As New Browser("admin")
-        Dim page = OpenM(admin, SetupMid)
+        Dim page = admin.Open(SetupMid)
         Dim t = page.Text
         Assert.Contains("1) Creating Security Roles... Security Roles created", t)
         Assert.Contains("2) creating initial Facility Types initial Facility Types created", t)
@@ -151,26 +116,26 @@ Public Class AdminCourseTests
         For Each flag In {"Roles", "FacilityTypes", "Locations", "CourseTypes", "PassCriteriaTypes"}
             Assert.Equal("True", Setting(SetupMid, "MightyLmsIs" & flag & "Initialized"))
         Next
-        Dim roles = CountOf("SELECT COUNT(*) FROM Roles WHERE RoleName LIKE 'MightyLMS %'")
+        Dim roles = Db.ScalarInteger("SELECT COUNT(*) FROM Roles WHERE RoleName LIKE 'MightyLMS %'")
         Assert.Equal(3, roles)
-        Dim seeded = Function() {"FacilityTypes", "Locations", "CourseTypes", "PassCriteriaTypes"}.Select(Function(tbl) CountOf("SELECT COUNT(*) FROM EvroLorMLMS_" & tbl & " WHERE _ModuleID = @p0", SetupMid)).ToArray()
+        Dim seeded = Function() {"FacilityTypes", "Locations", "CourseTypes", "PassCriteriaTypes"}.Select(Function(tbl) Db.ScalarInteger("SELECT COUNT(*) FROM EvroLorMLMS_" & tbl & " WHERE _ModuleID = @p0", SetupMid)).ToArray()
         Dim first = seeded()
         Assert.All(first, Sub(n) Assert.True(n > 0))
 
         ' Continue leads to Configuration; neither that postback nor a later visit runs the setup again.
-        Dim config = Click(admin, page, "lnkInitializerContinue")
+        Dim config = admin.Click(page, "lnkInitializerContinue")
         Assert.Contains("ctl=Configuration", config.Url)
-        Dim again = OpenM(admin, SetupMid)
+        Dim again = admin.Open(SetupMid)
         Assert.DoesNotContain("first-run setup", again.Text)
         Assert.Contains("Add New Course", again.Text)
         Assert.Equal(first, seeded())
-        Assert.Equal(roles, CountOf("SELECT COUNT(*) FROM Roles WHERE RoleName LIKE 'MightyLMS %'"))
+        Assert.Equal(roles, Db.ScalarInteger("SELECT COUNT(*) FROM Roles WHERE RoleName LIKE 'MightyLMS %'"))
 
         ' A registered user in no MightyLMS role is sent to StudentProfile to make a profile.
         EnsureUser("m5plain", "M5 Plain User")
-        Dim raw As New HttpClient(New HttpClientHandler With {.CookieContainer = New CookieContainer, .AllowAutoRedirect = False})
-        raw.GetAsync(Browser.BaseUrl & "/SignIn.aspx?user=m5plain").Wait()
-        Dim resp = raw.GetAsync(Browser.BaseUrl & "/Default.aspx?tabid=1&mid=" & SetupMid).Result
+        Dim plain As New Browser()
+        plain.GetWithoutRedirect("/SignIn.aspx?user=m5plain")
+        Dim resp = plain.GetWithoutRedirect("/Default.aspx?tabid=1&mid=" & SetupMid)
         Assert.Equal(HttpStatusCode.Found, resp.StatusCode)
         Assert.Contains("ctl=StudentProfile", resp.Headers.Location.ToString())
     End Sub
@@ -180,31 +145,31 @@ Public Class AdminCourseTests
         Dim admin As New Browser("admin")
         ' Course administrators are portal-wide and other tests may have made some, so that warning is
         ' checked only while there is none.
-        Dim courseAdmins = Function() CountOf("SELECT COUNT(*) FROM UserRoles ur JOIN Roles r ON r.RoleID = ur.RoleID WHERE r.RoleName = @p0", CourseAdminRole)
+        Dim courseAdmins = Function() Db.ScalarInteger("SELECT COUNT(*) FROM UserRoles ur JOIN Roles r ON r.RoleID = ur.RoleID WHERE r.RoleName = @p0", CourseAdminRole)
         Dim before = courseAdmins()
-        OpenM(admin, PrereqMid)
-        Dim page = OpenM(admin, PrereqMid)
+        admin.Open(PrereqMid)
+        Dim page = admin.Open(PrereqMid)
         If before = 0 AndAlso courseAdmins() = 0 Then
             Assert.Contains("until you assign the Security Role [MightyLMS Course Administrators]", page.Text)
         End If
 
         CourseModule()
-        page = OpenM(admin, PrereqMid)
+        page = admin.Open(PrereqMid)
         Assert.Contains("Sorry, you can not add a new Course until you create at least one Profession.", page.Text)
         Assert.Contains("alert('Sorry, you can not add a new Course until you create at least one Profession.'); return false;", WebUtility.HtmlDecode(page.Html))
 
         AddProfession(PrereqMid)
-        page = OpenM(admin, PrereqMid)
+        page = admin.Open(PrereqMid)
         Assert.Contains("until you create at least one Facility.", page.Text)
         Assert.DoesNotContain("Profession.", page.Text)
 
         AddFacility(PrereqMid)
-        page = OpenM(admin, PrereqMid)
+        page = admin.Open(PrereqMid)
         Assert.Contains("Note: No Evaluations have been created yet.", page.Text)
         Assert.DoesNotContain("return false;", WebUtility.HtmlDecode(page.Html))
 
         AddEvaluation(PrereqMid)
-        page = OpenM(admin, PrereqMid)
+        page = admin.Open(PrereqMid)
         Assert.DoesNotContain("Sorry, you can not", page.Text)
         Assert.DoesNotContain("No Evaluations", page.Text)
     End Sub
@@ -212,13 +177,13 @@ Public Class AdminCourseTests
     <Fact>
     Public Sub ConfigurationSavesSettingsAndReadsThemBack()
         Dim admin As New Browser("admin")
-        Dim page = OpenM(admin, ConfigMid, "Configuration")
+        Dim page = admin.Open(ConfigMid, "Configuration")
         Assert.Contains("Retirement date interval (months):", page.Text)      ' dnn:label text from Configuration.ascx.resx
-        Dim form = Vals("txtRetirementDateInterval", "7", "txtDefMinNumQuestions", "3", "txtDefMaxNumQuestions", "9",
-                        "txtDefNumQuestionsToAsk", "5", "txtMisc1", "M5 Badge number", "txtCertTitle", "M5 Certificate",
-                        "chkAllowMultiRegSameCourse", "on")
+        Dim form = Values("txtRetirementDateInterval", "7", "txtDefMinNumQuestions", "3", "txtDefMaxNumQuestions", "9",
+                          "txtDefNumQuestionsToAsk", "5", "txtMisc1", "M5 Badge number", "txtCertTitle", "M5 Certificate",
+                          "chkAllowMultiRegSameCourse", "on")
         page.Fields.Remove(page.Name("chkShowRemainingCEUs"))
-        page = Click(admin, page, "btnSave", form)
+        page = admin.Click(page, "btnSave", form)
         Assert.DoesNotContain("ctl=Configuration", page.Url)                    ' back on the dashboard
 
         Assert.Equal("7", Setting(ConfigMid, "MightyLmsRetirementDateInterval"))
@@ -227,7 +192,7 @@ Public Class AdminCourseTests
         Assert.Equal("True", Setting(ConfigMid, "MightyLmsAllowMultiRegSameCourse"))
         Assert.Equal("False", Setting(ConfigMid, "MightyLmsShowRemainingCEUs"))
 
-        page = OpenM(admin, ConfigMid, "Configuration")
+        page = admin.Open(ConfigMid, "Configuration")
         Assert.Equal("7", page.Fields(page.Name("txtRetirementDateInterval")))
         Assert.Equal("3", page.Fields(page.Name("txtDefMinNumQuestions")))
         Assert.Equal("M5 Certificate", page.Fields(page.Name("txtCertTitle")))
@@ -239,7 +204,7 @@ Public Class AdminCourseTests
     Public Sub ConfigurationUploadsCertificateBackgroundImage()
         Dim admin As New Browser("admin")
         Dim upload = Function(fileName As String, bytes As Byte()) As String
-                         Return admin.Upload(OpenM(admin, ConfigMid, "Configuration"), "fileUploadCertBkgdImage", fileName, bytes, "btnUpload").Text
+                         Return admin.Upload(admin.Open(ConfigMid, "Configuration"), "fileUploadCertBkgdImage", fileName, bytes, "btnUpload").Text
                      End Function
         ' A 1x1 PNG.
         Dim png = Convert.FromBase64String("iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mNk+M9QDwADhgGAWjR9awAAAABJRU5ErkJggg==")
@@ -252,7 +217,7 @@ Public Class AdminCourseTests
         Dim stored = "~/DesktopModules/EvroLor/MightyLMS/images/studentCertificate/" & name
         Assert.Equal(stored, Setting(ConfigMid, "MightyLmsCertBackgroundImage"))
         Assert.Equal(png, admin.Download(stored.Substring(1)).Item1)
-        Dim again = OpenM(admin, ConfigMid, "Configuration")
+        Dim again = admin.Open(ConfigMid, "Configuration")
         Assert.Contains("studentCertificate/" & name, again.Html)                ' the current-image link
         Assert.DoesNotContain("(none)", again.Text)
     End Sub
@@ -260,15 +225,15 @@ Public Class AdminCourseTests
     <Fact>
     Public Sub LicenceStandInRefusesAnEnteredKeyAndTheBannerStays()
         Dim admin As New Browser("admin")
-        Dim page = OpenM(admin, LicenceMid, "Configuration")
+        Dim page = admin.Open(LicenceMid, "Configuration")
         Assert.Contains("Your license is not valid.", page.Text)
-        page = admin.PostBack(page, page.Name("txtLicenseKey"), "", Vals("txtLicenseKey", "M5-KEY-0001"))
+        page = admin.PostBack(page, page.Name("txtLicenseKey"), "", Values("txtLicenseKey", "M5-KEY-0001"))
         Assert.Contains("The licence key is not valid for this installation.", page.Text)
 
         ' Saved all the same, the key is checked again on the next visit and still refused.
-        page = Click(admin, page, "btnSave")
+        page = admin.Click(page, "btnSave")
         Assert.Equal("M5-KEY-0001", Setting(LicenceMid, "MightyLmsLicenseKey"))
-        page = OpenM(admin, LicenceMid, "Configuration")
+        page = admin.Open(LicenceMid, "Configuration")
         Assert.Contains("The licence key is not valid for this installation.", page.Text)
         Assert.Contains("Your license is not valid.", page.Text)
     End Sub
@@ -279,10 +244,10 @@ Public Class AdminCourseTests
         Dim admin As New Browser("admin")
         Dim number = Tag & "-ADD"
         Dim location = "M5 Hall " & Base
-        Dim page = Click(admin, OpenM(admin, Mid), "btnAddNewCourse")
-        page = Click(admin, page, "lnkbtnAddLocation")
+        Dim page = admin.Click(admin.Open(Mid), "btnAddNewCourse")
+        page = admin.Click(page, "lnkbtnAddLocation")
         Assert.Contains("ctl=LocationEditor", page.Url)
-        page = Click(admin, page, "btnAddUpdateLocation", Vals("txtLocationName", location, "txtCity", "Springfield", "txtState", "IL"))
+        page = admin.Click(page, "btnAddUpdateLocation", Values("txtLocationName", location, "txtCity", "Springfield", "txtState", "IL"))
         Assert.Contains("ctl=SysAdminManageCourse", page.Url)
         Dim locationId = CInt(Db.Scalar("SELECT LocationID FROM EvroLorMLMS_Locations WHERE LocationName = @p0 AND _ModuleID = @p1", location, Mid))
         Assert.Equal("IL", CStr(Db.Scalar("SELECT State FROM EvroLorMLMS_Locations WHERE LocationID = @p0", locationId)))
@@ -294,15 +259,15 @@ Public Class AdminCourseTests
         Assert.Equal(20, CInt(Db.Scalar("SELECT MaxAttendees FROM EvroLorMLMS_Courses WHERE CourseID = @p0", id)))
 
         ' Edit it from the course grid.
-        page = ClickInRow(admin, OpenM(admin, Mid), number, "lnkbtnEditCourse")
+        page = admin.ClickInRow(admin.Open(Mid), number, "lnkbtnEditCourse")
         Assert.Contains("Edit Course", page.Text)
         Assert.Equal("First aid", page.Fields(page.Name("txtName")))
-        page = Click(admin, page, "btnSave", Vals("txtName", "First aid, revised"))
+        page = admin.Click(page, "btnSave", Values("txtName", "First aid, revised"))
         Assert.Contains("Course Updated", page.Text)
         Assert.Equal("First aid, revised", CStr(Db.Scalar("SELECT CourseName FROM EvroLorMLMS_Courses WHERE CourseID = @p0", id)))
 
         ' The next postback clears the old message (HideModuleMessage finds lblMainMessage).
-        page = Click(admin, page, "lnkbtnShowStudentCounts")
+        page = admin.Click(page, "lnkbtnShowStudentCounts")
         Assert.DoesNotContain("Course Updated", page.Text)
     End Sub
 
@@ -318,30 +283,30 @@ Public Class AdminCourseTests
             .DisplayOrder = 1, .CreatedByUser = 2, .CreatedDate = Date.Now.ToString()})
 
         ' Student counts; a course with students is shown locked.
-        Dim page = ClickInRow(admin, OpenM(admin, Mid), number, "lnkbtnEditCourse")
+        Dim page = admin.ClickInRow(admin.Open(Mid), number, "lnkbtnEditCourse")
         Assert.Contains("You may NOT edit this Course because Students have already registered for this Course. 1 students have registered thus far.", page.Text)
         Assert.Contains("readonly", Regex.Match(page.Html, "<input[^>]*\$txtName""[^>]*>").Value)
-        page = Click(admin, page, "lnkbtnShowStudentCounts")
+        page = admin.Click(page, "lnkbtnShowStudentCounts")
         Assert.Contains("- Hide Student Counts", page.Text)
         Assert.Contains("Max. Attendees: 10 Seats Available: 9 Registered: 1", page.Text)
         Assert.Contains("Passed Test: 1", page.Text)
 
         ' Clone it under a new course number: its questions come along, its students do not, and the clone is opened.
-        page = Click(admin, page, "btnClone")
+        page = admin.Click(page, "btnClone")
         Assert.Contains("Clone from Course: " & number & " - Course " & number, page.Text)
-        page = Click(admin, page, "btnExecCloneCourse", Vals("txtNewCourseNumber", Tag & "-CLONE", "txtNewCourseName", "Cloned course"))
+        page = admin.Click(page, "btnExecCloneCourse", Values("txtNewCourseNumber", Tag & "-CLONE", "txtNewCourseName", "Cloned course"))
         Assert.Contains("This Course was cloned from Course: " & number, page.Text)
         Dim cloneId = CourseId(Tag & "-CLONE")
         Assert.Equal("Set up by the test", CStr(Db.Scalar("SELECT CourseDesc FROM EvroLorMLMS_Courses WHERE CourseID = @p0", cloneId)))
-        Assert.Equal(1, CountOf("SELECT COUNT(*) FROM EvroLorMLMS_TestQuestions WHERE _CourseID = @p0 AND TestQuestionText = 'M5 question'", cloneId))
+        Assert.Equal(1, Db.ScalarInteger("SELECT COUNT(*) FROM EvroLorMLMS_TestQuestions WHERE _CourseID = @p0 AND TestQuestionText = 'M5 question'", cloneId))
         Assert.Equal("Cloned course", page.Fields(page.Name("txtName")))
         Assert.DoesNotContain("have registered", page.Text)
 
         ' Retire the clone: stored, and the screen locks it (its warning takes the place of the "Retired" message).
-        page = Click(admin, page, "btnRetire")
+        page = admin.Click(page, "btnRetire")
         Assert.Contains("You may NOT edit this Course because this Course is Retired.", page.Text)
         Assert.True(CBool(Db.Scalar("SELECT IsRetired FROM EvroLorMLMS_Courses WHERE CourseID = @p0", cloneId)))
-        page = ClickInRow(admin, OpenM(admin, Mid), Tag & "-CLONE", "lnkbtnEditCourse")
+        page = admin.ClickInRow(admin.Open(Mid), Tag & "-CLONE", "lnkbtnEditCourse")
         Assert.Contains("because this Course is Retired", page.Text)
         Assert.DoesNotContain(">Retire</a>", page.Html)
     End Sub
@@ -352,11 +317,11 @@ Public Class AdminCourseTests
         Dim admin As New Browser("admin")
         Dim number = Tag & "-DEL"
         Dim id = AddCourseDirect(number)
-        Dim page = OpenM(admin, Mid)
+        Dim page = admin.Open(Mid)
         Assert.Contains(">" & number & "<", page.Html)
-        page = ClickInRow(admin, page, number, "lnkbtnDeleteCourse")
+        page = admin.ClickInRow(page, number, "lnkbtnDeleteCourse")
         Assert.DoesNotContain(">" & number & "<", page.Html)
-        Assert.Equal(0, CountOf("SELECT COUNT(*) FROM EvroLorMLMS_Courses WHERE CourseID = @p0", id))
+        Assert.Equal(0, Db.ScalarInteger("SELECT COUNT(*) FROM EvroLorMLMS_Courses WHERE CourseID = @p0", id))
     End Sub
 
     <Fact>
@@ -365,7 +330,7 @@ Public Class AdminCourseTests
         Dim cadmin As New Browser(CourseAdminUser)
         Dim kept = Tag & "-CA-KEPT"
         AddCourseDirect(kept)
-        Dim page = OpenM(cadmin, Mid)
+        Dim page = cadmin.Open(Mid)
         Assert.Contains("ctl=CourseAdminDashboard", page.Url)
         Assert.Contains(">" & kept & "<", page.Html)
 
@@ -373,18 +338,18 @@ Public Class AdminCourseTests
         page = cadmin.Post(page, "btnAddNewCourse")
         page = SaveNewCourse(cadmin, page, number, "Hand hygiene")
         Assert.Contains("Course Added", page.Text)
-        page = Click(cadmin, page, "btnReturn")
+        page = cadmin.Click(page, "btnReturn")
         Assert.Contains("ctl=CourseAdminDashboard", page.Url)
-        page = ClickInRow(cadmin, page, number, "lnkbtnEditCourse")
+        page = cadmin.ClickInRow(page, number, "lnkbtnEditCourse")
         Assert.Contains("Edit Course", page.Text)
-        page = Click(cadmin, page, "btnSave", Vals("txtDescription", "Washing hands, revised"))
+        page = cadmin.Click(page, "btnSave", Values("txtDescription", "Washing hands, revised"))
         Assert.Contains("Course Updated", page.Text)
         Assert.Equal("Washing hands, revised", CStr(Db.Scalar("SELECT CourseDesc FROM EvroLorMLMS_Courses WHERE CourseID = @p0", CourseId(number))))
 
-        page = ClickInRow(cadmin, OpenM(cadmin, Mid, "CourseAdminDashboard"), number, "lnkbtnDeleteCourse")
+        page = cadmin.ClickInRow(cadmin.Open(Mid, "CourseAdminDashboard"), number, "lnkbtnDeleteCourse")
         Assert.DoesNotContain(">" & number & "<", page.Html)
         Assert.Contains(">" & kept & "<", page.Html)
-        Assert.Equal(0, CountOf("SELECT COUNT(*) FROM EvroLorMLMS_Courses WHERE CourseIDNumber = @p0", number))
+        Assert.Equal(0, Db.ScalarInteger("SELECT COUNT(*) FROM EvroLorMLMS_Courses WHERE CourseIDNumber = @p0", number))
     End Sub
 
     <Fact>
@@ -393,12 +358,12 @@ Public Class AdminCourseTests
         Dim admin As New Browser("admin")
         Dim number = Tag & "-TWICE"
         AddCourseDirect(number)
-        Dim page = SaveNewCourse(admin, Click(admin, OpenM(admin, Mid), "btnAddNewCourse"), number, "Second try")
+        Dim page = SaveNewCourse(admin, admin.Click(admin.Open(Mid), "btnAddNewCourse"), number, "Second try")
         Assert.Contains("The Course Number [" & number & "] already exists, please enter another Course Number", page.Text)
-        Assert.Equal(1, CountOf("SELECT COUNT(*) FROM EvroLorMLMS_Courses WHERE CourseIDNumber = @p0", number))
+        Assert.Equal(1, Db.ScalarInteger("SELECT COUNT(*) FROM EvroLorMLMS_Courses WHERE CourseIDNumber = @p0", number))
 
-        page = OpenM(admin, RefuseMid, "Configuration")
-        page = Click(admin, page, "btnSave", Vals("txtDefMinNumQuestions", "3", "txtDefMaxNumQuestions", "9", "txtDefNumQuestionsToAsk", "12"))
+        page = admin.Open(RefuseMid, "Configuration")
+        page = admin.Click(page, "btnSave", Values("txtDefMinNumQuestions", "3", "txtDefMaxNumQuestions", "9", "txtDefNumQuestionsToAsk", "12"))
         Assert.Contains("The number of questions to ask must be between the min. and max. number of questions", page.Text)
         Assert.Null(Setting(RefuseMid, "MightyLmsDefaultNumberQuestionsToAsk"))
     End Sub

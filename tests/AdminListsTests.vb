@@ -19,46 +19,6 @@ Public Class AdminListsTests
         Return New Browser("admin")
     End Function
 
-    ''' <summary>The screen with the given key in this module, as the dashboard's links open it.</summary>
-    Private Shared Function Screen(b As Browser, key As String, Optional query As String = "") As WebPage
-        Return b.Get("/Default.aspx?tabid=1&mid=" & Mid & "&ctl=" & key & query)
-    End Function
-
-    ''' <summary>The postback name of a link or image button, e.g. "ctr707$btnReturn" for "btnReturn".</summary>
-    Private Shared Function Target(page As WebPage, id As String) As String
-        Dim html = WebUtility.HtmlDecode(page.Html)
-        Dim m = Regex.Match(html, "__doPostBack\('([^']*\$" & id & ")'")
-        If Not m.Success Then m = Regex.Match(html, "name=""([^""]*\$" & id & ")""")
-        If Not m.Success Then Throw New Xunit.Sdk.XunitException("No button " & id & " on " & page.Url)
-        Return m.Groups(1).Value
-    End Function
-
-    ''' <summary>The name of the image button <paramref name="id"/> in the grid row that shows <paramref name="rowText"/>.</summary>
-    Private Shared Function RowButton(page As WebPage, id As String, rowText As String) As String
-        For Each row As Match In Regex.Matches(page.Html, "<tr\b.*?</tr>", RegexOptions.Singleline Or RegexOptions.IgnoreCase)
-            If Not WebUtility.HtmlDecode(row.Value).Contains(rowText) Then Continue For
-            Dim m = Regex.Match(row.Value, "name=""([^""]*\$" & id & ")""")
-            If m.Success Then Return WebUtility.HtmlDecode(m.Groups(1).Value)
-        Next
-        Throw New Xunit.Sdk.XunitException("No row with " & rowText & " and " & id & " on " & page.Url)
-    End Function
-
-    Private Shared Function Click(b As Browser, page As WebPage, id As String, Optional values As IDictionary(Of String, String) = Nothing) As WebPage
-        Return b.PostBack(page, Target(page, id), "", values)
-    End Function
-
-    Private Shared Function ClickRow(b As Browser, page As WebPage, id As String, rowText As String) As WebPage
-        Return b.PostBack(page, RowButton(page, id, rowText))
-    End Function
-
-    Private Shared Function Values(ParamArray pairs As String()) As Dictionary(Of String, String)
-        Dim d As New Dictionary(Of String, String)
-        For i = 0 To pairs.Length - 1 Step 2
-            d(pairs(i)) = pairs(i + 1)
-        Next
-        Return d
-    End Function
-
     Private Shared Function Key(page As WebPage) As String
         Return Regex.Match(page.Url, "[?&]ctl=([^&]*)").Groups(1).Value
     End Function
@@ -73,10 +33,10 @@ Public Class AdminListsTests
 
     ''' <summary>Adds an evaluation through the list and the editor, which then stays open on it.</summary>
     Private Shared Function AddEvaluation(b As Browser, name As String, Optional isDefault As Boolean = False) As WebPage
-        Dim page = Click(b, Screen(b, "EvaluationList", "&ReturnToUserControl=1"), "btnNewEvaluation")
+        Dim page = b.Click(b.Open(Mid, "EvaluationList", "&ReturnToUserControl=1"), "btnNewEvaluation")
         Assert.Equal("EvaluationEditor", Key(page))
-        If isDefault Then page = Click(b, page, "chkIsDefault", Values("txtName", name, "chkIsDefault", "on"))
-        Return Click(b, page, "btnUpdate", Values("txtName", name, "txtDesc", "About " & name))
+        If isDefault Then page = b.Click(page, "chkIsDefault", Values("txtName", name, "chkIsDefault", "on"))
+        Return b.Click(page, "btnUpdate", Values("txtName", name, "txtDesc", "About " & name))
     End Function
 
     Private Shared Function FacilityTypeId(name As String) As Integer
@@ -86,11 +46,6 @@ Public Class AdminListsTests
         FacilityTypesController.FacilityTypes_Insert(t)
         Return t.FacilityTypeID
     End Function
-
-    Private Shared Sub SetSetting(name As String, value As String)
-        Db.Execute("INSERT INTO TabModuleSettings (TabModuleID, SettingName, SettingValue) VALUES (@p0, @p1, @p2) " &
-                   "ON DUPLICATE KEY UPDATE SettingValue = @p2", Mid, name, value)
-    End Sub
 
     ' ------------------------------------------------------------------ evaluations
 
@@ -106,15 +61,15 @@ Public Class AdminListsTests
         Assert.Equal("About " & name, Db.Scalar("SELECT EvalDesc FROM EvroLorMLMS_Evaluations WHERE EvaluationID = @p0", id))
         Assert.False(IsDefault(id))
 
-        page = ClickRow(b, Screen(b, "EvaluationList", "&ReturnToUserControl=1"), "imgbtnEdit", name)
+        page = b.ClickInRow(b.Open(Mid, "EvaluationList", "&ReturnToUserControl=1"), name, "imgbtnEdit")
         Assert.Equal("EvaluationEditor", Key(page))
         Assert.Equal(name, page.Fields(page.Name("txtName")))
-        page = Click(b, page, "btnUpdate", Values("txtName", name & " v2", "txtDesc", "Changed"))
+        page = b.Click(page, "btnUpdate", Values("txtName", name & " v2", "txtDesc", "Changed"))
         Assert.Equal("EvaluationList", Key(page))
         Assert.Contains("Evaluation [" & name & " v2] Updated", page.Text)
         Assert.Equal("Changed", Db.Scalar("SELECT EvalDesc FROM EvroLorMLMS_Evaluations WHERE EvaluationID = @p0", id))
 
-        page = ClickRow(b, page, "imgbtnDelete", name & " v2")
+        page = b.ClickInRow(page, name & " v2", "imgbtnDelete")
         Assert.Contains("[" & name & " v2] Deleted", page.Text)
         Assert.DoesNotContain(name, page.Text.Replace("[" & name & " v2] Deleted", ""))
         Assert.Equal(0, CInt(Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_Evaluations WHERE EvaluationID = @p0", id)))
@@ -125,11 +80,11 @@ Public Class AdminListsTests
         Dim b = Admin()
         Dim first = "Eval " & Tag(), second = "Eval " & Tag()
         AddEvaluation(b, first, isDefault:=True)
-        Dim page = Click(b, Screen(b, "EvaluationList", "&ReturnToUserControl=1"), "btnNewEvaluation")
+        Dim page = b.Click(b.Open(Mid, "EvaluationList", "&ReturnToUserControl=1"), "btnNewEvaluation")
         ' Ticking the box posts back and arms a prompt that names the evaluation that loses the flag.
-        page = Click(b, page, "chkIsDefault", Values("txtName", second, "chkIsDefault", "on"))
+        page = b.Click(page, "chkIsDefault", Values("txtName", second, "chkIsDefault", "on"))
         Assert.Contains("[" & first & "] will no longer be the default evaluation", WebUtility.HtmlDecode(page.Html))
-        page = Click(b, page, "btnUpdate")
+        page = b.Click(page, "btnUpdate")
         Assert.Contains("Evaluation [" & second & "] Added", page.Text)
         Assert.False(IsDefault(EvalId(first)))
         Assert.True(IsDefault(EvalId(second)))
@@ -137,10 +92,10 @@ Public Class AdminListsTests
         Assert.Equal(second, EvaluationsController.Evaluations_SelectDefault(Mid).EvalName)
 
         ' The same through an edit; saving the default again keeps it the default.
-        page = ClickRow(b, Screen(b, "EvaluationList"), "imgbtnEdit", first)
-        page = Click(b, page, "btnUpdate", Values("chkIsDefault", "on"))
+        page = b.ClickInRow(b.Open(Mid, "EvaluationList"), first, "imgbtnEdit")
+        page = b.Click(page, "btnUpdate", Values("chkIsDefault", "on"))
         Assert.Contains("Evaluation [" & first & "] Updated", page.Text)
-        page = Click(b, ClickRow(b, page, "imgbtnEdit", first), "btnUpdate")
+        page = b.Click(b.ClickInRow(page, first, "imgbtnEdit"), "btnUpdate")
         Assert.Equal(first, EvaluationsController.Evaluations_SelectDefault(Mid).EvalName)
         Assert.False(IsDefault(EvalId(second)))
     End Sub
@@ -149,13 +104,13 @@ Public Class AdminListsTests
     Public Sub AdminAddsEditsReordersAndDeletesQuestionsOfAnEvaluation()
         Dim b = Admin()
         Dim name = "Eval " & Tag()
-        Dim page = Click(b, AddEvaluation(b, name), "lnkbtnAddNewQuestion")
+        Dim page = b.Click(AddEvaluation(b, name), "lnkbtnAddNewQuestion")
         Assert.Equal("EvalQuestionEditor", Key(page))
         Assert.Contains("for Evaluation [" & name & "]", page.Text)
-        page = Click(b, page, "btnAddUpdateQuestion", Values("txtQuestionText", "Was it clear?", "chkStayAfterAdd", "on"))
+        page = b.Click(page, "btnAddUpdateQuestion", Values("txtQuestionText", "Was it clear?", "chkStayAfterAdd", "on"))
         Assert.Contains("Question#1 added.", page.Text)
-        page = Click(b, page, "btnAddUpdateQuestion", Values("txtQuestionText", "Was it useful?", "chkStayAfterAdd", "on"))
-        page = Click(b, page, "btnAddUpdateQuestion", Values("txtQuestionText", "Was it long enough?", "chkStayAfterAdd", ""))
+        page = b.Click(page, "btnAddUpdateQuestion", Values("txtQuestionText", "Was it useful?", "chkStayAfterAdd", "on"))
+        page = b.Click(page, "btnAddUpdateQuestion", Values("txtQuestionText", "Was it long enough?", "chkStayAfterAdd", ""))
         Assert.Equal("EvaluationEditor", Key(page))
         Dim id = EvalId(name)
         Dim number = Function(text As String) CInt(Db.Scalar(
@@ -163,25 +118,25 @@ Public Class AdminListsTests
         Assert.Equal(3, number("Was it long enough?"))
 
         ' Up moves the third question to second place; its neighbour moves down.
-        page = ClickRow(b, page, "imgbtnQuestionUp", "Was it long enough?")
+        page = b.ClickInRow(page, "Was it long enough?", "imgbtnQuestionUp")
         Assert.Equal({1, 2, 3}, {number("Was it clear?"), number("Was it long enough?"), number("Was it useful?")})
         Assert.True(page.Text.IndexOf("Was it long enough?") < page.Text.IndexOf("Was it useful?"))
-        page = ClickRow(b, page, "imgbtnQuestionDown", "Was it clear?")
+        page = b.ClickInRow(page, "Was it clear?", "imgbtnQuestionDown")
         Assert.Equal({1, 2, 3}, {number("Was it long enough?"), number("Was it clear?"), number("Was it useful?")})
 
-        page = ClickRow(b, page, "imgbtnQuestionEdit", "Was it useful?")
+        page = b.ClickInRow(page, "Was it useful?", "imgbtnQuestionEdit")
         Assert.Equal("EvalQuestionEditor", Key(page))
         Assert.Equal("Was it useful?", page.Fields(page.Name("txtQuestionText")).Trim())
-        page = Click(b, page, "btnAddUpdateQuestion", Values("txtQuestionText", "Was it worth your time?"))
+        page = b.Click(page, "btnAddUpdateQuestion", Values("txtQuestionText", "Was it worth your time?"))
         Assert.Equal("EvaluationEditor", Key(page))
         Assert.Equal(3, number("Was it worth your time?"))
 
-        page = ClickRow(b, page, "imgbtnQuestionDelete", "Was it clear?")
+        page = b.ClickInRow(page, "Was it clear?", "imgbtnQuestionDelete")
         Assert.DoesNotContain("Was it clear?", page.Text)
         Assert.Equal(2, CInt(Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_EvalQuestions WHERE _EvaluationID = @p0", id)))
 
         ' Deleting the evaluation takes its questions with it.
-        ClickRow(b, Screen(b, "EvaluationList"), "imgbtnDelete", name)
+        b.ClickInRow(b.Open(Mid, "EvaluationList"), name, "imgbtnDelete")
         Assert.Equal(0, CInt(Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_EvalQuestions WHERE _EvaluationID = @p0", id)))
     End Sub
 
@@ -189,13 +144,13 @@ Public Class AdminListsTests
 
     <Fact>
     Public Sub AdminAddsEditsAndDeletesAProfessionWithTheMiscFieldsItRequires()
-        SetSetting("MightyLmsStudentProfileMisc1", "Licence number")
-        SetSetting("MightyLmsStudentProfileMisc2", "")
-        SetSetting("MightyLmsStudentProfileMisc3", "Badge number")
-        SetSetting("MightyLmsStudentProfileMisc4", "")
+        Db.SetSetting(Mid, "MightyLmsStudentProfileMisc1", "Licence number")
+        Db.SetSetting(Mid, "MightyLmsStudentProfileMisc2", "")
+        Db.SetSetting(Mid, "MightyLmsStudentProfileMisc3", "Badge number")
+        Db.SetSetting(Mid, "MightyLmsStudentProfileMisc4", "")
         Dim b = Admin()
         Dim name = "Nurse " & Tag()
-        Dim page = Click(b, Screen(b, "ProfessionList", "&ReturnToUserControl=1"), "btnNewProfession")
+        Dim page = b.Click(b.Open(Mid, "ProfessionList", "&ReturnToUserControl=1"), "btnNewProfession")
         Assert.Equal("ProfessionEditor", Key(page))
         ' The captions come from the settings; a misc field without a caption is not offered.
         Assert.Contains("Licence number", page.Text)
@@ -203,24 +158,24 @@ Public Class AdminListsTests
         Assert.DoesNotContain("chkMisc2", page.Html)
         Assert.DoesNotContain("chkMisc4", page.Html)
 
-        page = Click(b, page, "btnAddUpdate", Values("txtProfessionName", name, "txtProfessionDesc", "Registered",
+        page = b.Click(page, "btnAddUpdate", Values("txtProfessionName", name, "txtProfessionDesc", "Registered",
                                                       "chkElibibleForCEUs", "on", "chkMisc3", "on"))
         Assert.Equal("ProfessionList", Key(page))
         Assert.Contains("Profession [" & name & "] added", page.Text)
         Dim p = ProfessionsController.Professions_SelectAll(Mid).Single(Function(x) x.ProfessionName = name)
         Assert.Equal({True, False, False, True, False}, {p.IsEligibleForCEUs, p.IsMisc1Required, p.IsMisc2Required, p.IsMisc3Required, p.IsMisc4Required})
 
-        page = ClickRow(b, page, "imgbtnEdit", name)
+        page = b.ClickInRow(page, name, "imgbtnEdit")
         Assert.Equal(name, page.Fields(page.Name("txtProfessionName")))
         Assert.True(page.Fields.ContainsKey(page.Name("chkMisc3")))
         Assert.False(page.Fields.ContainsKey(page.Name("chkMisc1")))
-        page = Click(b, page, "btnAddUpdate", Values("txtProfessionName", name & " RN", "chkMisc1", "on", "chkMisc3", ""))
+        page = b.Click(page, "btnAddUpdate", Values("txtProfessionName", name & " RN", "chkMisc1", "on", "chkMisc3", ""))
         Assert.Contains("Profession [" & name & " RN] updated", page.Text)
         p = ProfessionsController.Professions_SelectByID(p.ProfessionID)
         Assert.Equal(name & " RN", p.ProfessionName)
         Assert.Equal({True, False, False}, {p.IsMisc1Required, p.IsMisc2Required, p.IsMisc3Required})
 
-        page = ClickRow(b, page, "imgbtnDelete", name & " RN")
+        page = b.ClickInRow(page, name & " RN", "imgbtnDelete")
         Assert.Contains("Profession [" & name & " RN] Deleted", page.Text)
         Assert.Null(ProfessionsController.Professions_SelectByID(p.ProfessionID))
     End Sub
@@ -232,24 +187,24 @@ Public Class AdminListsTests
         Dim hospital = FacilityTypeId("M7 Hospital"), clinic = FacilityTypeId("M7 Clinic")
         Dim b = Admin()
         Dim name = "St Mary " & Tag()
-        Dim page = Click(b, Screen(b, "FacilityList", "&ReturnToUserControl=1"), "btnNewFacility")
+        Dim page = b.Click(b.Open(Mid, "FacilityList", "&ReturnToUserControl=1"), "btnNewFacility")
         Assert.Equal("FacilityEditor", Key(page))
         Assert.Contains("M7 Clinic", page.Text)
-        page = Click(b, page, "btnAddUpdate", Values("txtFacilityName", name, "ddlFacilityType", clinic.ToString()))
+        page = b.Click(page, "btnAddUpdate", Values("txtFacilityName", name, "ddlFacilityType", clinic.ToString()))
         Assert.Equal("FacilityList", Key(page))
         Assert.Contains(name, page.Text)
         Dim f = FacilitiesController.Facilities_SelectAll(Mid).Single(Function(x) x.FacilityName = name)
         Assert.Equal(clinic, f._FacilityTypeID)
 
-        page = ClickRow(b, page, "imgbtnEdit", name)
+        page = b.ClickInRow(page, name, "imgbtnEdit")
         Assert.Equal(name, page.Fields(page.Name("txtFacilityName")))
         Assert.Equal(clinic.ToString(), page.Fields(page.Name("ddlFacilityType")))
-        page = Click(b, page, "btnAddUpdate", Values("txtFacilityName", name & " Hospital", "ddlFacilityType", hospital.ToString()))
+        page = b.Click(page, "btnAddUpdate", Values("txtFacilityName", name & " Hospital", "ddlFacilityType", hospital.ToString()))
         Assert.Equal("FacilityList", Key(page))
         f = FacilitiesController.Facilities_SelectByID(f.FacilityID)
         Assert.Equal({name & " Hospital", hospital.ToString()}, {f.FacilityName, f._FacilityTypeID.ToString()})
 
-        page = ClickRow(b, page, "imgbtnDelete", name & " Hospital")
+        page = b.ClickInRow(page, name & " Hospital", "imgbtnDelete")
         Assert.Contains("Facility [" & name & " Hospital] Deleted", page.Text)
         Assert.Null(FacilitiesController.Facilities_SelectByID(f.FacilityID))
     End Sub
@@ -266,11 +221,11 @@ Public Class AdminListsTests
             ._ProfessionID = p.ProfessionID, .IsActive = True, .CreatedByUser = 6, .CreatedDate = Date.Now.ToString()})
         Dim b = Admin()
 
-        Dim page = ClickRow(b, Screen(b, "FacilityList", "&ReturnToUserControl=1"), "imgbtnDelete", used)
+        Dim page = b.ClickInRow(b.Open(Mid, "FacilityList", "&ReturnToUserControl=1"), used, "imgbtnDelete")
         Assert.Contains("Sorry, Unable to delete the Facility named [" & used & "], probably because there are one or more Students associated with it", page.Text)
         Assert.NotNull(FacilitiesController.Facilities_SelectByID(f.FacilityID))
 
-        page = ClickRow(b, Screen(b, "ProfessionList", "&ReturnToUserControl=1"), "imgbtnDelete", used)
+        page = b.ClickInRow(b.Open(Mid, "ProfessionList", "&ReturnToUserControl=1"), used, "imgbtnDelete")
         Assert.Contains("Sorry, Unable to delete the Profession named [" & used & "], probably because there are one or more Students associated with it", page.Text)
         Assert.NotNull(ProfessionsController.Professions_SelectByID(p.ProfessionID))
     End Sub
@@ -282,13 +237,13 @@ Public Class AdminListsTests
         ' The editors check the name with a required-field validator, which the browser runs before it sends the form.
         Dim b = Admin()
         b.AsDesktopBrowser()
-        Dim page = Click(b, Screen(b, "ProfessionList", "&ReturnToUserControl=1"), "btnNewProfession")
+        Dim page = b.Click(b.Open(Mid, "ProfessionList", "&ReturnToUserControl=1"), "btnNewProfession")
         Assert.True(page.RequiresField("txtProfessionName"))
         Assert.False(page.RequiresField("txtProfessionDesc"))
         Assert.Contains("The profession name is required.", page.Html)
 
         FacilityTypeId("M7 Hospital")
-        page = Click(b, Screen(b, "FacilityList", "&ReturnToUserControl=1"), "btnNewFacility")
+        page = b.Click(b.Open(Mid, "FacilityList", "&ReturnToUserControl=1"), "btnNewFacility")
         Assert.True(page.RequiresField("txtFacilityName"))
         Assert.Contains("The facility name is required.", page.Html)
     End Sub
@@ -297,26 +252,25 @@ Public Class AdminListsTests
     Public Sub ReturnGoesBackToTheScreenThatSentYou()
         Dim b = Admin()
         ' Question editor -> evaluation editor -> evaluation list.
-        Dim page = Click(b, AddEvaluation(b, "Eval " & Tag()), "lnkbtnAddNewQuestion")
-        page = Click(b, page, "btnReturn")
+        Dim page = b.Click(AddEvaluation(b, "Eval " & Tag()), "lnkbtnAddNewQuestion")
+        page = b.Click(page, "btnReturn")
         Assert.Equal("EvaluationEditor", Key(page))
         Assert.Contains("Add a New Question", page.Text)
-        page = Click(b, page, "btnReturn")
+        page = b.Click(page, "btnReturn")
         Assert.Equal("EvaluationList", Key(page))
         ' Profession and facility editors -> their lists.
-        page = Click(b, Click(b, Screen(b, "ProfessionList"), "btnNewProfession"), "btnReturn")
+        page = b.Click(b.Click(b.Open(Mid, "ProfessionList"), "btnNewProfession"), "btnReturn")
         Assert.Equal("ProfessionList", Key(page))
-        page = Click(b, Click(b, Screen(b, "FacilityList"), "btnNewFacility"), "btnReturn")
+        page = b.Click(b.Click(b.Open(Mid, "FacilityList"), "btnNewFacility"), "btnReturn")
         Assert.Equal("FacilityList", Key(page))
         ' The dashboard's links open the lists, whose Return goes back to the dashboard. The first visit to
         ' this module's dashboard may be its first-run setup.
-        Dim dashboard = "/Default.aspx?tabid=1&mid=" & Mid
-        b.Get(dashboard)
-        page = b.Get(dashboard)
+        b.Open(Mid)
+        page = b.Open(Mid)
         For Each link In {"lnkbtnAdminEvaluations:EvaluationList", "lnkbtnAdminProfessions:ProfessionList", "lnkbtnAdminFacilities:FacilityList"}
-            page = Click(b, page, link.Split(":"c)(0))
+            page = b.Click(page, link.Split(":"c)(0))
             Assert.Equal(link.Split(":"c)(1), Key(page))
-            page = Click(b, page, "btnReturn")
+            page = b.Click(page, "btnReturn")
             Assert.Equal("", Key(page))
             Assert.Contains("Manage Facilities", page.Text)
         Next

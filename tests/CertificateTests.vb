@@ -1,7 +1,6 @@
 Imports System.Diagnostics
 Imports System.IO
 Imports System.Net
-Imports System.Net.Http
 Imports System.Text.RegularExpressions
 Imports EvroLor.Modules.MightyLMS.SqlDataProvider
 
@@ -28,9 +27,7 @@ Public Class CertificateTests
     Private Shared Function NewEnrolment(moduleId As Integer, passed As Boolean) As Enrolment
         Dim tag = "m10" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim e As New Enrolment With {.UserName = tag, .DisplayName = "Mae Tenney " & tag}
-        Db.Execute("INSERT INTO Users (Username, FirstName, LastName, DisplayName, Email, IsSuperUser, CreatedOnDate) " &
-                   "VALUES (@p0, 'Mae', 'Tenney', @p1, @p2, 0, NOW())", tag, e.DisplayName, tag & "@example.com")
-        e.UserId = CInt(Db.Scalar("SELECT UserID FROM Users WHERE Username = @p0", tag))
+        e.UserId = Db.EnsureUser(tag, e.DisplayName, "Mae", "Tenney")
         Dim student As New StudentsInfo With {._ModuleID = moduleId, ._UserID = e.UserId, ._FacilityID = -1, ._ProfessionID = -1,
             .IsActive = True, .CreatedByUser = e.UserId, .CreatedDate = Date.Now.ToString()}
         StudentsController.Students_Insert(student)
@@ -47,11 +44,6 @@ Public Class CertificateTests
         CourseStudentsController.CourseStudents_Insert(e.CourseStudent)
         Return e
     End Function
-
-    Private Shared Sub SetSetting(tabModuleId As Integer, name As String, value As String)
-        Db.Execute("INSERT INTO TabModuleSettings (TabModuleID, SettingName, SettingValue) VALUES (@p0, @p1, @p2) " &
-                   "ON DUPLICATE KEY UPDATE SettingValue = @p2", tabModuleId, name, value)
-    End Sub
 
     Private Shared Function CertificateAddress(e As Enrolment, tabModuleId As Integer) As String
         Return CertPage & "?PID=0&CourseStudentID=" & e.CourseStudent.CourseStudentID & "&TabModuleId=" & tabModuleId
@@ -79,14 +71,12 @@ Public Class CertificateTests
     End Class
 
     Private Shared Function Fetch(userName As String, path As String) As Download
-        Using client As New HttpClient(New HttpClientHandler With {.CookieContainer = New CookieContainer(), .AllowAutoRedirect = False})
-            client.Timeout = TimeSpan.FromMinutes(3)
-            If userName IsNot Nothing Then Assert.Equal(HttpStatusCode.Redirect, client.GetAsync(Browser.BaseUrl & "/SignIn.aspx?user=" & userName).Result.StatusCode)
-            Dim resp = client.GetAsync(If(path.StartsWith("http"), path, Browser.BaseUrl & path)).Result
-            Assert.Equal(HttpStatusCode.OK, resp.StatusCode)
-            Return New Download With {.ContentType = resp.Content.Headers.ContentType?.MediaType,
-                                      .Bytes = resp.Content.ReadAsByteArrayAsync().Result}
-        End Using
+        Dim b As New Browser()
+        If userName IsNot Nothing Then Assert.Equal(HttpStatusCode.Redirect, b.GetWithoutRedirect("/SignIn.aspx?user=" & userName).StatusCode)
+        Dim resp = b.GetWithoutRedirect(path)
+        Assert.Equal(HttpStatusCode.OK, resp.StatusCode)
+        Return New Download With {.ContentType = resp.Content.Headers.ContentType?.MediaType,
+                                  .Bytes = resp.Content.ReadAsByteArrayAsync().Result}
     End Function
 
     ''' <summary>Runs a poppler tool on the PDF and returns what it prints.</summary>
@@ -141,7 +131,7 @@ Public Class CertificateTests
         Dim folder = Path.Combine(Environment.GetEnvironmentVariable("MLMS_SITE_DIR"), "DesktopModules", "EvroLor", "MightyLMS", "images", "studentCertificate")
         Directory.CreateDirectory(folder)
         File.WriteAllBytes(Path.Combine(folder, imageName), Convert.FromBase64String(BackgroundPng))
-        SetSetting(tabModuleId, "MightyLmsCertBackgroundImage", "~/DesktopModules/EvroLor/MightyLMS/images/studentCertificate/" & imageName)
+        Db.SetSetting(tabModuleId, "MightyLmsCertBackgroundImage", "~/DesktopModules/EvroLor/MightyLMS/images/studentCertificate/" & imageName)
         Dim texts As New Dictionary(Of String, String) From {
             {"MightyLmsCertTitle", "Certificate of Completion M10"},
             {"MightyLmsCourseCompletionIntro", "This certifies that the person below has completed"},
@@ -151,9 +141,9 @@ Public Class CertificateTests
             {"MightyLmsSignatorTitle", "Director of Education"},
             {"MightyLmsEducatorInfo", "Evergreen Clinic Education Department"}}
         For Each kv In texts
-            SetSetting(tabModuleId, kv.Key, kv.Value)
+            Db.SetSetting(tabModuleId, kv.Key, kv.Value)
         Next
-        SetSetting(tabModuleId, "MightyLmsBottomSpacing", "40")
+        Db.SetSetting(tabModuleId, "MightyLmsBottomSpacing", "40")
 
         Dim pdf = Fetch(e.UserName, CertificateAddress(e, tabModuleId))
         Assert.True(pdf.IsPdf, "not a PDF: " & pdf.Text)
@@ -184,8 +174,8 @@ Public Class CertificateTests
     Public Sub OnlyTheStudentGetsTheCertificateOfAPassedCourseWhereCertificatesAreAllowed()
         Const allowedTab As Integer = 91002
         Const disallowedTab As Integer = 91003
-        SetSetting(allowedTab, "MightyLmsAllowCertificates", "True")
-        SetSetting(disallowedTab, "MightyLmsAllowCertificates", "False")
+        Db.SetSetting(allowedTab, "MightyLmsAllowCertificates", "True")
+        Db.SetSetting(disallowedTab, "MightyLmsAllowCertificates", "False")
         Dim passed = NewEnrolment(910, passed:=True)
         Dim failed = NewEnrolment(910, passed:=False)
 

@@ -1,7 +1,6 @@
 ' Issue 6: the system administrator's jobs on a course's test questions, answers, files and links
 ' (SysAdminManageCourseDetails and the screens it opens), driven over HTTP as the portal administrator.
 Imports System.IO
-Imports System.Net.Http
 Imports System.Text.RegularExpressions
 Imports EvroLor.Modules.MightyLMS.SqlDataProvider
 
@@ -20,13 +19,11 @@ Public Class CourseContentTests
     Private Shared Function CourseAdmin() As Integer
         SyncLock SetupLock
             If _courseAdminId = 0 Then
-                Call New Browser("admin").Get("/Default.aspx?tabid=1&mid=" & Mid)
-                Db.Execute("INSERT IGNORE INTO Users (Username, FirstName, LastName, DisplayName, Email, IsSuperUser, CreatedOnDate) " &
-                           "VALUES ('m6cadmin', 'M6', 'Admin', 'M6 Course Admin', 'm6cadmin@example.com', 0, NOW())")
-                Call New Browser().Get("/SignIn.aspx?roleuser=m6cadmin&role=" & Uri.EscapeDataString("MightyLMS Course Administrators"))
-                Db.Execute("INSERT INTO TabModuleSettings (TabModuleID, SettingName, SettingValue) VALUES (@p0, 'MightyLmsCourseFileUploadExt', 'pdf,.TXT,swf') " &
-                           "ON DUPLICATE KEY UPDATE SettingValue = VALUES(SettingValue)", Mid)
-                _courseAdminId = Num("SELECT UserID FROM Users WHERE Username = 'm6cadmin'")
+                Call New Browser("admin").Open(Mid)
+                Dim id = Db.EnsureUser("m6cadmin", "M6 Course Admin", "M6", "Admin")
+                Browser.AddToRole("m6cadmin", "MightyLMS Course Administrators")
+                Db.SetSetting(Mid, "MightyLmsCourseFileUploadExt", "pdf,.TXT,swf")
+                _courseAdminId = id
             End If
             Return _courseAdminId
         End SyncLock
@@ -34,7 +31,7 @@ Public Class CourseContentTests
 
     ''' <summary>A course of this module with a unique number, on the module's seeded type, location and pass criteria.</summary>
     Private Shared Function NewCourse(Optional testRequired As Boolean = True) As CoursesInfo
-        Dim seeded = Function(sql As String) Num(sql & " AND _ModuleID = @p0", Mid)
+        Dim seeded = Function(sql As String) Db.ScalarInteger(sql & " AND _ModuleID = @p0", Mid)
         Dim admin = CourseAdmin()
         Dim number As String = "M6-" & Mid & "-" & Seq.Next(10000, 99999).ToString()
         Dim c As New CoursesInfo With {._ModuleID = Mid, ._EvaluationID = -1, ._CourseAdminID = admin,
@@ -64,32 +61,13 @@ Public Class CourseContentTests
     ''' <summary>The course's Edit Course screen, opened from the course grid as the portal administrator.</summary>
     Private Shared Function OpenCourse(c As CoursesInfo, ByRef b As Browser) As WebPage
         If b Is Nothing Then b = New Browser("admin")
-        Dim grid = b.Get("/Default.aspx?tabid=1&mid=" & Mid)
-        For Each r As Match In Regex.Matches(grid.Html, "<tr\b(?:(?!<tr\b).)*?</tr>", RegexOptions.Singleline)
-            If r.Value.Contains(">" & c.CourseIDNumber & "<") Then Return b.PostBack(grid, Target(New WebPage(grid.Url, r.Value), "lnkbtnEditCourse"))
-        Next
-        Throw New Xunit.Sdk.XunitException("No course " & c.CourseIDNumber & " in the course grid")
+        Return b.ClickInRow(b.Open(Mid), c.CourseIDNumber, "lnkbtnEditCourse")
     End Function
 
     ''' <summary>Edit Course, then "Questions and Files": the course's questions, answers, files and links.</summary>
     Private Shared Function OpenDetails(c As CoursesInfo, ByRef b As Browser) As WebPage
         Dim page = OpenCourse(c, b)
-        Return Click(b, page, "btnViewQuestionsFiles")
-    End Function
-
-    ''' <summary>The postback target of the n-th LinkButton (or tree, list, …) whose id ends in the given id.</summary>
-    Private Shared Function Target(page As WebPage, id As String, Optional nth As Integer = 0) As String
-        Dim found As New List(Of String)
-        For Each m As Match In Regex.Matches(page.Html, "__doPostBack\((?:&#39;|')([^&']+)(?:&#39;|')")
-            If (m.Groups(1).Value = id OrElse m.Groups(1).Value.EndsWith("$" & id)) AndAlso Not found.Contains(m.Groups(1).Value) Then found.Add(m.Groups(1).Value)
-        Next
-        If nth >= found.Count Then Throw New Xunit.Sdk.XunitException("No link " & id & " #" & nth & " on " & page.Url)
-        Return found(nth)
-    End Function
-
-    Private Shared Function Click(b As Browser, page As WebPage, id As String, Optional nth As Integer = 0,
-                                  Optional values As IDictionary(Of String, String) = Nothing) As WebPage
-        Return b.PostBack(page, Target(page, id, nth), "", values)
+        Return b.Click(page, "btnViewQuestionsFiles")
     End Function
 
     ''' <summary>Clicks the n-th image button whose id ends in the given id, as a browser posts it (name.x, name.y).</summary>
@@ -113,18 +91,12 @@ Public Class CourseContentTests
     Private Shared Function Upload(b As Browser, page As WebPage, button As String, values As IDictionary(Of String, String),
                                    fileName As String, content As Byte()) As WebPage
         Dim fields As New Dictionary(Of String, String)(values)
-        fields("__EVENTTARGET") = Target(page, button)
+        fields("__EVENTTARGET") = page.PostBackTarget(button)
         Return b.Upload(page, "FileUpload1", fileName, content, Nothing, fields)
     End Function
 
     Private Shared Function Bytes(text As String) As Byte()
         Return System.Text.Encoding.ASCII.GetBytes(text)
-    End Function
-
-    Private Shared Function Dict(ParamArray pairs As String()) As Dictionary(Of String, String)
-        Dim d As New Dictionary(Of String, String)
-        For i = 0 To pairs.Length - 1 Step 2 : d(pairs(i)) = pairs(i + 1) : Next
-        Return d
     End Function
 
     ''' <summary>The texts of a grid's links with the given id, in row order, joined by |.</summary>
@@ -134,10 +106,6 @@ Public Class CourseContentTests
 
     Private Shared Function Href(page As WebPage, id As String, nth As Integer) As String
         Return Net.WebUtility.HtmlDecode(Regex.Matches(page.Html, "<a id=""[^""]*_" & id & "_[^""]*""[^>]*href=""([^""]*)""")(nth).Groups(1).Value)
-    End Function
-
-    Private Shared Function Num(sql As String, ParamArray args As Object()) As Integer
-        Return CInt(Db.Scalar(sql, args))
     End Function
 
     Private Shared Function Str(sql As String, ParamArray args As Object()) As String
@@ -168,12 +136,12 @@ Public Class CourseContentTests
         ' The tree starts collapsed: the answers are there but hidden.
         Assert.DoesNotContain("display:block", t)
 
-        page = Click(b, page, "lnkbtnExpandAll")
+        page = b.Click(page, "lnkbtnExpandAll")
         Assert.Equal(2, Regex.Matches(tree(page), "display:block").Count)
-        page = Click(b, page, "lnkbtnCollapseAll")
+        page = b.Click(page, "lnkbtnCollapseAll")
         Assert.DoesNotContain("display:block", tree(page))
 
-        page = Click(b, page, "lnkbtnShowLegend")
+        page = b.Click(page, "lnkbtnShowLegend")
         Assert.Contains("Question with NO correct Answer yet", page.Text)
     End Sub
 
@@ -185,23 +153,23 @@ Public Class CourseContentTests
         Dim questions = Function() Str("SELECT GROUP_CONCAT(TestQuestionText ORDER BY TestQuestionNumber SEPARATOR '|') FROM EvroLorMLMS_TestQuestions WHERE _CourseID = @p0", c.CourseID)
         Dim list = Function(p As WebPage) Regex.Match(p.Html, "gvQuestionList.*?</table>", RegexOptions.Singleline).Value
 
-        page = Click(b, page, "lnkbtnAddNewQuestion")
+        page = b.Click(page, "lnkbtnAddNewQuestion")
         Assert.Contains("Add a New Question", page.Text)
-        page = Click(b, page, "btnAddUpdateQuestion", values:=Dict("txtQuestionText", "What is 2 + 2?", "chkStayAfterAdd", "on"))
+        page = b.Click(page, "btnAddUpdateQuestion", Values("txtQuestionText", "What is 2 + 2?", "chkStayAfterAdd", "on"))
         Assert.Contains("Question#1 added.", page.Text)
         page.Fields.Remove(page.Name("chkStayAfterAdd"))
-        page = Click(b, page, "btnAddUpdateQuestion", values:=Dict("txtQuestionText", "What is 3 + 3?"))
+        page = b.Click(page, "btnAddUpdateQuestion", Values("txtQuestionText", "What is 3 + 3?"))
         Assert.Contains("What is 3 + 3?", list(page))
         Assert.Equal("What is 2 + 2?|What is 3 + 3?", questions())
 
         ' Edit from the tree: the first question node opens the editor with its text.
-        page = b.PostBack(page, Target(page, "tvQuestions"), "sel|0")
+        page = b.PostBack(page, page.PostBackTarget("tvQuestions"), "sel|0")
         Assert.Contains("Update this Question", page.Text)
-        page = Click(b, page, "btnAddUpdateQuestion", values:=Dict("txtQuestionText", "What is two plus two?"))
+        page = b.Click(page, "btnAddUpdateQuestion", Values("txtQuestionText", "What is two plus two?"))
         Assert.Equal("What is two plus two?|What is 3 + 3?", questions())
 
         ' Move the second question up in the list, then delete the list's first one.
-        page = Click(b, page, "lnkbtnQuestionUp", 1)
+        page = b.Click(page, "lnkbtnQuestionUp", nth:=1)
         Assert.Equal("What is 3 + 3?|What is two plus two?", questions())
         page = ClickImage(b, page, "imgbtnQuestionDelete", 0)
         Assert.Equal("What is two plus two?", questions())
@@ -216,15 +184,15 @@ Public Class CourseContentTests
         Dim page = OpenDetails(c, b)
         Dim answers = Function() Str("SELECT GROUP_CONCAT(CONCAT(IF(IsCorrectAnswer, '*', ''), TestAnswerText) ORDER BY TestAnswerNumber SEPARATOR '|') FROM EvroLorMLMS_TestAnswers WHERE _TestQuestionID = @p0", q)
 
-        page = b.PostBack(page, Target(page, "tvQuestions"), "sel|0")
+        page = b.PostBack(page, page.PostBackTarget("tvQuestions"), "sel|0")
         Assert.Contains("no Correct Answer has yet been specified", page.Text)
-        page = Click(b, page, "btnAddUpdateAnswer")
+        page = b.Click(page, "btnAddUpdateAnswer")
         Assert.Contains("Add a New Answer", page.Text)
-        page = Click(b, page, "btnAddUpdateAnswer", values:=Dict("txtAnswer", "Red", "chkIsCorrectAnswer", "on", "chkStayAfterAdd", "on"))
+        page = b.Click(page, "btnAddUpdateAnswer", Values("txtAnswer", "Red", "chkIsCorrectAnswer", "on", "chkStayAfterAdd", "on"))
         Assert.Contains("Answer#1 added.", page.Text)
-        page = Click(b, page, "btnAddUpdateAnswer", values:=Dict("txtAnswer", "Green"))
+        page = b.Click(page, "btnAddUpdateAnswer", Values("txtAnswer", "Green"))
         page.Fields.Remove(page.Name("chkStayAfterAdd"))
-        page = Click(b, page, "btnAddUpdateAnswer", values:=Dict("txtAnswer", "Blue", "chkIsCorrectAnswer", "on"))
+        page = b.Click(page, "btnAddUpdateAnswer", Values("txtAnswer", "Blue", "chkIsCorrectAnswer", "on"))
         ' Back on the question editor; marking Blue correct cleared Red.
         Assert.Contains("Update this Question", page.Text)
         Assert.Equal("Red|Green|*Blue", answers())
@@ -232,11 +200,11 @@ Public Class CourseContentTests
         ' Edit Red from the answer list and mark it correct again: Blue is cleared.
         page = ClickImage(b, page, "imgbtnAnswerEdit", 0)
         Assert.Contains("Update this Answer", page.Text)
-        page = Click(b, page, "btnAddUpdateAnswer", values:=Dict("txtAnswer", "Red!", "chkIsCorrectAnswer", "on"))
+        page = b.Click(page, "btnAddUpdateAnswer", Values("txtAnswer", "Red!", "chkIsCorrectAnswer", "on"))
         Assert.Equal("*Red!|Green|Blue", answers())
 
         ' Move Green down, then delete Blue (now second).
-        page = Click(b, page, "lnkbtnAnswerDown", 1)
+        page = b.Click(page, "lnkbtnAnswerDown", nth:=1)
         Assert.Equal("*Red!|Blue|Green", answers())
         page = ClickImage(b, page, "imgbtnAnswerDelete", 1)
         Assert.Equal("*Red!|Green", answers())
@@ -249,16 +217,16 @@ Public Class CourseContentTests
         Dim b As Browser = Nothing
         Dim page = OpenDetails(c, b)
 
-        page = Click(b, page, "lnkbtnUploadCourseFile")
+        page = b.Click(page, "lnkbtnUploadCourseFile")
         Assert.Contains(".pdf, .TXT, .swf", page.Text)
-        page = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Lesson one", "txtFileDesc", "Read first"), "lesson1.pdf", Bytes("%PDF-1.4 lesson one"))
+        page = Upload(b, page, "btnUpload", Values("txtFileTitle", "Lesson one", "txtFileDesc", "Read first"), "lesson1.pdf", Bytes("%PDF-1.4 lesson one"))
         Assert.Contains("SysAdminManageCourseDetails", page.Url)
-        page = Click(b, page, "lnkbtnUploadCourseFile")
-        page = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Lesson two"), "Lesson2.TXT", Bytes("lesson two"))
+        page = b.Click(page, "lnkbtnUploadCourseFile")
+        page = Upload(b, page, "btnUpload", Values("txtFileTitle", "Lesson two"), "Lesson2.TXT", Bytes("lesson two"))
         ' An external address as a course file.
-        page = Click(b, page, "lnkbtnUploadCourseFile")
-        page = b.PostBack(page, page.Name("rbFileType") & "$1", "", Dict("rbFileType", "2"))
-        page = Click(b, page, "btnSaveURL", values:=Dict("txtFileTitle", "Reference", "txtExternalURL", "https://example.org/reference"))
+        page = b.Click(page, "lnkbtnUploadCourseFile")
+        page = b.PostBack(page, page.Name("rbFileType") & "$1", "", Values("rbFileType", "2"))
+        page = b.Click(page, "btnSaveURL", Values("txtFileTitle", "Reference", "txtExternalURL", "https://example.org/reference"))
         Assert.Equal("Lesson one|Lesson two|Reference", Links(page, "lnkCourseFile"))
         Assert.Equal("https://example.org/reference", Href(page, "lnkCourseFile", 2))
 
@@ -270,23 +238,23 @@ Public Class CourseContentTests
         Assert.Contains("%PDF-1.4 lesson one", b.Get("/" & link.TrimStart("/"c)).Html)
 
         ' Reorder and delete: Lesson two moves up, then the external one and Lesson one go.
-        page = Click(b, page, "lnkbtnCourseFileUp", 1)
+        page = b.Click(page, "lnkbtnCourseFileUp", nth:=1)
         Assert.Equal("Lesson two|Lesson one|Reference", Links(page, "lnkCourseFile"))
         page = ClickImage(b, page, "imgbtnCourseFileDelete", 2)
         page = ClickImage(b, page, "imgbtnCourseFileDelete", 1)
         Assert.Equal("Lesson two", Links(page, "lnkCourseFile"))
         Assert.False(File.Exists(Path.Combine(UploadFolder, stored)))
-        Assert.Equal(1, Num("SELECT COUNT(*) FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0", c.CourseID))
+        Assert.Equal(1, Db.ScalarInteger("SELECT COUNT(*) FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0", c.CourseID))
 
         ' Supplemental files: no choice of an address, same upload, reorder and delete.
-        page = Click(b, page, "lnkbtnUploadSupplementalCourseFile")
+        page = b.Click(page, "lnkbtnUploadSupplementalCourseFile")
         Assert.DoesNotContain("Link an External URL", page.Text)
-        page = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Glossary"), "glossary.txt", Bytes("glossary"))
-        page = Click(b, page, "lnkbtnUploadSupplementalCourseFile")
-        page = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Answers sheet"), "sheet.pdf", Bytes("%PDF sheet"))
+        page = Upload(b, page, "btnUpload", Values("txtFileTitle", "Glossary"), "glossary.txt", Bytes("glossary"))
+        page = b.Click(page, "lnkbtnUploadSupplementalCourseFile")
+        page = Upload(b, page, "btnUpload", Values("txtFileTitle", "Answers sheet"), "sheet.pdf", Bytes("%PDF sheet"))
         Assert.Equal("Glossary|Answers sheet", Links(page, "lnkCourseSuppFile"))
         Assert.Equal("glossary", b.Get("/" & Href(page, "lnkCourseSuppFile", 0).TrimStart("/"c)).Html)
-        page = Click(b, page, "lnkbtnSuppDown", 0)
+        page = b.Click(page, "lnkbtnSuppDown", nth:=0)
         Assert.Equal("Answers sheet|Glossary", Links(page, "lnkCourseSuppFile"))
         Dim glossary = Str("SELECT WebFileSystemFileName FROM EvroLorMLMS_CourseSuppFiles WHERE _CourseID = @p0 AND FileTitle = 'Glossary'", c.CourseID)
         page = ClickImage(b, page, "imgbtnSuppDelete", 1)
@@ -299,20 +267,20 @@ Public Class CourseContentTests
         Dim c = NewCourse()
         Dim b As Browser = Nothing
         Dim page = OpenDetails(c, b)
-        page = Click(b, page, "lnkbtnUploadCourseFile")
+        page = b.Click(page, "lnkbtnUploadCourseFile")
 
-        Dim refused = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Tool"), "tool.exe", Bytes("MZ"))
+        Dim refused = Upload(b, page, "btnUpload", Values("txtFileTitle", "Tool"), "tool.exe", Bytes("MZ"))
         Assert.Contains("FileUploader", refused.Url)
         Assert.Contains("has a file extension that is not permitted", refused.Text)
         ' A name that only contains an allowed extension is no allowed extension.
-        refused = Upload(b, refused, "btnUpload", Dict("txtFileTitle", "Tool"), "tool.pdf.exe", Bytes("MZ"))
+        refused = Upload(b, refused, "btnUpload", Values("txtFileTitle", "Tool"), "tool.pdf.exe", Bytes("MZ"))
         Assert.Contains("not permitted", refused.Text)
 
-        refused = Upload(b, refused, "btnUpload", Dict("txtFileTitle", "Film", "txtPlayerWidth", "640"), "film.swf", Bytes("FWS"))
+        refused = Upload(b, refused, "btnUpload", Values("txtFileTitle", "Film", "txtPlayerWidth", "640"), "film.swf", Bytes("FWS"))
         Assert.Contains("you must provide a width and height", refused.Text)
-        Assert.Equal(0, Num("SELECT COUNT(*) FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0", c.CourseID))
+        Assert.Equal(0, Db.ScalarInteger("SELECT COUNT(*) FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0", c.CourseID))
 
-        page = Upload(b, refused, "btnUpload", Dict("txtFileTitle", "Film", "txtPlayerWidth", "640", "txtPlayerHeight", "480"), "film.swf", Bytes("FWS"))
+        page = Upload(b, refused, "btnUpload", Values("txtFileTitle", "Film", "txtPlayerWidth", "640", "txtPlayerHeight", "480"), "film.swf", Bytes("FWS"))
         Assert.Contains("SysAdminManageCourseDetails", page.Url)
         Assert.Equal("640x480", Str("SELECT CONCAT(PlayerWidth, 'x', PlayerHeight) FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0", c.CourseID))
     End Sub
@@ -323,18 +291,18 @@ Public Class CourseContentTests
         Dim b As Browser = Nothing
         Dim page = OpenDetails(c, b)
 
-        page = Click(b, page, "lnkbtnAddLink")
+        page = b.Click(page, "lnkbtnAddLink")
         Assert.Contains("Add a New Course Link", page.Text)
-        page = Click(b, page, "btnAddUpdate", values:=Dict("txtLinkTitle", "Atlas", "txtLinkURL", "https://example.org/atlas", "chkStayAfterAdd", "on"))
+        page = b.Click(page, "btnAddUpdate", Values("txtLinkTitle", "Atlas", "txtLinkURL", "https://example.org/atlas", "chkStayAfterAdd", "on"))
         Assert.Contains("Course Link [Atlas] added.", page.Text)
         page.Fields.Remove(page.Name("chkStayAfterAdd"))
-        page = Click(b, page, "btnAddUpdate", values:=Dict("txtLinkTitle", "Globe", "txtLinkURL", "https://example.org/globe", "txtLinkDesc", "A round map"))
+        page = b.Click(page, "btnAddUpdate", Values("txtLinkTitle", "Globe", "txtLinkURL", "https://example.org/globe", "txtLinkDesc", "A round map"))
         Assert.Contains("SysAdminManageCourseDetails", page.Url)
         Assert.Equal("Atlas|Globe", Links(page, "lnkCourseLink"))
         Assert.Equal("https://example.org/globe", Href(page, "lnkCourseLink", 1))
         Assert.Contains("A round map", page.Text)
 
-        page = Click(b, page, "lnkbtnLinkUp", 1)
+        page = b.Click(page, "lnkbtnLinkUp", nth:=1)
         Assert.Equal("Globe|Atlas", Links(page, "lnkCourseLink"))
         Assert.Equal("Globe,Atlas", Str("SELECT GROUP_CONCAT(LinkTitle ORDER BY LinkNumber) FROM EvroLorMLMS_CourseLinks WHERE _CourseID = @p0", c.CourseID))
         page = ClickImage(b, page, "imgbtnLinkDelete", 0)
@@ -359,16 +327,16 @@ Public Class CourseContentTests
         Assert.Empty(ImageNames(page, "imgbtnCourseFileDelete"))
         Assert.Empty(ImageNames(page, "imgbtnQuestionDelete"))
 
-        Dim question = b.PostBack(page, Target(page, "tvQuestions"), "sel|0")
+        Dim question = b.PostBack(page, page.PostBackTarget("tvQuestions"), "sel|0")
         Assert.Contains("View Question", question.Text)
         Assert.Matches("id=""[^""]*_btnAddUpdateQuestion"" class=""aspNetDisabled""", question.Html)
         Assert.Matches("id=""[^""]*_btnAddUpdateAnswer"" class=""aspNetDisabled""", question.Html)
         Assert.Empty(ImageNames(question, "imgbtnAnswerDelete"))
 
-        Dim answer = b.PostBack(page, Target(page, "tvQuestions"), "sel|0_0")
+        Dim answer = b.PostBack(page, page.PostBackTarget("tvQuestions"), "sel|0_0")
         Assert.Contains("View this Answer", answer.Text)
         Assert.Matches("readonly=""ReadOnly""[^>]*_txtAnswer", answer.Html)
-        Assert.Equal(1, Num("SELECT COUNT(*) FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0", c.CourseID))
+        Assert.Equal(1, Db.ScalarInteger("SELECT COUNT(*) FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0", c.CourseID))
     End Sub
 
     <Fact>
@@ -382,17 +350,17 @@ Public Class CourseContentTests
         Assert.Contains("You must provide at least ONE Course File as well as the Course Questions and Answers", page.Text)
 
         ' A file alone is not enough while the test is required.
-        page = Click(b, Click(b, page, "btnViewQuestionsFiles"), "lnkbtnUploadCourseFile")
-        page = Upload(b, page, "btnUpload", Dict("txtFileTitle", "Only file"), "only.pdf", Bytes("%PDF only"))
-        page = Click(b, page, "btnReturn")
+        page = b.Click(b.Click(page, "btnViewQuestionsFiles"), "lnkbtnUploadCourseFile")
+        page = Upload(b, page, "btnUpload", Values("txtFileTitle", "Only file"), "only.pdf", Bytes("%PDF only"))
+        page = b.Click(page, "btnReturn")
         Assert.Contains("ctl=SysAdminManageCourse&", page.Url & "&")
         Assert.Contains("disabled", activeBox(page))
 
         ' A question with an answer: the box opens, and saving it makes the course active.
         NewQuestion(c.CourseID, 1, "Ready?", "*Yes")
-        page = Click(b, Click(b, page, "btnViewQuestionsFiles"), "btnReturn")
+        page = b.Click(b.Click(page, "btnViewQuestionsFiles"), "btnReturn")
         Assert.DoesNotContain("disabled", activeBox(page))
-        page = Click(b, page, "btnSave", values:=Dict("chkIsActive", "on"))
+        page = b.Click(page, "btnSave", Values("chkIsActive", "on"))
         Assert.Contains("Course Updated", page.Text)
         Assert.True(CBool(Db.Scalar("SELECT IsActive FROM EvroLorMLMS_Courses WHERE CourseID = @p0", c.CourseID)))
 

@@ -74,6 +74,18 @@ Public Class WebPage
         Return False
     End Function
 
+    ''' <summary>The postback target (full UniqueID) of the n-th control whose id ends in the given id: a LinkButton, grid
+    ''' command or AutoPostBack control as its script names it (__doPostBack('…'), or WebForm_PostBackOptions("…") for a
+    ''' desktop browser; plain or HTML-encoded), or a button or image button by its form name.</summary>
+    Public Function PostBackTarget(id As String, Optional nth As Integer = 0) As String
+        Dim found As New List(Of String)
+        For Each m As Match In Regex.Matches(WebUtility.HtmlDecode(Html), "['""]([\w$]*\$" & Regex.Escape(id) & ")\\?['""]")
+            If Not found.Contains(m.Groups(1).Value) Then found.Add(m.Groups(1).Value)
+        Next
+        If nth >= found.Count Then Throw New Xunit.Sdk.XunitException("No postback target " & id & " #" & nth & " on " & Url)
+        Return found(nth)
+    End Function
+
     ''' <summary>The text of the page without tags, for looking up what the user reads.</summary>
     Public ReadOnly Property Text As String
         Get
@@ -88,12 +100,19 @@ End Class
 Public Class Browser
     Public Shared ReadOnly BaseUrl As String = If(Environment.GetEnvironmentVariable("MLMS_BASE_URL"), "http://127.0.0.1:8080")
     Private ReadOnly _cookies As New CookieContainer
-    Private ReadOnly _client As HttpClient
+    Private ReadOnly _client, _clientWithoutRedirect As HttpClient
 
     Public Sub New(Optional userName As String = Nothing)
         _client = New HttpClient(New HttpClientHandler With {.CookieContainer = _cookies, .AllowAutoRedirect = True})
         _client.Timeout = TimeSpan.FromMinutes(3)
+        _clientWithoutRedirect = New HttpClient(New HttpClientHandler With {.CookieContainer = _cookies, .AllowAutoRedirect = False})
+        _clientWithoutRedirect.Timeout = TimeSpan.FromMinutes(3)
         If userName IsNot Nothing Then [Get]("/SignIn.aspx?user=" & userName)
+    End Sub
+
+    ''' <summary>Puts a user of the stand-in into a role, as its sign-in page does.</summary>
+    Public Shared Sub AddToRole(userName As String, role As String)
+        Call New Browser().Get("/SignIn.aspx?roleuser=" & userName & "&role=" & Uri.EscapeDataString(role))
     End Sub
 
     Private Function Read(resp As HttpResponseMessage) As WebPage
@@ -120,9 +139,15 @@ Public Class Browser
         Return Read(_client.GetAsync(If(path.StartsWith("http"), path, BaseUrl & path)).Result)
     End Function
 
-    ''' <summary>Opens the module control with the given key.</summary>
-    Public Function Open(Optional key As String = "", Optional query As String = "") As WebPage
-        Return [Get]("/Default.aspx?tabid=1&mid=1" & If(key = "", "", "&ctl=" & key) & query)
+    ''' <summary>What the site answers at a path as it is (status, headers such as a redirect's Location, content):
+    ''' a redirect is not followed and any status is returned.</summary>
+    Public Function GetWithoutRedirect(path As String) As HttpResponseMessage
+        Return _clientWithoutRedirect.GetAsync(If(path.StartsWith("http"), path, BaseUrl & path)).Result
+    End Function
+
+    ''' <summary>Opens a module instance: its dashboard, or the control with the given key, as the site's links do.</summary>
+    Public Function Open(moduleId As Integer, Optional key As String = "", Optional query As String = "") As WebPage
+        Return [Get]("/Default.aspx?tabid=1&mid=" & moduleId & If(key = "", "", "&ctl=" & key) & query)
     End Function
 
     ''' <summary>Posts the page's form back with the given values set (ids or full names) and the button clicked.</summary>
@@ -166,7 +191,31 @@ Public Class Browser
         v("__EVENTARGUMENT") = argument
         Return Post(page, Nothing, v)
     End Function
+
+    ''' <summary>Clicks the n-th LinkButton, button or AutoPostBack control whose id ends in the given id (see WebPage.PostBackTarget).</summary>
+    Public Function Click(page As WebPage, id As String, Optional values As IDictionary(Of String, String) = Nothing,
+                          Optional nth As Integer = 0) As WebPage
+        Return PostBack(page, page.PostBackTarget(id, nth), "", values)
+    End Function
+
+    ''' <summary>Clicks the control id in the grid row that shows the cell text.</summary>
+    Public Function ClickInRow(page As WebPage, cellText As String, id As String) As WebPage
+        For Each r As Match In Regex.Matches(page.Html, "<tr\b(?:(?!<tr\b).)*?</tr>", RegexOptions.Singleline)
+            If r.Value.Contains(">" & cellText & "<") Then Return PostBack(page, New WebPage(page.Url, r.Value).PostBackTarget(id))
+        Next
+        Throw New Xunit.Sdk.XunitException("No row " & cellText & " on " & page.Url)
+    End Function
 End Class
+
+''' <summary>Values for a form, as Browser.Post, PostBack and Click take them.</summary>
+Public Module FormValues
+    ''' <summary>The values from pairs of field ids (or full names) and values, e.g. Values("txtName", "Ann", "chkActive", "on").</summary>
+    Public Function Values(ParamArray idsAndValues As String()) As Dictionary(Of String, String)
+        Dim d As New Dictionary(Of String, String)
+        For i = 0 To idsAndValues.Length - 1 Step 2 : d(idsAndValues(i)) = idsAndValues(i + 1) : Next
+        Return d
+    End Function
+End Module
 
 ''' <summary>The site's database, for setting up and checking what the jobs store.</summary>
 Public Module Db
@@ -196,4 +245,35 @@ Public Module Db
             Return Command(cn, sql, args).ExecuteNonQuery()
         End Using
     End Function
+
+    ''' <summary>Scalar read as an Integer, e.g. a count or an id.</summary>
+    Public Function ScalarInteger(sql As String, ParamArray args As Object()) As Integer
+        Return CInt(Scalar(sql, args))
+    End Function
+
+    ''' <summary>Inserts a row of the real schema (column names and values in turn, values bound as @p0…) and returns its new id.</summary>
+    Public Function Insert(table As String, ParamArray namesAndValues As Object()) As Integer
+        Dim names As New List(Of String), values As New List(Of Object)
+        For i = 0 To namesAndValues.Length - 1 Step 2
+            names.Add(CStr(namesAndValues(i))) : values.Add(namesAndValues(i + 1))
+        Next
+        Dim params = Enumerable.Range(0, names.Count).Select(Function(n) "@p" & n)
+        Return CInt(Scalar("INSERT INTO " & table & " (" & String.Join(", ", names) & ") VALUES (" &
+                           String.Join(", ", params) & "); SELECT LAST_INSERT_ID()", values.ToArray()))
+    End Function
+
+    ''' <summary>A user in the stand-in's Users table (e-mail userName@example.com), made unless one of that name is
+    ''' there already; returns its UserID. Roles: Browser.AddToRole.</summary>
+    Public Function EnsureUser(userName As String, displayName As String, Optional firstName As String = Nothing,
+                               Optional lastName As String = Nothing) As Integer
+        Execute("INSERT IGNORE INTO Users (Username, FirstName, LastName, DisplayName, Email, IsSuperUser, CreatedOnDate) " &
+                "VALUES (@p0, @p1, @p2, @p3, @p4, 0, NOW())", userName, firstName, lastName, displayName, userName & "@example.com")
+        Return ScalarInteger("SELECT UserID FROM Users WHERE Username = @p0", userName)
+    End Function
+
+    ''' <summary>Writes a setting of a tab module, as the module's settings screens store it.</summary>
+    Public Sub SetSetting(tabModuleId As Integer, name As String, value As String)
+        Execute("INSERT INTO TabModuleSettings (TabModuleID, SettingName, SettingValue) VALUES (@p0, @p1, @p2) " &
+                "ON DUPLICATE KEY UPDATE SettingValue = @p2", tabModuleId, name, value)
+    End Sub
 End Module

@@ -4,7 +4,7 @@ Imports World = EvroLor.Modules.MightyLMS.Tests.StudentTests.World
 
 ''' <summary>
 ''' Issue 9: a student registered for an active course views it, takes its test, sees the results (and the mail),
-''' evaluates it and retakes it when failed, driven through the running site. Data comes from StudentTests.Insert
+''' evaluates it and retakes it when failed, driven through the running site. Data comes from Db.Insert
 ''' and StudentTests.World (a new user in a module of their own).
 ''' </summary>
 Public Class StudentCourseTests
@@ -14,22 +14,22 @@ Public Class StudentCourseTests
                                       Optional evaluationId As Integer = 0, Optional criteriaTypeId As Integer = 0, Optional criteriaValue As Integer = 1) As Integer
         Dim courseId = w.NewCourse(number, evaluationId:=evaluationId, criteriaTypeId:=criteriaTypeId, criteriaValue:=criteriaValue, toAsk:=toAsk)
         For n = 1 To questions
-            Dim q = StudentTests.Insert("EvroLorMLMS_TestQuestions", "_CourseID", courseId, "TestQuestionNumber", n, "TestQuestionText", number & " Q" & n, "DisplayOrder", n)
-            StudentTests.Insert("EvroLorMLMS_TestAnswers", "_TestQuestionID", q, "TestAnswerNumber", 1, "TestAnswerText", "Right " & n, "DisplayOrder", 1, "IsCorrectAnswer", 1)
-            StudentTests.Insert("EvroLorMLMS_TestAnswers", "_TestQuestionID", q, "TestAnswerNumber", 2, "TestAnswerText", "Wrong " & n, "DisplayOrder", 2, "IsCorrectAnswer", 0)
+            Dim q = Db.Insert("EvroLorMLMS_TestQuestions", "_CourseID", courseId, "TestQuestionNumber", n, "TestQuestionText", number & " Q" & n, "DisplayOrder", n)
+            Db.Insert("EvroLorMLMS_TestAnswers", "_TestQuestionID", q, "TestAnswerNumber", 1, "TestAnswerText", "Right " & n, "DisplayOrder", 1, "IsCorrectAnswer", 1)
+            Db.Insert("EvroLorMLMS_TestAnswers", "_TestQuestionID", q, "TestAnswerNumber", 2, "TestAnswerText", "Wrong " & n, "DisplayOrder", 2, "IsCorrectAnswer", 0)
         Next
         Return courseId
     End Function
 
     ''' <summary>An evaluation with two questions and a three-step scale.</summary>
     Private Shared Function NewEvaluation(w As World) As Integer
-        Dim e = StudentTests.Insert("EvroLorMLMS_Evaluations", "_ModuleID", w.ModuleId, "EvalName", "Eval " & w.UserName, "IsDefault", 1)
+        Dim e = Db.Insert("EvroLorMLMS_Evaluations", "_ModuleID", w.ModuleId, "EvalName", "Eval " & w.UserName, "IsDefault", 1)
         For n = 1 To 2
-            StudentTests.Insert("EvroLorMLMS_EvalQuestions", "_EvaluationID", e, "EvalQuestionNumber", n, "EvalQuestionText", "Rate point " & n, "DisplayOrder", n)
+            Db.Insert("EvroLorMLMS_EvalQuestions", "_EvaluationID", e, "EvalQuestionNumber", n, "EvalQuestionText", "Rate point " & n, "DisplayOrder", n)
         Next
         Dim scale = {"Poor", "Good", "Excellent"}
         For n = 0 To 2
-            StudentTests.Insert("EvroLorMLMS_EvalScaleValues", "_EvaluationID", e, "ScaleDisplay", scale(n), "ScaleValue", n + 1, "DisplayOrder", n + 1)
+            Db.Insert("EvroLorMLMS_EvalScaleValues", "_EvaluationID", e, "ScaleDisplay", scale(n), "ScaleValue", n + 1, "DisplayOrder", n + 1)
         Next
         Return e
     End Function
@@ -38,7 +38,7 @@ Public Class StudentCourseTests
     Private Shared Function StartTest(w As World, number As String) As WebPage
         Dim d = w.Open("StudentDashboard")
         Dim p = w.Browser.PostBack(d, w.RowTarget(d, "gvMyActiveCourse", number, "imgbtnResume"))
-        If p.Url.Contains("ctl=StudentViewCourse") Then p = w.Browser.PostBack(p, w.Id("btnTakeTest"), "", New Dictionary(Of String, String) From {{"hfHasClickedCourse", "true"}})
+        If p.Url.Contains("ctl=StudentViewCourse") Then p = w.Browser.PostBack(p, w.Id("btnTakeTest"), "", Values("hfHasClickedCourse", "true"))
         Assert.Contains("ctl=StudentTest", p.Url)
         Return p
     End Function
@@ -52,7 +52,7 @@ Public Class StudentCourseTests
     ''' <summary>Chooses the right or the wrong answer and submits it; after a wrong one, moves on to the next question.</summary>
     Private Shared Function Answer(w As World, p As WebPage, right As Boolean) As WebPage
         Dim o = Options(p).First(Function(x) x(2).StartsWith(If(right, "Right", "Wrong")))
-        p = w.Browser.Post(p, "btnSubmit", New Dictionary(Of String, String) From {{o(0), o(1)}})
+        p = w.Browser.Post(p, "btnSubmit", Values(o(0), o(1)))
         If Not right Then p = w.Browser.Post(p, "btnSubmit")
         Return p
     End Function
@@ -71,10 +71,10 @@ Public Class StudentCourseTests
         Dim lesson = w.UserName & "-lesson.txt", extra = w.UserName & "-extra.txt"
         File.WriteAllText(Path.Combine(folder, lesson), "lesson text")
         File.WriteAllText(Path.Combine(folder, extra), "extra text")
-        StudentTests.Insert("EvroLorMLMS_CourseFiles", "_CourseID", courseId, "FileNumber", 1, "FileTitle", "Lesson file", "IsExternalURL", 0, "WebFileSystemFileName", lesson)
-        StudentTests.Insert("EvroLorMLMS_CourseFiles", "_CourseID", courseId, "FileNumber", 2, "FileTitle", "Lesson video", "IsExternalURL", 1, "ExternalURL", "http://example.com/video")
-        StudentTests.Insert("EvroLorMLMS_CourseSuppFiles", "_CourseID", courseId, "FileNumber", 1, "FileTitle", "Extra reading", "WebFileSystemFileName", extra)
-        StudentTests.Insert("EvroLorMLMS_CourseLinks", "_ModuleID", w.ModuleId, "_CourseID", courseId, "LinkNumber", 1, "LinkTitle", "Guideline", "LinkURL", "http://example.com/guide")
+        Db.Insert("EvroLorMLMS_CourseFiles", "_CourseID", courseId, "FileNumber", 1, "FileTitle", "Lesson file", "IsExternalURL", 0, "WebFileSystemFileName", lesson)
+        Db.Insert("EvroLorMLMS_CourseFiles", "_CourseID", courseId, "FileNumber", 2, "FileTitle", "Lesson video", "IsExternalURL", 1, "ExternalURL", "http://example.com/video")
+        Db.Insert("EvroLorMLMS_CourseSuppFiles", "_CourseID", courseId, "FileNumber", 1, "FileTitle", "Extra reading", "WebFileSystemFileName", extra)
+        Db.Insert("EvroLorMLMS_CourseLinks", "_ModuleID", w.ModuleId, "_CourseID", courseId, "LinkNumber", 1, "LinkTitle", "Guideline", "LinkURL", "http://example.com/guide")
         Dim enrolment = w.Enrol(courseId, False, False, False)
         Dim d = w.Open("StudentDashboard")
         Dim p = w.Browser.PostBack(d, w.RowTarget(d, "gvMyActiveCourse", "VIEW-1", "imgbtnResume"))
@@ -88,7 +88,7 @@ Public Class StudentCourseTests
         ' The module requires the course viewed before the test (the default).
         Dim refused = w.Browser.PostBack(p, w.Id("btnTakeTest"))
         Assert.Contains("You must view the course files before proceeding.", refused.Text)
-        Dim viewed = New Dictionary(Of String, String) From {{"chkCourseCompleted", "on"}, {"hfHasClickedCourse", "true"}}
+        Dim viewed = Values("chkCourseCompleted", "on", "hfHasClickedCourse", "true")
         p = w.Browser.PostBack(p, w.Id("chkCourseCompleted"), "", viewed)
         Assert.Contains("You have successfully completed viewing of the course files.", p.Text)
         Assert.Equal("1", Db.Scalar("SELECT CONCAT(IsSignedCompleted) FROM EvroLorMLMS_CourseStudents WHERE CourseStudentID = @p0", enrolment))
@@ -105,7 +105,7 @@ Public Class StudentCourseTests
         Assert.Matches("^Question 1 of 2 ASK-1 Q[123]$", first)
         Assert.Equal(2, Options(p).Count)
         Dim wrong = Options(p).First(Function(x) x(2).StartsWith("Wrong"))
-        p = w.Browser.Post(p, "btnSubmit", New Dictionary(Of String, String) From {{wrong(0), wrong(1)}})
+        p = w.Browser.Post(p, "btnSubmit", Values(wrong(0), wrong(1)))
         Assert.Contains("You answered incorrectly...", p.Text)
         Assert.Contains("The CORRECT answer is:", p.Text)
         Assert.Matches("disabled=""disabled"" value=""\d+"" checked=""checked""[^>]*>\s*<label[^>]*>Right", p.Html)
@@ -206,7 +206,7 @@ Public Class StudentCourseTests
         Dim scales = Regex.Matches(p.Html, "type=""radio"" name=""([^""]*optlstAnswers_eqid\d+)"" value=""(\d+)""").Cast(Of Match)().ToList()
         Dim lists = scales.Select(Function(m) m.Groups(1).Value).Distinct().ToList()
         Assert.Equal(2, lists.Count)
-        Dim incomplete = w.Browser.PostBack(p, w.Id("btnSubmitEval"), "", New Dictionary(Of String, String) From {{lists(0), scales(0).Groups(2).Value}})
+        Dim incomplete = w.Browser.PostBack(p, w.Id("btnSubmitEval"), "", Values(lists(0), scales(0).Groups(2).Value))
         Assert.Contains("Please Answer ALL Questions.", incomplete.Text)
         Dim all = lists.ToDictionary(Function(l) l, Function(l) scales.Last(Function(m) m.Groups(1).Value = l).Groups(2).Value)
         p = w.Browser.PostBack(p, w.Id("btnSubmitEval"), "", all)
@@ -242,7 +242,7 @@ Public Class StudentCourseTests
         Dim p = w.Browser.PostBack(d, w.RowTarget(d, "gvMyActiveCourse", "RTK-1", "imgbtnResume"))
         Assert.Contains("ctl=StudentViewCourse", p.Url)
         Assert.Equal("0|0|0", Db.Scalar("SELECT CONCAT_WS('|', IsSignedCompleted, IsTestCompleted, HasPassed) FROM EvroLorMLMS_CourseStudents WHERE CourseStudentID = @p0", enrolment))
-        p = w.Browser.PostBack(p, w.Id("btnTakeTest"), "", New Dictionary(Of String, String) From {{"hfHasClickedCourse", "true"}})
+        p = w.Browser.PostBack(p, w.Id("btnTakeTest"), "", Values("hfHasClickedCourse", "true"))
         Assert.Matches("^Question 1 of 1 RTK-1 Q1$", Question(p))
         Assert.Equal(0L, Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_StudentTestAnswers WHERE _CourseStudentID = @p0", enrolment))
         Assert.Contains("Result: PASSED", Answer(w, p, True).Text)

@@ -1,6 +1,5 @@
 Imports System.Globalization
 Imports System.IO
-Imports System.Net.Http
 Imports System.Text.RegularExpressions
 
 ''' <summary>
@@ -12,17 +11,6 @@ Imports System.Text.RegularExpressions
 Public Class StudentTests
 
     Friend Shared ReadOnly US As CultureInfo = CultureInfo.GetCultureInfo("en-US")
-
-    ''' <summary>The one data helper: inserts a row of the real schema (values bound as @p0…) and returns its new id.</summary>
-    Friend Shared Function Insert(table As String, ParamArray namesAndValues As Object()) As Integer
-        Dim names As New List(Of String), values As New List(Of Object)
-        For i = 0 To namesAndValues.Length - 1 Step 2
-            names.Add(CStr(namesAndValues(i))) : values.Add(namesAndValues(i + 1))
-        Next
-        Dim params = Enumerable.Range(0, names.Count).Select(Function(n) "@p" & n)
-        Return CInt(Db.Scalar("INSERT INTO " & table & " (" & String.Join(", ", names) & ") VALUES (" &
-                              String.Join(", ", params) & "); SELECT LAST_INSERT_ID()", values.ToArray()))
-    End Function
 
     ''' <summary>A new registered user signed in, a module of their own opened once (its first opening seeds roles and
     ''' lookup lists), a profession, a facility of the "Primary" and one of the "Other" type, a course administrator.</summary>
@@ -36,24 +24,23 @@ Public Class StudentTests
         Public Sub New()
             Dim tag = Guid.NewGuid().ToString("N").Substring(0, 10)
             UserName = "m8s" & tag
-            UserId = Insert("Users", "Username", UserName, "FirstName", "Stu", "LastName", tag, "DisplayName", "Stu " & tag,
-                            "Email", UserName & "@example.com", "IsSuperUser", 0)
-            Insert("UserRoles", "UserID", UserId, "RoleID", Db.Scalar("SELECT RoleID FROM Roles WHERE PortalID = 0 AND RoleName = 'Registered Users'"))
+            UserId = Db.EnsureUser(UserName, "Stu " & tag, "Stu", tag)
+            Db.Insert("UserRoles", "UserID", UserId, "RoleID", Db.Scalar("SELECT RoleID FROM Roles WHERE PortalID = 0 AND RoleName = 'Registered Users'"))
             AdminEmail = "m8a" & tag & "@example.com"
-            AdminId = Insert("Users", "Username", "m8a" & tag, "DisplayName", "Admin " & tag, "Email", AdminEmail, "IsSuperUser", 0)
+            AdminId = Db.EnsureUser("m8a" & tag, "Admin " & tag)
             ModuleId = 80000000 + UserId
             Browser = New Browser(UserName)
             FirstPage = Open("")
-            ProfessionId = Insert("EvroLorMLMS_Professions", "_ModuleID", ModuleId, "ProfessionName", "Nurse " & tag, "IsMisc1Required", 1)
-            FacilityId = Insert("EvroLorMLMS_Facilities", "_ModuleID", ModuleId, "FacilityName", "General " & tag, "_FacilityTypeID",
+            ProfessionId = Db.Insert("EvroLorMLMS_Professions", "_ModuleID", ModuleId, "ProfessionName", "Nurse " & tag, "IsMisc1Required", 1)
+            FacilityId = Db.Insert("EvroLorMLMS_Facilities", "_ModuleID", ModuleId, "FacilityName", "General " & tag, "_FacilityTypeID",
                                 Db.Scalar("SELECT MIN(FacilityTypeID) FROM EvroLorMLMS_FacilityTypes WHERE _ModuleID = @p0 AND IsOther = 0 AND IsAffiliate = 0", ModuleId))
-            OtherFacilityId = Insert("EvroLorMLMS_Facilities", "_ModuleID", ModuleId, "FacilityName", "Elsewhere " & tag, "_FacilityTypeID",
+            OtherFacilityId = Db.Insert("EvroLorMLMS_Facilities", "_ModuleID", ModuleId, "FacilityName", "Elsewhere " & tag, "_FacilityTypeID",
                                 Db.Scalar("SELECT MIN(FacilityTypeID) FROM EvroLorMLMS_FacilityTypes WHERE _ModuleID = @p0 AND IsOther = 1", ModuleId))
             CourseTypeId = CInt(Db.Scalar("SELECT MIN(CourseTypeID) FROM EvroLorMLMS_CourseTypes WHERE _ModuleID = @p0", ModuleId))
         End Sub
 
         Public Function Open(key As String) As WebPage
-            Return Browser.Get("/Default.aspx?tabid=1&mid=" & ModuleId & If(key = "", "", "&ctl=" & key))
+            Return Browser.Open(ModuleId, key)
         End Function
 
         ''' <summary>The postback target (UniqueID) of a control of the module, e.g. "lbSubmit" or "StudentAccount1$lnkEditMyAccount".</summary>
@@ -78,21 +65,21 @@ Public Class StudentTests
         End Function
 
         Public Sub SetSetting(name As String, value As String)
-            Db.Execute("REPLACE INTO TabModuleSettings (TabModuleID, SettingName, SettingValue) VALUES (@p0, @p1, @p2)", ModuleId, name, value)
+            Db.SetSetting(ModuleId, name, value)
         End Sub
 
         ''' <summary>A student record and the Students role, as a created profile leaves them.</summary>
         Public Sub MakeStudent()
-            StudentId = Insert("EvroLorMLMS_Students", "_ModuleID", ModuleId, "_UserID", UserId, "_FacilityID", FacilityId, "_ProfessionID", ProfessionId,
+            StudentId = Db.Insert("EvroLorMLMS_Students", "_ModuleID", ModuleId, "_UserID", UserId, "_FacilityID", FacilityId, "_ProfessionID", ProfessionId,
                                "Address1", "1 Test Road", "City", "Testville", "State", "Texas", "Country", "United States", "Zip", "1", "Phone", "2", "IsActive", 1)
-            Insert("UserRoles", "UserID", UserId, "RoleID", Db.Scalar("SELECT RoleID FROM Roles WHERE PortalID = 0 AND RoleName = 'MightyLMS Students'"))
+            Db.Insert("UserRoles", "UserID", UserId, "RoleID", Db.Scalar("SELECT RoleID FROM Roles WHERE PortalID = 0 AND RoleName = 'MightyLMS Students'"))
         End Sub
 
         Public Function NewCourse(number As String, Optional active As Boolean = True, Optional retired As Boolean = False, Optional ceus As Single = 1.5F,
                                   Optional evaluationId As Integer = 0, Optional criteriaTypeId As Integer = 0, Optional criteriaValue As Integer = 1,
                                   Optional toAsk As Integer = 2) As Integer
             If criteriaTypeId = 0 Then criteriaTypeId = CInt(Db.Scalar("SELECT MAX(PassCriteriaTypeID) FROM EvroLorMLMS_PassCriteriaTypes WHERE _ModuleID = @p0", ModuleId))
-            Return Insert("EvroLorMLMS_Courses", "_ModuleID", ModuleId, "_CourseTypeID", CourseTypeId, "_EvaluationID", evaluationId, "_CourseAdminID", AdminId,
+            Return Db.Insert("EvroLorMLMS_Courses", "_ModuleID", ModuleId, "_CourseTypeID", CourseTypeId, "_EvaluationID", evaluationId, "_CourseAdminID", AdminId,
                           "CEUs", ceus, "CourseName", "Course " & number, "CourseIDNumber", number, "CourseDesc", "About " & number, "MaxAttendees", 0,
                           "NumQuestionsToAsk", toAsk, "IsTestRequired", 1, "IsEvaluationRequired", If(evaluationId > 0, 1, 0),
                           "_PassCriteriaTypeID", criteriaTypeId, "PassCriteriaValue", criteriaValue, "IsRetired", If(retired, 1, 0), "IsActive", If(active, 1, 0),
@@ -100,7 +87,7 @@ Public Class StudentTests
         End Function
 
         Public Function Enrol(courseId As Integer, testDone As Boolean, passed As Boolean, evalDone As Boolean, Optional completed As Date = Nothing) As Integer
-            Return Insert("EvroLorMLMS_CourseStudents", "_CourseID", courseId, "_StudentID", StudentId, "DateStarted", Date.Now.ToString(US),
+            Return Db.Insert("EvroLorMLMS_CourseStudents", "_CourseID", courseId, "_StudentID", StudentId, "DateStarted", Date.Now.ToString(US),
                           "DateCompleted", If(completed = Nothing, Nothing, completed.ToString(US)), "IsSignedCompleted", If(testDone, 1, 0),
                           "IsTestCompleted", If(testDone, 1, 0), "IsEvalCompleted", If(evalDone, 1, 0), "HasPassed", If(passed, 1, 0))
         End Function
@@ -119,12 +106,6 @@ Public Class StudentTests
             Return found
         End Function
     End Class
-
-    Private Shared Function Values(ParamArray pairs As String()) As Dictionary(Of String, String)
-        Dim d As New Dictionary(Of String, String)
-        For i = 0 To pairs.Length - 1 Step 2 : d(pairs(i)) = pairs(i + 1) : Next
-        Return d
-    End Function
 
     ''' <summary>Fills and sends the profile form as a new user does: United States / Texas, the "other" facility,
     ''' the extra field the module names "License number".</summary>
@@ -182,26 +163,20 @@ Public Class StudentTests
         ' Create link runs before it posts, and the profession decides whether its extra field is required.
         Dim w As New World()
         w.SetSetting("MightyLmsStudentProfileMisc1", "License number")
-        Dim notRequired = Insert("EvroLorMLMS_Professions", "_ModuleID", w.ModuleId, "ProfessionName", "Porter", "IsMisc1Required", 0)
-        Using http As New HttpClient(New HttpClientHandler With {.CookieContainer = New Net.CookieContainer()})
-            http.DefaultRequestHeaders.UserAgent.ParseAdd("Mozilla/5.0 (X11; Linux x86_64; rv:128.0) Gecko/20100101 Firefox/128.0")
-            http.GetAsync(Browser.BaseUrl & "/SignIn.aspx?user=" & w.UserName).Result.EnsureSuccessStatusCode()
-            Dim resp = http.GetAsync(Browser.BaseUrl & "/Default.aspx?tabid=1&mid=" & w.ModuleId).Result
-            Dim url = resp.RequestMessage.RequestUri.ToString(), html = resp.Content.ReadAsStringAsync().Result
-            Assert.Contains("ctl=StudentProfile", url)
-            Dim c = "ctr" & w.ModuleId
-            Assert.Contains(c & "_reqAddress1.controltovalidate = """ & c & "_txtAddress1""", html)
-            Assert.Contains(c & "_reqAddress1.evaluationfunction = ""RequiredFieldValidatorEvaluateIsValid""", html)
-            Assert.Matches("Page_Validators = +new Array\(.*'" & c & "_reqAddress1'", html)
-            Assert.Matches("id=""" & c & "_lbSubmit"" href=""javascript:WebForm_DoPostback\(&quot;" & c & "\$lbSubmit&quot;,&quot;&quot;,null,false,true", html)
-            Assert.DoesNotContain(c & "_reqMisc1.enabled = ""False""", html)
-            Dim page As New WebPage(url, html)
-            Dim form = page.Fields
-            form(page.Name("ddlProfession")) = CStr(notRequired)
-            form("__EVENTTARGET") = page.Name("ddlProfession")
-            html = http.PostAsync(url, New FormUrlEncodedContent(form)).Result.Content.ReadAsStringAsync().Result
-            Assert.Contains(c & "_reqMisc1.enabled = ""False""", html)
-        End Using
+        Dim notRequired = Db.Insert("EvroLorMLMS_Professions", "_ModuleID", w.ModuleId, "ProfessionName", "Porter", "IsMisc1Required", 0)
+        Dim b As New Browser(w.UserName)
+        b.AsDesktopBrowser()
+        Dim page = b.Open(w.ModuleId)
+        Dim html = page.Html
+        Assert.Contains("ctl=StudentProfile", page.Url)
+        Dim c = "ctr" & w.ModuleId
+        Assert.Contains(c & "_reqAddress1.controltovalidate = """ & c & "_txtAddress1""", html)
+        Assert.Contains(c & "_reqAddress1.evaluationfunction = ""RequiredFieldValidatorEvaluateIsValid""", html)
+        Assert.Matches("Page_Validators = +new Array\(.*'" & c & "_reqAddress1'", html)
+        Assert.Matches("id=""" & c & "_lbSubmit"" href=""javascript:WebForm_DoPostback\(&quot;" & c & "\$lbSubmit&quot;,&quot;&quot;,null,false,true", html)
+        Assert.DoesNotContain(c & "_reqMisc1.enabled = ""False""", html)
+        html = b.PostBack(page, "ddlProfession", "", Values("ddlProfession", CStr(notRequired))).Html
+        Assert.Contains(c & "_reqMisc1.enabled = ""False""", html)
     End Sub
 
     <Fact>
