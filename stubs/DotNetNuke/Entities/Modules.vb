@@ -9,18 +9,15 @@ Imports DotNetNuke.Entities.Users
 Namespace DotNetNuke.Entities.Modules
 
     ''' <summary>
-    ''' Base of module controls. The host page (Default.aspx) sets the ids, user, portal settings and
-    ''' resource file right after loading the control. A module control placed inside another one
-    ''' (and so not set by the host) takes the ids from the nearest module control above it, and its
-    ''' resource file from its own .ascx path.
+    ''' Base of module controls. A control takes its ids from the request (mid, tabid) or, placed inside
+    ''' another module control, from the nearest one above it; its user is the signed-in user and its
+    ''' resource file lies beside its own .ascx path.
     ''' </summary>
     Public Class PortalModuleBase
         Inherits UserControl
 
         Private _moduleId As Integer?
-        Private _tabId As Integer?
         Private _tabModuleId As Integer?
-        Private _portalId As Integer?
         Private _userInfo As UserInfo
         Private _portalSettings As PortalSettings
         Private _localResourceFile As String
@@ -60,16 +57,12 @@ Namespace DotNetNuke.Entities.Modules
             End Set
         End Property
 
-        Public Property TabId As Integer
+        Public ReadOnly Property TabId As Integer
             Get
-                If _tabId.HasValue Then Return _tabId.Value
                 Dim p As PortalModuleBase = ParentModule
                 If p IsNot Nothing Then Return p.TabId
                 Return QueryInt("tabid", 1)
             End Get
-            Friend Set(value As Integer)
-                _tabId = value
-            End Set
         End Property
 
         Public Property TabModuleId As Integer
@@ -84,26 +77,19 @@ Namespace DotNetNuke.Entities.Modules
             End Set
         End Property
 
-        Public Property PortalId As Integer
+        Public ReadOnly Property PortalId As Integer
             Get
-                If _portalId.HasValue Then Return _portalId.Value
                 Dim p As PortalModuleBase = ParentModule
                 If p IsNot Nothing Then Return p.PortalId
                 Return 0
             End Get
-            Friend Set(value As Integer)
-                _portalId = value
-            End Set
         End Property
 
-        Public Property UserInfo As UserInfo
+        Public ReadOnly Property UserInfo As UserInfo
             Get
                 If _userInfo Is Nothing Then _userInfo = CurrentUser.GetUser()
                 Return _userInfo
             End Get
-            Friend Set(value As UserInfo)
-                _userInfo = value
-            End Set
         End Property
 
         Public ReadOnly Property UserId As Integer
@@ -112,7 +98,7 @@ Namespace DotNetNuke.Entities.Modules
             End Get
         End Property
 
-        Public Property PortalSettings As PortalSettings
+        Public ReadOnly Property PortalSettings As PortalSettings
             Get
                 If _portalSettings Is Nothing Then
                     Dim p As PortalModuleBase = ParentModule
@@ -121,9 +107,6 @@ Namespace DotNetNuke.Entities.Modules
                 End If
                 Return _portalSettings
             End Get
-            Friend Set(value As PortalSettings)
-                _portalSettings = value
-            End Set
         End Property
 
         ''' <summary>The control's .resx: App_LocalResources/&lt;file&gt;.ascx.resx beside the control.</summary>

@@ -7,8 +7,6 @@
 Imports System.Web
 Imports System.Web.UI
 Imports System.Web.UI.WebControls
-Imports DotNetNuke.Entities.Modules
-Imports DotNetNuke.Entities.Portals
 Imports DotNetNuke.Entities.Users
 
 Namespace DotNetNuke.Framework
@@ -71,20 +69,10 @@ Namespace DotNetNuke.Framework
                 Return
             End If
 
+            ' The control (a PortalModuleBase) takes its ids, user, portal settings and resource file from this
+            ' request: mid, tabid, the signed-in user and its own .ascx path.
             Dim ctl As Control = LoadControl(ModuleFolder & file)
-            Dim moduleControl As PortalModuleBase = TryCast(ctl, PortalModuleBase)
-            Dim moduleId As Integer = QueryInt("mid", 1)
-            If moduleControl IsNot Nothing Then
-                ' Everything the control reads in its Init is set before it joins the page.
-                moduleControl.ModuleId = moduleId
-                moduleControl.TabId = QueryInt("tabid", 1)
-                moduleControl.TabModuleId = moduleId
-                moduleControl.PortalId = 0
-                moduleControl.UserInfo = user
-                moduleControl.PortalSettings = New PortalSettings(0)
-                moduleControl.LocalResourceFile = ModuleFolder & "App_LocalResources/" & file & ".resx"
-            End If
-            ctl.ID = "ctr" & moduleId.ToString(System.Globalization.CultureInfo.InvariantCulture)
+            ctl.ID = "ctr" & QueryInt("mid", 1).ToString(System.Globalization.CultureInfo.InvariantCulture)
             ContentPane.Controls.Add(ctl)
         End Sub
 
