@@ -80,7 +80,9 @@ Public Class AdminCourseTests
         page = b.PostBack(page, classroom.Groups(1).Value.Replace("_", "$"), "", Values("optlstType", classroom.Groups(3).Value))
         Assert.Equal("0", page.Fields(page.Name("txtMaxAttendees")))
         Dim v = Values("txtNumber", number, "txtName", name, "txtDescription", "Course " & name, "txtMaxAttendees", "20",
-                       "txtCEUs", "1.5", "txtPassCriteriaValue", "70", "ddlCourseAdmin", CourseModule().ToString())
+                       "txtCEUs", "1.5", "txtPassCriteriaValue", "70", "ddlCourseAdmin", CourseModule().ToString(),
+                       "chooseCourseStart$ddlHour", "9", "chooseCourseStart$ddlMinute", "30", "chooseCourseStart$optAmPm", "am",
+                       "chooseCourseEnd$ddlHour", "4", "chooseCourseEnd$ddlMinute", "15", "chooseCourseEnd$optAmPm", "pm")
         If location IsNot Nothing Then v("ddlLocations") = OptionValue(page, location)
         Return b.Click(page, "btnSave", v)
     End Function
@@ -175,29 +177,33 @@ Public Class AdminCourseTests
     End Sub
 
     <Fact>
-    Public Sub ConfigurationSavesSettingsAndReadsThemBack()
+    Public Sub ConfigurationShowsStoredSettingsAndRefusesSaveWithoutAValidLicence()
+        ' Settings as an installation with a valid licence would have saved them.
+        Db.SetSetting(ConfigMid, "MightyLmsRetirementDateInterval", "7")
+        Db.SetSetting(ConfigMid, "MightyLmsCertTitle", "M5 Certificate")
+        Db.SetSetting(ConfigMid, "MightyLmsAllowMultiRegSameCourse", "True")
+        Db.SetSetting(ConfigMid, "MightyLmsShowRemainingCEUs", "False")
         Dim admin As New Browser("admin")
         Dim page = admin.Open(ConfigMid, "Configuration")
         Assert.Contains("Retirement date interval (months):", page.Text)      ' dnn:label text from Configuration.ascx.resx
-        Dim form = Values("txtRetirementDateInterval", "7", "txtDefMinNumQuestions", "3", "txtDefMaxNumQuestions", "9",
-                          "txtDefNumQuestionsToAsk", "5", "txtMisc1", "M5 Badge number", "txtCertTitle", "M5 Certificate",
-                          "chkAllowMultiRegSameCourse", "on")
-        page.Fields.Remove(page.Name("chkShowRemainingCEUs"))
-        page = admin.Click(page, "btnSave", form)
-        Assert.DoesNotContain("ctl=Configuration", page.Url)                    ' back on the dashboard
-
-        Assert.Equal("7", Setting(ConfigMid, "MightyLmsRetirementDateInterval"))
-        Assert.Equal("5", Setting(ConfigMid, "MightyLmsDefaultNumberQuestionsToAsk"))
-        Assert.Equal("M5 Badge number", Setting(ConfigMid, "MightyLmsStudentProfileMisc1"))
-        Assert.Equal("True", Setting(ConfigMid, "MightyLmsAllowMultiRegSameCourse"))
-        Assert.Equal("False", Setting(ConfigMid, "MightyLmsShowRemainingCEUs"))
-
-        page = admin.Open(ConfigMid, "Configuration")
         Assert.Equal("7", page.Fields(page.Name("txtRetirementDateInterval")))
-        Assert.Equal("3", page.Fields(page.Name("txtDefMinNumQuestions")))
         Assert.Equal("M5 Certificate", page.Fields(page.Name("txtCertTitle")))
         Assert.True(page.Fields.ContainsKey(page.Name("chkAllowMultiRegSameCourse")))
         Assert.False(page.Fields.ContainsKey(page.Name("chkShowRemainingCEUs")))
+        Dim stored = Function() CStr(Db.Scalar("SELECT GROUP_CONCAT(SettingName, '=', SettingValue ORDER BY SettingName) FROM TabModuleSettings WHERE TabModuleID = @p0", ConfigMid))
+        Dim before = stored()
+
+        ' Save asks for the key when none is typed, and the licence stand-in refuses a typed one; nothing is written.
+        Dim form = Values("txtRetirementDateInterval", "9", "txtDefMinNumQuestions", "3", "txtDefMaxNumQuestions", "9",
+                          "txtDefNumQuestionsToAsk", "5", "txtMisc1", "M5 Badge number", "txtCertTitle", "M5 Other")
+        page = admin.Click(page, "btnSave", form)
+        Assert.Contains("ctl=Configuration", page.Url)
+        Assert.Contains("Enter the licence key", page.Text)
+        form("txtLicenseKey") = "M5-KEY-0002"
+        page = admin.Click(page, "btnSave", form)
+        Assert.Contains("ctl=Configuration", page.Url)
+        Assert.Contains("The licence key is not valid for this installation.", page.Text)
+        Assert.Equal(before, stored())
     End Sub
 
     <Fact>
@@ -230,9 +236,8 @@ Public Class AdminCourseTests
         page = admin.PostBack(page, page.Name("txtLicenseKey"), "", Values("txtLicenseKey", "M5-KEY-0001"))
         Assert.Contains("The licence key is not valid for this installation.", page.Text)
 
-        ' Saved all the same, the key is checked again on the next visit and still refused.
-        page = admin.Click(page, "btnSave")
-        Assert.Equal("M5-KEY-0001", Setting(LicenceMid, "MightyLmsLicenseKey"))
+        ' A stored key is checked on the next visit and refused.
+        Db.SetSetting(LicenceMid, "MightyLmsLicenseKey", "M5-KEY-0001")
         page = admin.Open(LicenceMid, "Configuration")
         Assert.Contains("The licence key is not valid for this installation.", page.Text)
         Assert.Contains("Your license is not valid.", page.Text)
@@ -258,13 +263,20 @@ Public Class AdminCourseTests
         Assert.Equal(locationId, CInt(Db.Scalar("SELECT _LocationID FROM EvroLorMLMS_Courses WHERE CourseID = @p0", id)))
         Assert.Equal(20, CInt(Db.Scalar("SELECT MaxAttendees FROM EvroLorMLMS_Courses WHERE CourseID = @p0", id)))
 
-        ' Edit it from the course grid.
+        Dim times = Function() CStr(Db.Scalar("SELECT CONCAT(CourseStartDate, ' - ', CourseEndDate) FROM EvroLorMLMS_Courses WHERE CourseID = @p0", id))
+        Assert.Matches("^\S+ 9:30:00 AM - \S+ 4:15:00 PM$", times())
+
+        ' Edit it from the course grid: the times show with their minutes, and the description and times are kept as they were.
         page = admin.ClickInRow(admin.Open(Mid), number, "lnkbtnEditCourse")
         Assert.Contains("Edit Course", page.Text)
         Assert.Equal("First aid", page.Fields(page.Name("txtName")))
+        Assert.Equal("9:30 am", page.Fields(page.Name("chooseCourseStart$ddlHour")) & ":" & page.Fields(page.Name("chooseCourseStart$ddlMinute")) & " " & page.Fields(page.Name("chooseCourseStart$optAmPm")))
+        Dim stored = times()
         page = admin.Click(page, "btnSave", Values("txtName", "First aid, revised"))
         Assert.Contains("Course Updated", page.Text)
         Assert.Equal("First aid, revised", CStr(Db.Scalar("SELECT CourseName FROM EvroLorMLMS_Courses WHERE CourseID = @p0", id)))
+        Assert.Equal("Course First aid", CStr(Db.Scalar("SELECT CourseDesc FROM EvroLorMLMS_Courses WHERE CourseID = @p0", id)))
+        Assert.Equal(stored, times())
 
         ' The next postback clears the old message (HideModuleMessage finds lblMainMessage).
         page = admin.Click(page, "lnkbtnShowStudentCounts")
@@ -294,6 +306,10 @@ Public Class AdminCourseTests
         ' Clone it under a new course number: its questions come along, its students do not, and the clone is opened.
         page = admin.Click(page, "btnClone")
         Assert.Contains("Clone from Course: " & number & " - Course " & number, page.Text)
+        Dim courses = Db.ScalarInteger("SELECT COUNT(*) FROM EvroLorMLMS_Courses")
+        page = admin.Click(page, "btnExecCloneCourse", Values("txtNewCourseNumber", number, "txtNewCourseName", "Cloned course"))
+        Assert.Contains("The Course Number [" & number & "] already exists, please enter another Course Number.", page.Text)
+        Assert.Equal(courses, Db.ScalarInteger("SELECT COUNT(*) FROM EvroLorMLMS_Courses"))
         page = admin.Click(page, "btnExecCloneCourse", Values("txtNewCourseNumber", Tag & "-CLONE", "txtNewCourseName", "Cloned course"))
         Assert.Contains("This Course was cloned from Course: " & number, page.Text)
         Dim cloneId = CourseId(Tag & "-CLONE")

@@ -155,7 +155,8 @@ Public Class CourseContentTests
 
         page = b.Click(page, "lnkbtnAddNewQuestion")
         Assert.Contains("Add a New Question", page.Text)
-        page = b.Click(page, "btnAddUpdateQuestion", Values("txtQuestionText", "What is 2 + 2?", "chkStayAfterAdd", "on"))
+        Dim desc = Regex.Match(page.Html, "<textarea name=""((?![^""]*txtQuestionText)[^""]*)""").Groups(1).Value     ' the description editor
+        page = b.Click(page, "btnAddUpdateQuestion", Values("txtQuestionText", "What is 2 + 2?", desc, "Add two" & vbCrLf & "and two", "chkStayAfterAdd", "on"))
         Assert.Contains("Question#1 added.", page.Text)
         page.Fields.Remove(page.Name("chkStayAfterAdd"))
         page = b.Click(page, "btnAddUpdateQuestion", Values("txtQuestionText", "What is 3 + 3?"))
@@ -167,6 +168,7 @@ Public Class CourseContentTests
         Assert.Contains("Update this Question", page.Text)
         page = b.Click(page, "btnAddUpdateQuestion", Values("txtQuestionText", "What is two plus two?"))
         Assert.Equal("What is two plus two?|What is 3 + 3?", questions())
+        Assert.Equal("Add two" & vbCrLf & "and two", Str("SELECT TestQuestionDesc FROM EvroLorMLMS_TestQuestions WHERE _CourseID = @p0 AND TestQuestionNumber = 1", c.CourseID))
 
         ' Move the second question up in the list, then delete the list's first one.
         page = b.Click(page, "lnkbtnQuestionUp", nth:=1)

@@ -130,7 +130,12 @@ Public Class StudentCourseTests
         Assert.Contains("You must select an Answer.", p.Text)
         Assert.Equal(asked, Question(p))
         Assert.Equal(0L, Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_StudentTestAnswers WHERE _CourseStudentID = @p0", enrolment))
-        Assert.Contains("That was the correct answer", Answer(w, p, True).Text)
+        ' The next question opens with no answer chosen, and is refused the same way.
+        p = Answer(w, p, True)
+        Assert.Contains("That was the correct answer", p.Text)
+        Assert.DoesNotContain("checked", String.Join("", Regex.Matches(p.Html, "<input[^>]*optlstAnswers[^>]*>").Cast(Of Match)().Select(Function(m) m.Value)))
+        Assert.Contains("You must select an Answer.", w.Browser.Post(p, "btnSubmit").Text)
+        Assert.Equal(1L, Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_StudentTestAnswers WHERE _CourseStudentID = @p0", enrolment))
     End Sub
 
     <Fact>

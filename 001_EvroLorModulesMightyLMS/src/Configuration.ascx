@@ -134,8 +134,8 @@
 <td><asp:TextBox ID="txtEducatorInfo" runat="server" TextMode="MultiLine" Rows="3" Columns="40" /></td></tr>
 <tr><td><dnn:label ID="lblLicenseKey" runat="server" ControlName="txtLicenseKey" /></td>
 <td><asp:TextBox ID="txtLicenseKey" runat="server" Columns="40" AutoPostBack="true" />
-    <asp:RequiredFieldValidator ID="valLicenseKeyRequired" runat="server" ControlToValidate="txtLicenseKey" ValidationGroup="LicenceKey" ErrorMessage="Enter the licence key" Display="Dynamic" />
-    <asp:CustomValidator ID="valLicenseKeyFull" runat="server" ControlToValidate="txtLicenseKey" ValidationGroup="LicenceKey" ErrorMessage="The licence key is not valid" Display="Dynamic" /></td></tr>
+    <asp:RequiredFieldValidator ID="valLicenseKeyRequired" runat="server" ControlToValidate="txtLicenseKey" ErrorMessage="Enter the licence key" Display="Dynamic" />
+    <asp:CustomValidator ID="valLicenseKeyFull" runat="server" ControlToValidate="txtLicenseKey" ErrorMessage="The licence key is not valid" Display="Dynamic" /></td></tr>
 </table>
 <p>
 <asp:LinkButton ID="btnSave" runat="server" Text="Save" />

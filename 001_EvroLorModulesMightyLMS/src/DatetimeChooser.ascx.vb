@@ -146,8 +146,9 @@ Public Class DatetimeChooser
 
 #Region " Event Handlers"
 
-    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
 
+        ' Init runs before the host's Load, so the minutes are there when the host sets the time.
         ' On postback the minute items come back from view state. Loading them again would add a
         ' second set of 60.
         If Not IsPostBack Then

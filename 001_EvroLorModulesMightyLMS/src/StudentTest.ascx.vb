@@ -273,6 +273,7 @@ Public Class StudentTest
         optlstAnswers.DataValueField = "TestAnswerID"
         optlstAnswers.DataSource = answers
         optlstAnswers.DataBind()
+        optlstAnswers.ClearSelection() 'the answer posted for the last question stays selected through DataBind
         optlstAnswers.Enabled = True 'in case disabled bc wrong answer
 
         Return question

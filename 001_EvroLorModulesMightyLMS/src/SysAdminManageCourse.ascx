@@ -7,7 +7,7 @@
     <asp:Panel ID="pnlCloneCourse" runat="server" Visible="false">
         <asp:Panel ID="pnlCloneCourseInner" runat="server">
             <h3><asp:Label ID="Label1" runat="server" Text="Clone this Course" /></h3>
-            <asp:Panel ID="pnlCloneCourseMsg" runat="server" Visible="false">
+            <asp:Panel ID="pnlCloneCourseMsg" runat="server">
                 <asp:Label ID="lblCloneCourseMsg" runat="server" />
             </asp:Panel>
             <table>

@@ -76,6 +76,12 @@ Namespace DotNetNuke.Framework
             ContentPane.Controls.Add(ctl)
         End Sub
 
+        ''' <summary>Renders without indentation: a browser drops only the newline after &lt;textarea&gt;, so an indent
+        ''' there would be posted back as part of the text.</summary>
+        Protected Overrides Function CreateHtmlTextWriter(tw As IO.TextWriter) As HtmlTextWriter
+            Return New HtmlTextWriter(tw, String.Empty)
+        End Function
+
         Protected Overrides Sub OnPreRender(e As EventArgs)
             MyBase.OnPreRender(e)
             If Context.Items(jQuery.RequestedKey) IsNot Nothing AndAlso IO.File.Exists(Server.MapPath(JQueryFile)) Then
