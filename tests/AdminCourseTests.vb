@@ -349,6 +349,12 @@ Public Class AdminCourseTests
         Dim page = cadmin.Open(Mid)
         Assert.Contains("ctl=CourseAdminDashboard", page.Url)
         Assert.Contains(">" & kept & "<", page.Html)
+        Dim visitor As New Browser()
+        Dim signIn = visitor.Open(Mid, "CourseAdminDashboard")
+        Assert.Contains("/SignIn.aspx", signIn.Url)
+        signIn = visitor.Post(signIn, "btnSignIn", Values("ddlUser", CourseAdminUser))
+        Assert.Contains("ctl=CourseAdminDashboard", signIn.Url)
+        Assert.Contains(">" & kept & "<", signIn.Html)
 
         Dim number = Tag & "-CA"
         page = cadmin.Post(page, "btnAddNewCourse")

@@ -294,13 +294,9 @@ Public Class StudentTests
         Dim w As New World()
         w.MakeStudent()
         Dim p = w.Open("StudentDashboard")
-        Dim landed As String
-        Try
-            landed = w.Browser.PostBack(p, w.Id("StudentAccount1$lnkManageMyPassword")).Url
-        Catch ex As Xunit.Sdk.XunitException
-            landed = ex.Message ' the stand-in has no "Profile" control: a 404 page, its address in the message
-        End Try
-        Assert.Contains("/Default.aspx?tabid=1&ctl=Profile&UserID=" & w.UserId, landed)
+        ' DNN's "Profile" key: the host stand-in sends it to its sign-in page, which returns to the module.
+        Dim landed = Uri.UnescapeDataString(w.Browser.PostBack(p, w.Id("StudentAccount1$lnkManageMyPassword")).Url)
+        Assert.Contains("/SignIn.aspx?returnurl=/Default.aspx?tabid=1&mid=" & w.ModuleId, landed)
     End Sub
 
 End Class

@@ -70,7 +70,7 @@ Partial Class CourseAdminDashboard
             '
             ' The user is not authenticated, display the login form
             '
-            Navigator.RedirectToUserControlByKey("Login", "return=" & 7)
+            Response.Redirect(DotNetNuke.Common.Globals.NavigateURL(TabId, "Login", "return=" & 7), True)
 
         End If
     End Sub

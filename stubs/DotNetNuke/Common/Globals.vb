@@ -11,7 +11,8 @@ Namespace DotNetNuke.Common
 
         ''' <summary>
         ''' The host page's address for the tab: "/Default.aspx?tabid=N", then "&amp;ctl=key" unless the
-        ''' key is empty, then each "name=value" parameter as a query pair (name and value URL-encoded).
+        ''' key is empty, then each "name=value" parameter as a query pair (name and value URL-encoded), then
+        ''' "&amp;mid=" of this request when no parameter gives one: the host page shows one module at a time.
         ''' </summary>
         Public Function NavigateURL(tabID As Integer, controlKey As String, ParamArray additionalParameters As String()) As String
             Dim sb As New Text.StringBuilder(ResolveUrl(HostPage))
@@ -30,6 +31,13 @@ Namespace DotNetNuke.Common
                         sb.Append(HttpUtility.UrlEncode(p.Substring(0, eq))).Append("="c).Append(HttpUtility.UrlEncode(p.Substring(eq + 1)))
                     End If
                 Next
+                For Each p As String In additionalParameters
+                    If p IsNot Nothing AndAlso p.StartsWith("mid=", StringComparison.OrdinalIgnoreCase) Then Return sb.ToString()
+                Next
+            End If
+            Dim context As HttpContext = HttpContext.Current
+            If context IsNot Nothing AndAlso Not String.IsNullOrEmpty(context.Request.QueryString("mid")) Then
+                sb.Append("&mid=").Append(HttpUtility.UrlEncode(context.Request.QueryString("mid")))
             End If
             Return sb.ToString()
         End Function

@@ -4,6 +4,8 @@
 '   tabid: TabId (default 1); mid: ModuleId and TabModuleId (default 1);
 '   ctl: the control key; empty = SysAdminDashboard.ascx, else <Key>.ascx in
 '   ~/DesktopModules/EvroLor/MightyLMS/.
+'   DNN's own keys Login (its login form) and Profile (its profile page, where a password is changed)
+'   redirect to the sign-in stand-in SignIn.aspx, which returns to Default.aspx?tabid=N&mid=M.
 Imports System.Web
 Imports System.Web.UI
 Imports System.Web.UI.WebControls
@@ -61,6 +63,9 @@ Namespace DotNetNuke.Framework
             End If
 
             Dim key As String = If(Request.QueryString("ctl"), String.Empty).Trim()
+            If String.Equals(key, "Login", StringComparison.OrdinalIgnoreCase) OrElse String.Equals(key, "Profile", StringComparison.OrdinalIgnoreCase) Then
+                Response.Redirect("~/SignIn.aspx?returnurl=" & HttpUtility.UrlEncode(ResolveUrl("~/Default.aspx?tabid=" & QueryInt("tabid", 1) & "&mid=" & QueryInt("mid", 1))), True)
+            End If
             Dim file As String = ControlFile(key)
             If file Is Nothing Then
                 Response.StatusCode = 404
