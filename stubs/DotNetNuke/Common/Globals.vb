@@ -20,6 +20,7 @@ Namespace DotNetNuke.Common
             If Not String.IsNullOrEmpty(controlKey) Then
                 sb.Append("&ctl=").Append(HttpUtility.UrlEncode(controlKey))
             End If
+            Dim hasMid As Boolean = False
             If additionalParameters IsNot Nothing Then
                 For Each p As String In additionalParameters
                     If String.IsNullOrEmpty(p) Then Continue For
@@ -29,14 +30,12 @@ Namespace DotNetNuke.Common
                         sb.Append(HttpUtility.UrlEncode(p))
                     Else
                         sb.Append(HttpUtility.UrlEncode(p.Substring(0, eq))).Append("="c).Append(HttpUtility.UrlEncode(p.Substring(eq + 1)))
+                        If String.Equals(p.Substring(0, eq), "mid", StringComparison.OrdinalIgnoreCase) Then hasMid = True
                     End If
-                Next
-                For Each p As String In additionalParameters
-                    If p IsNot Nothing AndAlso p.StartsWith("mid=", StringComparison.OrdinalIgnoreCase) Then Return sb.ToString()
                 Next
             End If
             Dim context As HttpContext = HttpContext.Current
-            If context IsNot Nothing AndAlso Not String.IsNullOrEmpty(context.Request.QueryString("mid")) Then
+            If Not hasMid AndAlso context IsNot Nothing AndAlso Not String.IsNullOrEmpty(context.Request.QueryString("mid")) Then
                 sb.Append("&mid=").Append(HttpUtility.UrlEncode(context.Request.QueryString("mid")))
             End If
             Return sb.ToString()
