@@ -281,6 +281,12 @@ Public Class AdminCourseTests
         ' The next postback clears the old message (HideModuleMessage finds lblMainMessage).
         page = admin.Click(page, "lnkbtnShowStudentCounts")
         Assert.DoesNotContain("Course Updated", page.Text)
+
+        ' A start in the hour after midnight is stored and shown again as 12 am.
+        admin.Click(page, "btnSave", Values("chooseCourseStart$ddlHour", "12", "chooseCourseStart$ddlMinute", "05", "chooseCourseStart$optAmPm", "am"))
+        Assert.Matches("^\S+ 12:05:00 AM - ", times())
+        page = admin.ClickInRow(admin.Open(Mid), number, "lnkbtnEditCourse")
+        Assert.Equal("12:05 am", page.Fields(page.Name("chooseCourseStart$ddlHour")) & ":" & page.Fields(page.Name("chooseCourseStart$ddlMinute")) & " " & page.Fields(page.Name("chooseCourseStart$optAmPm")))
     End Sub
 
     <Fact>
@@ -356,8 +362,13 @@ Public Class AdminCourseTests
         Assert.Contains("ctl=CourseAdminDashboard", signIn.Url)
         Assert.Contains(">" & kept & "<", signIn.Html)
 
+        ' A second course administrator with the same display name: the course screen offers both.
+        Dim twin = EnsureUser(CourseAdminUser & "2", "M5 Course Admin")
+        Browser.AddToRole(CourseAdminUser & "2", CourseAdminRole)
         Dim number = Tag & "-CA"
         page = cadmin.Post(page, "btnAddNewCourse")
+        Assert.Equal(2, Regex.Matches(page.Html, "<option\b[^>]*>M5 Course Admin</option>").Count)
+        Assert.Contains("value=""" & twin & """>M5 Course Admin<", page.Html)
         page = SaveNewCourse(cadmin, page, number, "Hand hygiene")
         Assert.Contains("Course Added", page.Text)
         page = cadmin.Click(page, "btnReturn")
@@ -375,7 +386,7 @@ Public Class AdminCourseTests
     End Sub
 
     <Fact>
-    Public Sub RefusesAUsedCourseNumberAndQuestionsToAskOutsideMinAndMax()
+    Public Sub RefusesAUsedCourseNumberAWrongAttendeeCountOrDateAndQuestionsToAskOutsideMinAndMax()
         CourseModule()
         Dim admin As New Browser("admin")
         Dim number = Tag & "-TWICE"
@@ -383,6 +394,14 @@ Public Class AdminCourseTests
         Dim page = SaveNewCourse(admin, admin.Click(admin.Open(Mid), "btnAddNewCourse"), number, "Second try")
         Assert.Contains("The Course Number [" & number & "] already exists, please enter another Course Number", page.Text)
         Assert.Equal(1, Db.ScalarInteger("SELECT COUNT(*) FROM EvroLorMLMS_Courses WHERE CourseIDNumber = @p0", number))
+
+        ' Max. Attendees takes whole numbers only; View Questions and Files saves first, and stays here when that is refused.
+        page = admin.Click(page, "btnSave", Values("txtNumber", Tag & "-NEW", "txtMaxAttendees", "2.5"))
+        Assert.Contains("requires that you enter a number that is greater than 0 (zero) for the Max. Attendees field", page.Text)
+        page = admin.Click(page, "btnViewQuestionsFiles", Values("txtNumber", Tag & "-NEW", "txtMaxAttendees", "20", "chooseCourseStart$txtDate", "soon"))
+        Assert.Contains("ctl=SysAdminManageCourse&", page.Url & "&")
+        Assert.Contains("The Course Start Date is not valid", page.Text)
+        Assert.Equal(0, Db.ScalarInteger("SELECT COUNT(*) FROM EvroLorMLMS_Courses WHERE CourseIDNumber = @p0", Tag & "-NEW"))
 
         page = admin.Open(RefuseMid, "Configuration")
         page = admin.Click(page, "btnSave", Values("txtDefMinNumQuestions", "3", "txtDefMaxNumQuestions", "9", "txtDefNumQuestionsToAsk", "12"))

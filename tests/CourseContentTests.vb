@@ -265,7 +265,7 @@ Public Class CourseContentTests
     End Sub
 
     <Fact>
-    Public Sub UploadRefusesAnExtensionNotAllowedAndAFlashFileWithoutItsSize()
+    Public Sub UploadRefusesAnExtensionNotAllowedAFlashFileWithoutItsSizeAndAnIncompleteURL()
         Dim c = NewCourse()
         Dim b As Browser = Nothing
         Dim page = OpenDetails(c, b)
@@ -285,6 +285,14 @@ Public Class CourseContentTests
         page = Upload(b, refused, "btnUpload", Values("txtFileTitle", "Film", "txtPlayerWidth", "640", "txtPlayerHeight", "480"), "film.swf", Bytes("FWS"))
         Assert.Contains("SysAdminManageCourseDetails", page.Url)
         Assert.Equal("640x480", Str("SELECT CONCAT(PlayerWidth, 'x', PlayerHeight) FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0", c.CourseID))
+
+        ' An address without its scheme is refused on the server too, as a browser without script sends it.
+        page = b.Click(page, "lnkbtnUploadCourseFile")
+        page = b.PostBack(page, page.Name("rbFileType") & "$1", "", Values("rbFileType", "2"))
+        refused = b.Click(page, "btnSaveURL", Values("txtFileTitle", "Reference", "txtExternalURL", "example.org/reference"))
+        Assert.Contains("FileUploader", refused.Url)
+        Assert.Contains("Please enter a full URL, starting with http:// or https://.", refused.Text)
+        Assert.Equal(1, Db.ScalarInteger("SELECT COUNT(*) FROM EvroLorMLMS_CourseFiles WHERE _CourseID = @p0", c.CourseID))
     End Sub
 
     <Fact>

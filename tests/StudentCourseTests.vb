@@ -220,6 +220,13 @@ Public Class StudentCourseTests
         Assert.DoesNotContain("EVAL-1", w.GridText(p, "gvMyActiveCourse"))
         Assert.Equal(2L, Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_StudentCourseEvalAnswers WHERE _CourseStudentID = @p0", enrolment))
         Assert.Equal("Excellent", Db.Scalar("SELECT MIN(v.ScaleDisplay) FROM EvroLorMLMS_StudentCourseEvalAnswers a JOIN EvroLorMLMS_EvalScaleValues v ON v.EvaluationScaleID = a._EvaluationScaleID WHERE a._CourseStudentID = @p0", enrolment))
+
+        ' The same evaluation sent again from a second window stores no second set of answers.
+        Dim completed = Db.Scalar("SELECT DateCompleted FROM EvroLorMLMS_CourseStudents WHERE CourseStudentID = @p0", enrolment)
+        p = w.Browser.PostBack(incomplete, w.Id("btnSubmitEval"), "", all)
+        Assert.Contains("You have already completed the Evaluation for this Course.", p.Text)
+        Assert.Equal(2L, Db.Scalar("SELECT COUNT(*) FROM EvroLorMLMS_StudentCourseEvalAnswers WHERE _CourseStudentID = @p0", enrolment))
+        Assert.Equal(completed, Db.Scalar("SELECT DateCompleted FROM EvroLorMLMS_CourseStudents WHERE CourseStudentID = @p0", enrolment))
     End Sub
 
     <Fact>

@@ -82,13 +82,14 @@ Public Class DatetimeChooser
             Dim hour As Integer = value.Hour
             Dim minute As Integer = value.Minute
             ' Converts 24-hour time to the 12-hour list. For example, 13:05 selects hour 1, minute
-            ' "05" and pm, and 12:30 stays hour 12 with pm.
+            ' "05" and pm, 12:30 stays hour 12 with pm, and 0:30 selects hour 12 with am.
             If hour >= 12 Then
                 ' the time is in the afternoon
                 If hour > 12 Then hour -= 12
                 optAmPm.SelectedIndex = 1
             Else
                 ' the time is in the morning
+                If hour = 0 Then hour = 12
                 optAmPm.SelectedIndex = 0
             End If
 

@@ -9,10 +9,14 @@ Partial Public Class EvalQuestionList
 #Region " Members "
 
     ''' <summary>
-    ''' Session key for EvaluationId. It is built once, when the control is constructed, from the ID
-    ''' the control has at that moment.
+    ''' Session key for EvaluationId, built from this control's ID, so each instance keeps its own
+    ''' evaluation id.
     ''' </summary>
-    Private KEY_EVALUATION_ID As String = Me.ID & "EvaluationID"
+    Private ReadOnly Property KEY_EVALUATION_ID As String
+        Get
+            Return Me.ID & "EvaluationID"
+        End Get
+    End Property
 
 #End Region
 

@@ -112,7 +112,11 @@ Public Class StudentCourseEval
     End Sub
 
     Protected Sub btnSubmitEval_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSubmitEval.Click
-        If (isValidData()) Then
+        If (_infoCourseStudent.IsEvalCompleted) Then
+            ' Completed in another window since this page was opened: no second set of answers is stored.
+            lblMainMessage.Text = "You have already completed the Evaluation for this Course."
+            lblMainMessage.Visible = True
+        ElseIf (isValidData()) Then
             ' Answers are inserted one row at a time before the course is flagged complete, so the
             ' flag is set only after every insert returned without throwing.
             saveAnswers()

@@ -320,7 +320,8 @@ Partial Public Class StudentDashboard
         'bind list to course gridview
         gvAvailableCourses.DataBind()
 
-        If gvAvailableCourses.Rows.Count = 0 Then
+        ' Inactive courses are bound but their rows are hidden, so only active courses count.
+        If Not CType(gvAvailableCourses.DataSource, List(Of CoursesInfo)).Exists(Function(c) c.IsActive) Then
             lblAvailableCoursesMessage.Text = "There are currently no available courses."
             lblAvailableCoursesMessage.Visible = True
         End If

@@ -78,14 +78,14 @@ Partial Public Class StudentProfile
 
         ' Regions are keyed per country as "Country.<value>". Selection is by display text,
         ' because the profile stores region text.
-        loadList(ddlState, "Region", Me.UserInfo.Profile.Region.ToString, True, "Country." + ddlCountry.SelectedItem.Value.ToString())
+        loadList(ddlState, "Region", If(Me.UserInfo.Profile.Region, String.Empty), True, "Country." + ddlCountry.SelectedItem.Value.ToString())
 
         ' A count of one means only the "Please Select" placeholder exists, so the state is typed
         ' instead. reqState checks the text box and is enabled only while that box is used.
         If ddlState.Items.Count <= 1 Then
             ddlState.Visible = False
             txtState.Visible = True
-            txtState.Text = Me.UserInfo.Profile.Region.ToString()
+            txtState.Text = If(Me.UserInfo.Profile.Region, String.Empty)
             reqState.Enabled = True
         Else
             ddlState.Visible = True

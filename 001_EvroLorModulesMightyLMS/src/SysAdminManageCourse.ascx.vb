@@ -154,13 +154,13 @@ Partial Public Class SysAdminManageCourse
     Private Sub loadCourseAdmins()
         ' The role name must match the portal role exactly, or the list comes back empty.
         Dim courseAdminsArray As ArrayList = roleHelper.GetUsersByRole(PortalId, "MightyLMS Course Administrators")
-        ' Keyed by display name, so the admins are listed in name order. SortedList.Add throws
-        ' ArgumentException if two admins share a display name.
-        Dim courseAdmins As New SortedList(courseAdminsArray.Count)
+        ' Pairs of display name and user id, listed in name order; two admins may share a display name.
+        Dim courseAdmins As New List(Of KeyValuePair(Of String, Integer))(courseAdminsArray.Count)
         Dim anAdmin As UserInfo
         For Each anAdmin In courseAdminsArray
-            courseAdmins.Add(anAdmin.DisplayName, anAdmin.UserID)
+            courseAdmins.Add(New KeyValuePair(Of String, Integer)(anAdmin.DisplayName, anAdmin.UserID))
         Next
+        courseAdmins.Sort(Function(a, b) String.Compare(a.Key, b.Key))
         ddlCourseAdmin.DataTextField = "Key"
         ddlCourseAdmin.DataValueField = "Value"
         ddlCourseAdmin.DataSource = courseAdmins
@@ -479,7 +479,7 @@ Partial Public Class SysAdminManageCourse
             If courseTypeInfo.IsUnlimitedAttendees Then
                 setMaxAttendeesToUnlimited()
             Else
-                If txtMaxAttendees.Text.Trim().Length > 0 And IsNumeric(txtMaxAttendees.Text.Trim) Then
+                If txtMaxAttendees.Text.Trim().Length > 0 And Integer.TryParse(txtMaxAttendees.Text.Trim, Nothing) Then
                     Dim attendees As Integer = Integer.Parse(txtMaxAttendees.Text.Trim)
                     If attendees <= 0 Then
                         valMessage.Append("The Course Type that you selected, " & optlstType.SelectedItem.Text & ", requires that you enter a number that is greater than 0 (zero) for the Max. Attendees field. Note that the default value of this Course Type has been supplied for you.")
@@ -619,9 +619,8 @@ Partial Public Class SysAdminManageCourse
 
     Protected Sub btnViewQuestionsFiles_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnViewQuestionsFiles.Click
         ' a) save current course details data to ensure that the data is correct/accurate/up to date
-        ' b) view questions and files pertaining to this course
-        saveCourseData()
-        showQuestionsAndFiles()
+        ' b) view questions and files pertaining to this course, once the course is saved
+        If saveCourseData() IsNot Nothing Then showQuestionsAndFiles()
     End Sub
 
     Protected Sub btnClone_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnClone.Click

@@ -17,7 +17,11 @@ Public Class TestQuestionList
     ''' The session key is built from this control's ID, so each instance keeps its own course
     ''' id.
     ''' </summary>
-    Private KEY_COURSE_ID As String = Me.ID + "CourseID"
+    Private ReadOnly Property KEY_COURSE_ID As String
+        Get
+            Return Me.ID + "CourseID"
+        End Get
+    End Property
     Public Event EditTestQuestionRequest(ByVal sender As Object, ByVal questionUpdateMode As utility.QuestionUpdateMode, ByVal QuestionId As Integer)
     Public Event AddTestQuestionRequest(ByVal sender As Object)
 

@@ -108,7 +108,7 @@ Public Class sendMailHelper
         Dim cbody As String = ""
         cbody += "<!DOCTYPE HTML PUBLIC ""-//W3C//DTD HTML 4.0 Transitional//EN"">"
         cbody += "<HTML><HEAD><TITLE></TITLE>"
-        cbody += "<META http-equiv=Content-Type content=""text/html; charset=iso-8859-1"">"
+        cbody += "<META http-equiv=Content-Type content=""text/html; charset=utf-8"">"
         cbody += "</HEAD><BODY>"
         Dim cbody2 As String = "</BODY></HTML>"
         ' Body is overwritten with the full wrapped document. A second SendEmail on the same

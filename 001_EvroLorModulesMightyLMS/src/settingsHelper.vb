@@ -69,7 +69,7 @@ Public Class settingsHelper
     Public Shared Function AllowedCourseFileUploadExtListFormatted(ByVal tabModuleId As Integer) As String
         ' The same key as AllowedCourseFileUploadExtList, split on commas. Each entry gets one
         ' leading dot, so "pdf,.doc" and ".pdf,doc" both give ".pdf" and ".doc" entries.
-        Dim extList As String() = getSetting(tabModuleId, "MightyLmsCourseFileUploadExt", "").Split(",")
+        Dim extList As String() = getSetting(tabModuleId, "MightyLmsCourseFileUploadExt", "").Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
         Dim sb As New System.Text.StringBuilder
 
         For Each ext As String In extList

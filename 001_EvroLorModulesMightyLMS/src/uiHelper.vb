@@ -30,8 +30,8 @@ Public Class uiHelper
 		Dim scriptWriter As StringBuilder = New StringBuilder()
 
 		scriptWriter.Append("<SCRIPT language=""javascript"">" + Convert.ToString(ControlChars.Cr) + ControlChars.Lf)
-		' The control is looked up by its server ID.
-		scriptWriter.Append("document.getElementById('" + ctrl.ID + "').focus() " + Convert.ToString(ControlChars.Cr) + ControlChars.Lf)
+		' The control is looked up by its rendered client ID.
+		scriptWriter.Append("document.getElementById('" + ctrl.ClientID + "').focus() " + Convert.ToString(ControlChars.Cr) + ControlChars.Lf)
 		scriptWriter.Append("</SCRIPT>" + Convert.ToString(ControlChars.Cr) + ControlChars.Lf)
 
 		' Because the key "focus" is fixed, only the first such script per page type is registered

@@ -14,9 +14,9 @@ Public Class uiMessageHelper
 	End Function
 
 	Public Shared Function CleanJSMessage(ByVal msg As String) As String
-		' VB strings have no escapes, so "\t" here is a backslash followed by t. Double quotes
+		' Backslashes and real tabs and line breaks become script escapes. Double quotes
 		' become \' so they cannot end the alert string.
-		Return msg.Replace("\t", "\\t").Replace("\n", "\\n").Replace("\r", "\\r").Replace("'", "\'").Replace("""", "\'")
+		Return msg.Replace("\", "\\").Replace(vbTab, "\t").Replace(vbLf, "\n").Replace(vbCr, "\r").Replace("'", "\'").Replace("""", "\'")
 	End Function
 
 	Public Shared Function CleanEvalField(ByVal tooltip As String) As String

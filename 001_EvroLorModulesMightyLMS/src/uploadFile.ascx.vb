@@ -231,6 +231,8 @@ Public Class uploadFile
 
     Protected Sub btnSaveURL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveURL.Click
         Try
+            ' The URL is stored only when it passed its validators, also when the browser did not check it.
+            If Not Page.IsValid Then Exit Sub
             'we should either be Upload a File or specifying an External URL
             'so here we specify the External URL
             Dim _thisItem As New CourseFilesInfo

@@ -268,9 +268,9 @@ Public Class utility
     End Function
     Public Shared Function addTableRowCells(ParamArray cells() As String) As String
         Dim sb As New System.Text.StringBuilder
-        ' UBound is the last index, not the count, so the cells are written only when two or more
-        ' are passed. Zero or one argument yields a single blank cell.
-        If UBound(cells) > 0 Then
+        ' UBound is the last index, not the count, so the cells are written when one or more are
+        ' passed. No argument yields a single blank cell.
+        If UBound(cells) >= 0 Then
             sb.Append("<tr>")
             For Each cell As String In cells
                 sb.Append("<td>" + cell + "</td>")
