@@ -264,13 +264,14 @@ Public Class AdminCourseTests
         Assert.Equal(20, CInt(Db.Scalar("SELECT MaxAttendees FROM EvroLorMLMS_Courses WHERE CourseID = @p0", id)))
 
         Dim times = Function() CStr(Db.Scalar("SELECT CONCAT(CourseStartDate, ' - ', CourseEndDate) FROM EvroLorMLMS_Courses WHERE CourseID = @p0", id))
+        Dim shownStart = Function(p As WebPage) p.Fields(p.Name("chooseCourseStart$ddlHour")) & ":" & p.Fields(p.Name("chooseCourseStart$ddlMinute")) & " " & p.Fields(p.Name("chooseCourseStart$optAmPm"))
         Assert.Matches("^\S+ 9:30:00 AM - \S+ 4:15:00 PM$", times())
 
         ' Edit it from the course grid: the times show with their minutes, and the description and times are kept as they were.
         page = admin.ClickInRow(admin.Open(Mid), number, "lnkbtnEditCourse")
         Assert.Contains("Edit Course", page.Text)
         Assert.Equal("First aid", page.Fields(page.Name("txtName")))
-        Assert.Equal("9:30 am", page.Fields(page.Name("chooseCourseStart$ddlHour")) & ":" & page.Fields(page.Name("chooseCourseStart$ddlMinute")) & " " & page.Fields(page.Name("chooseCourseStart$optAmPm")))
+        Assert.Equal("9:30 am", shownStart(page))
         Dim stored = times()
         page = admin.Click(page, "btnSave", Values("txtName", "First aid, revised"))
         Assert.Contains("Course Updated", page.Text)
@@ -286,7 +287,7 @@ Public Class AdminCourseTests
         admin.Click(page, "btnSave", Values("chooseCourseStart$ddlHour", "12", "chooseCourseStart$ddlMinute", "05", "chooseCourseStart$optAmPm", "am"))
         Assert.Matches("^\S+ 12:05:00 AM - ", times())
         page = admin.ClickInRow(admin.Open(Mid), number, "lnkbtnEditCourse")
-        Assert.Equal("12:05 am", page.Fields(page.Name("chooseCourseStart$ddlHour")) & ":" & page.Fields(page.Name("chooseCourseStart$ddlMinute")) & " " & page.Fields(page.Name("chooseCourseStart$optAmPm")))
+        Assert.Equal("12:05 am", shownStart(page))
     End Sub
 
     <Fact>
