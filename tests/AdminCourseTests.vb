@@ -313,10 +313,10 @@ Public Class AdminCourseTests
         ' Clone it under a new course number: its questions come along, its students do not, and the clone is opened.
         page = admin.Click(page, "btnClone")
         Assert.Contains("Clone from Course: " & number & " - Course " & number, page.Text)
-        Dim courses = Db.ScalarInteger("SELECT COUNT(*) FROM EvroLorMLMS_Courses")
+        Dim courses = Db.ScalarInteger("SELECT COUNT(*) FROM EvroLorMLMS_Courses WHERE _ModuleID = @p0", Mid)
         page = admin.Click(page, "btnExecCloneCourse", Values("txtNewCourseNumber", number, "txtNewCourseName", "Cloned course"))
         Assert.Contains("The Course Number [" & number & "] already exists, please enter another Course Number.", page.Text)
-        Assert.Equal(courses, Db.ScalarInteger("SELECT COUNT(*) FROM EvroLorMLMS_Courses"))
+        Assert.Equal(courses, Db.ScalarInteger("SELECT COUNT(*) FROM EvroLorMLMS_Courses WHERE _ModuleID = @p0", Mid))
         page = admin.Click(page, "btnExecCloneCourse", Values("txtNewCourseNumber", Tag & "-CLONE", "txtNewCourseName", "Cloned course"))
         Assert.Contains("This Course was cloned from Course: " & number, page.Text)
         Dim cloneId = CourseId(Tag & "-CLONE")
