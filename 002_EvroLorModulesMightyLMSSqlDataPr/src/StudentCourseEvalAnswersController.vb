@@ -34,7 +34,7 @@ Public Class StudentCourseEvalAnswersController
 
         ' The key goes first, then the same five fields in insert order. All of them are sent on
         ' every call, so unset properties send their defaults.
-        Dim retVal As Integer = DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_StudentCourseEvalAnswers_Update", dataUtility.GetNull(StudentCourseEvalAnswersInfo.StudentClassEvalAnswerID), dataUtility.GetNull(StudentCourseEvalAnswersInfo._CourseStudentID), dataUtility.GetNull(StudentCourseEvalAnswersInfo._EvaluationQuestionID), dataUtility.GetNull(StudentCourseEvalAnswersInfo._EvaluationScaleID), dataUtility.GetNull(StudentCourseEvalAnswersInfo.CreatedByUser), dataUtility.GetNull(StudentCourseEvalAnswersInfo.CreatedDate))
+        DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_StudentCourseEvalAnswers_Update", dataUtility.GetNull(StudentCourseEvalAnswersInfo.StudentClassEvalAnswerID), dataUtility.GetNull(StudentCourseEvalAnswersInfo._CourseStudentID), dataUtility.GetNull(StudentCourseEvalAnswersInfo._EvaluationQuestionID), dataUtility.GetNull(StudentCourseEvalAnswersInfo._EvaluationScaleID), dataUtility.GetNull(StudentCourseEvalAnswersInfo.CreatedByUser), dataUtility.GetNull(StudentCourseEvalAnswersInfo.CreatedDate))
 
     End Sub
 #End Region
@@ -44,7 +44,7 @@ Public Class StudentCourseEvalAnswersController
     Public Shared Sub StudentCourseEvalAnswers_Delete(StudentCourseEvalAnswersInfo As StudentCourseEvalAnswersInfo)
 
         ' Only StudentClassEvalAnswerID is read, and it is sent without null conversion.
-        Dim retVal As Integer = DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_StudentCourseEvalAnswers_Delete", StudentCourseEvalAnswersInfo.StudentClassEvalAnswerID)
+        DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_StudentCourseEvalAnswers_Delete", StudentCourseEvalAnswersInfo.StudentClassEvalAnswerID)
 
     End Sub
 #End Region

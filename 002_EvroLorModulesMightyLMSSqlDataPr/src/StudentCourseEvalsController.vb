@@ -34,7 +34,7 @@ Public Class StudentCourseEvalsController
         ' StudenCourseEvalID goes first to pick the row, then every field in insert order. All
         ' fields are sent, so start from an object loaded with StudentCourseEvals_SelectByID to
         ' keep the stored values.
-        Dim retVal As Integer = DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_StudentCourseEvals_Update", dataUtility.GetNull(StudentCourseEvalsInfo.StudenCourseEvalID), dataUtility.GetNull(StudentCourseEvalsInfo._CourseStudentID), dataUtility.GetNull(StudentCourseEvalsInfo.IsCompleted), dataUtility.GetNull(StudentCourseEvalsInfo.DateStarted), dataUtility.GetNull(StudentCourseEvalsInfo.DateCompleted), dataUtility.GetNull(StudentCourseEvalsInfo.CreatedByUser), dataUtility.GetNull(StudentCourseEvalsInfo.CreatedDate))
+        DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_StudentCourseEvals_Update", dataUtility.GetNull(StudentCourseEvalsInfo.StudenCourseEvalID), dataUtility.GetNull(StudentCourseEvalsInfo._CourseStudentID), dataUtility.GetNull(StudentCourseEvalsInfo.IsCompleted), dataUtility.GetNull(StudentCourseEvalsInfo.DateStarted), dataUtility.GetNull(StudentCourseEvalsInfo.DateCompleted), dataUtility.GetNull(StudentCourseEvalsInfo.CreatedByUser), dataUtility.GetNull(StudentCourseEvalsInfo.CreatedDate))
 
     End Sub
 #End Region
@@ -44,7 +44,7 @@ Public Class StudentCourseEvalsController
     Public Shared Sub StudentCourseEvals_Delete(StudentCourseEvalsInfo As StudentCourseEvalsInfo)
 
         ' Only the key is read from the object, sent without null conversion.
-        Dim retVal As Integer = DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_StudentCourseEvals_Delete", StudentCourseEvalsInfo.StudenCourseEvalID)
+        DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_StudentCourseEvals_Delete", StudentCourseEvalsInfo.StudenCourseEvalID)
 
     End Sub
 #End Region

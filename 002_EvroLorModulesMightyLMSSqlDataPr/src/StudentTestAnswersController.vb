@@ -36,7 +36,7 @@ Public Class StudentTestAnswersController
         ' StudentAnswerID goes first to pick the row, then every field in insert order. All fields
         ' are sent, so start from an object loaded with StudentTestAnswers_SelectByID to keep the
         ' stored values.
-        Dim retVal As Integer = DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_StudentTestAnswers_Update", dataUtility.GetNull(StudentTestAnswersInfo.StudentAnswerID), dataUtility.GetNull(StudentTestAnswersInfo._CourseStudentID), dataUtility.GetNull(StudentTestAnswersInfo._TestAnswerID), dataUtility.GetNull(StudentTestAnswersInfo.IsCorrectAnswer), dataUtility.GetNull(StudentTestAnswersInfo.CreatedByUser), dataUtility.GetNull(StudentTestAnswersInfo.CreatedDate))
+        DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_StudentTestAnswers_Update", dataUtility.GetNull(StudentTestAnswersInfo.StudentAnswerID), dataUtility.GetNull(StudentTestAnswersInfo._CourseStudentID), dataUtility.GetNull(StudentTestAnswersInfo._TestAnswerID), dataUtility.GetNull(StudentTestAnswersInfo.IsCorrectAnswer), dataUtility.GetNull(StudentTestAnswersInfo.CreatedByUser), dataUtility.GetNull(StudentTestAnswersInfo.CreatedDate))
 
     End Sub
 #End Region
@@ -47,7 +47,7 @@ Public Class StudentTestAnswersController
 
         ' Only StudentAnswerID is read from the object, and it is sent as is, without null
         ' conversion.
-        Dim retVal As Integer = DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_StudentTestAnswers_Delete", StudentTestAnswersInfo.StudentAnswerID)
+        DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_StudentTestAnswers_Delete", StudentTestAnswersInfo.StudentAnswerID)
 
     End Sub
 #End Region

@@ -33,7 +33,7 @@ Public Class StudentsController
 
         ' StudentID leads, followed by the same eighteen fields in insert order. Every field is
         ' sent on each call, so a partly filled object sends its defaults.
-        Dim retVal As Integer = DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_Students_Update", GetNull(StudentsInfo.StudentID), GetNull(StudentsInfo._ModuleID), GetNull(StudentsInfo._UserID), GetNull(StudentsInfo._FacilityID), GetNull(StudentsInfo._ProfessionID), GetNull(StudentsInfo.Address1), GetNull(StudentsInfo.Address2), GetNull(StudentsInfo.City), GetNull(StudentsInfo.State), GetNull(StudentsInfo.Country), GetNull(StudentsInfo.Zip), GetNull(StudentsInfo.Phone), GetNull(StudentsInfo.Misc1), GetNull(StudentsInfo.Misc2), GetNull(StudentsInfo.Misc3), GetNull(StudentsInfo.Misc4), GetNull(StudentsInfo.IsActive), GetNull(StudentsInfo.CreatedByUser), GetNull(StudentsInfo.CreatedDate))
+        DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_Students_Update", GetNull(StudentsInfo.StudentID), GetNull(StudentsInfo._ModuleID), GetNull(StudentsInfo._UserID), GetNull(StudentsInfo._FacilityID), GetNull(StudentsInfo._ProfessionID), GetNull(StudentsInfo.Address1), GetNull(StudentsInfo.Address2), GetNull(StudentsInfo.City), GetNull(StudentsInfo.State), GetNull(StudentsInfo.Country), GetNull(StudentsInfo.Zip), GetNull(StudentsInfo.Phone), GetNull(StudentsInfo.Misc1), GetNull(StudentsInfo.Misc2), GetNull(StudentsInfo.Misc3), GetNull(StudentsInfo.Misc4), GetNull(StudentsInfo.IsActive), GetNull(StudentsInfo.CreatedByUser), GetNull(StudentsInfo.CreatedDate))
 
     End Sub
 #End Region
@@ -43,7 +43,7 @@ Public Class StudentsController
     Public Shared Sub Students_Delete(StudentsInfo As StudentsInfo)
 
         ' Only StudentID is used, and it is sent without null conversion.
-        Dim retVal As Integer = DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_Students_Delete", StudentsInfo.StudentID)
+        DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_Students_Delete", StudentsInfo.StudentID)
 
     End Sub
 #End Region

@@ -30,7 +30,7 @@ Public Class TestAnswersController
 
         ' TestAnswerID goes first to pick the row, then the eight insert fields in the same order,
         ' all sent every time.
-        Dim retVal As Integer = DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_TestAnswers_Update", dataUtility.GetNull(TestAnswersInfo.TestAnswerID), dataUtility.GetNull(TestAnswersInfo._TestQuestionID), dataUtility.GetNull(TestAnswersInfo.TestAnswerNumber), dataUtility.GetNull(TestAnswersInfo.TestAnswerText), dataUtility.GetNull(TestAnswersInfo.TestAnswerDesc), dataUtility.GetNull(TestAnswersInfo.DisplayOrder), dataUtility.GetNull(TestAnswersInfo.IsCorrectAnswer), dataUtility.GetNull(TestAnswersInfo.CreatedByUser), dataUtility.GetNull(TestAnswersInfo.CreatedDate))
+        DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_TestAnswers_Update", dataUtility.GetNull(TestAnswersInfo.TestAnswerID), dataUtility.GetNull(TestAnswersInfo._TestQuestionID), dataUtility.GetNull(TestAnswersInfo.TestAnswerNumber), dataUtility.GetNull(TestAnswersInfo.TestAnswerText), dataUtility.GetNull(TestAnswersInfo.TestAnswerDesc), dataUtility.GetNull(TestAnswersInfo.DisplayOrder), dataUtility.GetNull(TestAnswersInfo.IsCorrectAnswer), dataUtility.GetNull(TestAnswersInfo.CreatedByUser), dataUtility.GetNull(TestAnswersInfo.CreatedDate))
 
     End Sub
     <DataObjectMethodAttribute(DataObjectMethodType.Update)> _
@@ -65,7 +65,7 @@ Public Class TestAnswersController
     Public Shared Sub TestAnswers_Delete(ByVal TestAnswersInfo As TestAnswersInfo)
 
         ' Only TestAnswerID is read from the object.
-        Dim retVal As Integer = DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_TestAnswers_Delete", TestAnswersInfo.TestAnswerID)
+        DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_TestAnswers_Delete", TestAnswersInfo.TestAnswerID)
 
     End Sub
     ''' <summary>
@@ -74,7 +74,7 @@ Public Class TestAnswersController
     <DataObjectMethodAttribute(DataObjectMethodType.Delete)> _
     Public Shared Sub TestAnswers_Delete(ByVal testAnswerID As Integer)
 
-        Dim retVal As Integer = DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_TestAnswers_Delete", testAnswerID)
+        DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_TestAnswers_Delete", testAnswerID)
 
     End Sub
 #End Region
