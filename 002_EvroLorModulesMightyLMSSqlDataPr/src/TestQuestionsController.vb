@@ -142,11 +142,9 @@ Public Class TestQuestionsController
 
     <DataObjectMethod(DataObjectMethodType.Select)> _
     Public Shared Function TestQuestions_SelectUnanswered(ByVal CourseStudentId As Integer) As List(Of TestQuestionsInfo)
-        Dim result As List(Of TestQuestionsInfo)
         ' CBO.FillCollection sets properties from the columns of the same name and returns an
         ' empty list, not Nothing, when no rows come back.
-        result = CBO.FillCollection(Of TestQuestionsInfo)(DotNetNuke.Data.DataProvider.Instance.ExecuteReader("EvroLorMLMS_TestQuestions_SelectUnanswered", CourseStudentId))
-        Return result
+        Return CBO.FillCollection(Of TestQuestionsInfo)(DotNetNuke.Data.DataProvider.Instance.ExecuteReader("EvroLorMLMS_TestQuestions_SelectUnanswered", CourseStudentId))
     End Function
 
     ''' -----------------------------------------------------------------------------
@@ -160,11 +158,9 @@ Public Class TestQuestionsController
 
     <DataObjectMethod(DataObjectMethodType.Select)> _
     Public Shared Function TestQuestions_SelectCorrectlyAnswered(ByVal CourseStudentId As Integer) As List(Of TestQuestionsInfo)
-        Dim result As List(Of TestQuestionsInfo)
         ' Which rows are returned, and in what order, is decided entirely by the procedure. An
         ' empty result gives an empty list.
-        result = CBO.FillCollection(Of TestQuestionsInfo)(DotNetNuke.Data.DataProvider.Instance.ExecuteReader("EvroLorMLMS_TestQuestions_SelectCorrectlyAnswered", CourseStudentId))
-        Return result
+        Return CBO.FillCollection(Of TestQuestionsInfo)(DotNetNuke.Data.DataProvider.Instance.ExecuteReader("EvroLorMLMS_TestQuestions_SelectCorrectlyAnswered", CourseStudentId))
     End Function
 
 
@@ -179,9 +175,7 @@ Public Class TestQuestionsController
 
     <DataObjectMethod(DataObjectMethodType.Select)> _
     Public Shared Function TestQuestions_SelectAnswered(ByVal CourseStudentId As Integer) As List(Of TestQuestionsInfo)
-        Dim result As List(Of TestQuestionsInfo)
-        result = CBO.FillCollection(Of TestQuestionsInfo)(DotNetNuke.Data.DataProvider.Instance.ExecuteReader("EvroLorMLMS_TestQuestions_SelectAnswered", CourseStudentId))
-        Return result
+        Return CBO.FillCollection(Of TestQuestionsInfo)(DotNetNuke.Data.DataProvider.Instance.ExecuteReader("EvroLorMLMS_TestQuestions_SelectAnswered", CourseStudentId))
     End Function
 
     ''' -----------------------------------------------------------------------------
@@ -195,11 +189,9 @@ Public Class TestQuestionsController
 
     <DataObjectMethod(DataObjectMethodType.Select)> _
     Public Shared Function TestQuestions_SelectAnsweredWithResults(ByVal CourseStudentId As Integer) As List(Of TestQuestionsInfo)
-        Dim result As List(Of TestQuestionsInfo)
         ' Only properties whose columns the procedure returns are filled. TestAnswerText and
         ' IsCorrectAnswer stay Nothing and False unless it returns them.
-        result = CBO.FillCollection(Of TestQuestionsInfo)(DotNetNuke.Data.DataProvider.Instance.ExecuteReader("EvroLorMLMS_TestQuestions_SelectAnsweredWithResults", CourseStudentId))
-        Return result
+        Return CBO.FillCollection(Of TestQuestionsInfo)(DotNetNuke.Data.DataProvider.Instance.ExecuteReader("EvroLorMLMS_TestQuestions_SelectAnsweredWithResults", CourseStudentId))
     End Function
 
     ''' -----------------------------------------------------------------------------
@@ -212,12 +204,10 @@ Public Class TestQuestionsController
     ''' -----------------------------------------------------------------------------
 
     <DataObjectMethod(DataObjectMethodType.Select)> _
-    Public Shared Function TestQuestions_TestQuestions_SelectNextUnanswered(ByVal CourseStudentId As Integer) As TestQuestionsInfo
-        Dim result As TestQuestionsInfo
+    Public Shared Function TestQuestions_SelectNextUnanswered(ByVal CourseStudentId As Integer) As TestQuestionsInfo
         ' FillObject reads only the first row. When no row comes back it returns Nothing, so
         ' callers must check before use.
-        result = CBO.FillObject(Of TestQuestionsInfo)(DotNetNuke.Data.DataProvider.Instance.ExecuteReader("EvroLorMLMS_TestQuestions_SelectNextUnanswered", CourseStudentId))
-        Return result
+        Return CBO.FillObject(Of TestQuestionsInfo)(DotNetNuke.Data.DataProvider.Instance.ExecuteReader("EvroLorMLMS_TestQuestions_SelectNextUnanswered", CourseStudentId))
     End Function
 
     ''' -----------------------------------------------------------------------------
@@ -231,10 +221,8 @@ Public Class TestQuestionsController
 
     <DataObjectMethod(DataObjectMethodType.Select)> _
     Public Shared Function TestQuestions_SelectByID(ByVal TestQuestionID As Integer) As TestQuestionsInfo
-        Dim result As TestQuestionsInfo
         ' Returns Nothing for an ID that matches no row.
-        result = CBO.FillObject(Of TestQuestionsInfo)(DotNetNuke.Data.DataProvider.Instance.ExecuteReader("EvroLorMLMS_TestQuestions_SelectByID", TestQuestionID))
-        Return result
+        Return CBO.FillObject(Of TestQuestionsInfo)(DotNetNuke.Data.DataProvider.Instance.ExecuteReader("EvroLorMLMS_TestQuestions_SelectByID", TestQuestionID))
     End Function
 
     ''' -----------------------------------------------------------------------------
@@ -248,10 +236,8 @@ Public Class TestQuestionsController
 
     <DataObjectMethod(DataObjectMethodType.Select)> _
     Public Shared Function TestQuestions_SelectAll() As List(Of TestQuestionsInfo)
-        Dim result As List(Of TestQuestionsInfo)
         ' Takes no filter. Everything the procedure returns is loaded into one list in memory.
-        result = CBO.FillCollection(Of TestQuestionsInfo)(DotNetNuke.Data.DataProvider.Instance.ExecuteReader("EvroLorMLMS_TestQuestions_SelectALL"))
-        Return result
+        Return CBO.FillCollection(Of TestQuestionsInfo)(DotNetNuke.Data.DataProvider.Instance.ExecuteReader("EvroLorMLMS_TestQuestions_SelectALL"))
     End Function
 
 
@@ -266,9 +252,7 @@ Public Class TestQuestionsController
 
     <DataObjectMethod(DataObjectMethodType.Select)> _
     Public Shared Function TestQuestions_SelectBy_CourseID(ByVal _CourseID As Integer) As List(Of TestQuestionsInfo)
-        Dim result As List(Of TestQuestionsInfo)
-        result = CBO.FillCollection(Of TestQuestionsInfo)(DotNetNuke.Data.DataProvider.Instance.ExecuteReader("EvroLorMLMS_TestQuestions_SelectBy_CourseID", _CourseID))
-        Return result
+        Return CBO.FillCollection(Of TestQuestionsInfo)(DotNetNuke.Data.DataProvider.Instance.ExecuteReader("EvroLorMLMS_TestQuestions_SelectBy_CourseID", _CourseID))
     End Function
 
     ''' -----------------------------------------------------------------------------
@@ -283,11 +267,9 @@ Public Class TestQuestionsController
 
     <DataObjectMethod(DataObjectMethodType.Select)> _
     Public Shared Function TestQuestions_SelectWithAnswersBy_CourseID(ByVal _CourseID As Integer) As List(Of TestQuestionsInfo)
-        Dim result As List(Of TestQuestionsInfo)
         ' Nothing here groups rows, so each returned row becomes its own TestQuestionsInfo.
         ' TestAnswerText and IsCorrectAnswer are filled only from columns the procedure returns.
-        result = CBO.FillCollection(Of TestQuestionsInfo)(DotNetNuke.Data.DataProvider.Instance.ExecuteReader("EvroLorMLMS_TestQuestions_SelectWithAnswersBy_CourseID", _CourseID))
-        Return result
+        Return CBO.FillCollection(Of TestQuestionsInfo)(DotNetNuke.Data.DataProvider.Instance.ExecuteReader("EvroLorMLMS_TestQuestions_SelectWithAnswersBy_CourseID", _CourseID))
     End Function
 
 #End Region
