@@ -40,9 +40,9 @@ Public Class AdminListsTests
     End Function
 
     Private Shared Function FacilityTypeId(name As String) As Integer
-        Dim id = Db.Scalar("SELECT MIN(FacilityTypeID) FROM EvroLorMLMS_FacilityTypes WHERE _ModuleID = @p0 AND FacilityTYpe = @p1", Mid, name)
+        Dim id = Db.Scalar("SELECT MIN(FacilityTypeID) FROM EvroLorMLMS_FacilityTypes WHERE _ModuleID = @p0 AND FacilityType = @p1", Mid, name)
         If id IsNot Nothing Then Return CInt(id)
-        Dim t As New FacilityTypesInfo With {._ModuleID = Mid, .FacilityTYpe = name, .CreatedByUser = 1, .CreatedDate = Date.Now.ToString()}
+        Dim t As New FacilityTypesInfo With {._ModuleID = Mid, .FacilityType = name, .CreatedByUser = 1, .CreatedDate = Date.Now.ToString()}
         FacilityTypesController.FacilityTypes_Insert(t)
         Return t.FacilityTypeID
     End Function

@@ -57,7 +57,7 @@ Partial Class FacilityEditor
     Private Sub loadFacilityTypes()
         Dim facilityTypes As List(Of FacilityTypesInfo) = FacilityTypesController.FacilityTypes_SelectAll(Me.ModuleId)
         With ddlFacilityType
-            .DataTextField = "FacilityTYpe"
+            .DataTextField = "FacilityType"
             .DataValueField = "FacilityTypeID"
             .DataSource = facilityTypes
             .DataBind()

@@ -47,7 +47,7 @@ Public Class FacilityTypesController
         ' order must follow the procedure's signature.
         Dim newID As Integer = DotNetNuke.Data.DataProvider.Instance().ExecuteScalar(Of Integer)("EvroLorMLMS_FacilityTypes_Insert", _
                         dataUtility.GetNull(FacilityTypesInfo._ModuleID), _
-                        dataUtility.GetNull(FacilityTypesInfo.FacilityTYpe), _
+                        dataUtility.GetNull(FacilityTypesInfo.FacilityType), _
                         dataUtility.GetNull(FacilityTypesInfo.IsAffiliate), _
                         dataUtility.GetNull(FacilityTypesInfo.IsOther), _
                         dataUtility.GetNull(FacilityTypesInfo.CreatedByUser), _
@@ -66,7 +66,7 @@ Public Class FacilityTypesController
         DotNetNuke.Data.DataProvider.Instance().ExecuteNonQuery("EvroLorMLMS_FacilityTypes_Update", _
                         dataUtility.GetNull(FacilityTypesInfo.FacilityTypeID), _
                         dataUtility.GetNull(FacilityTypesInfo._ModuleID), _
-                        dataUtility.GetNull(FacilityTypesInfo.FacilityTYpe), _
+                        dataUtility.GetNull(FacilityTypesInfo.FacilityType), _
                         dataUtility.GetNull(FacilityTypesInfo.IsAffiliate), _
                         dataUtility.GetNull(FacilityTypesInfo.IsOther), _
                         dataUtility.GetNull(FacilityTypesInfo.CreatedByUser), _

@@ -65,7 +65,7 @@ Public Class FacilityTypesInfo
     End Property
 
 
-    Public Property FacilityTYpe() As String
+    Public Property FacilityType() As String
         Get
             Return _facilityTYpe
         End Get

@@ -173,7 +173,7 @@ CREATE TABLE IF NOT EXISTS EvroLorMLMS_Facilities (
 CREATE TABLE IF NOT EXISTS EvroLorMLMS_FacilityTypes (
     FacilityTypeID INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
     _ModuleID INT NULL,
-    FacilityTYpe VARCHAR(255) NULL,
+    FacilityType VARCHAR(255) NULL,
     IsAffiliate TINYINT(1) NULL,
     IsOther TINYINT(1) NULL,
     CreatedByUser INT NULL,
@@ -1482,15 +1482,15 @@ END//
 DROP PROCEDURE IF EXISTS EvroLorMLMS_FacilityTypes_Insert//
 CREATE PROCEDURE EvroLorMLMS_FacilityTypes_Insert(
     IN p_ModuleID INT,
-    IN p_FacilityTYpe VARCHAR(255),
+    IN p_FacilityType VARCHAR(255),
     IN p_IsAffiliate TINYINT(1),
     IN p_IsOther TINYINT(1),
     IN p_CreatedByUser INT,
     IN p_CreatedDate VARCHAR(50)
 )
 BEGIN
-    INSERT INTO EvroLorMLMS_FacilityTypes (_ModuleID, FacilityTYpe, IsAffiliate, IsOther, CreatedByUser, CreatedDate)
-    VALUES (p_ModuleID, p_FacilityTYpe, p_IsAffiliate, p_IsOther, p_CreatedByUser, p_CreatedDate);
+    INSERT INTO EvroLorMLMS_FacilityTypes (_ModuleID, FacilityType, IsAffiliate, IsOther, CreatedByUser, CreatedDate)
+    VALUES (p_ModuleID, p_FacilityType, p_IsAffiliate, p_IsOther, p_CreatedByUser, p_CreatedDate);
     SELECT LAST_INSERT_ID();
 END//
 
@@ -1498,7 +1498,7 @@ DROP PROCEDURE IF EXISTS EvroLorMLMS_FacilityTypes_Update//
 CREATE PROCEDURE EvroLorMLMS_FacilityTypes_Update(
     IN p_FacilityTypeID INT,
     IN p_ModuleID INT,
-    IN p_FacilityTYpe VARCHAR(255),
+    IN p_FacilityType VARCHAR(255),
     IN p_IsAffiliate TINYINT(1),
     IN p_IsOther TINYINT(1),
     IN p_CreatedByUser INT,
@@ -1507,7 +1507,7 @@ CREATE PROCEDURE EvroLorMLMS_FacilityTypes_Update(
 BEGIN
     UPDATE EvroLorMLMS_FacilityTypes SET
         _ModuleID = p_ModuleID,
-        FacilityTYpe = p_FacilityTYpe,
+        FacilityType = p_FacilityType,
         IsAffiliate = p_IsAffiliate,
         IsOther = p_IsOther,
         CreatedByUser = p_CreatedByUser,
@@ -1528,7 +1528,7 @@ CREATE PROCEDURE EvroLorMLMS_FacilityTypes_SelectByID(
     IN p_FacilityTypeID INT
 )
 BEGIN
-    SELECT FacilityTypeID, _ModuleID, FacilityTYpe, IsAffiliate, IsOther, CreatedByUser, CreatedDate
+    SELECT FacilityTypeID, _ModuleID, FacilityType, IsAffiliate, IsOther, CreatedByUser, CreatedDate
     FROM EvroLorMLMS_FacilityTypes
     WHERE FacilityTypeID = p_FacilityTypeID;
 END//
@@ -1538,7 +1538,7 @@ CREATE PROCEDURE EvroLorMLMS_FacilityTypes_SelectALL(
     IN p_ModuleID INT
 )
 BEGIN
-    SELECT FacilityTypeID, _ModuleID, FacilityTYpe, IsAffiliate, IsOther, CreatedByUser, CreatedDate
+    SELECT FacilityTypeID, _ModuleID, FacilityType, IsAffiliate, IsOther, CreatedByUser, CreatedDate
     FROM EvroLorMLMS_FacilityTypes
     WHERE _ModuleID = p_ModuleID
     ORDER BY FacilityTypeID;
@@ -1552,7 +1552,7 @@ CREATE PROCEDURE EvroLorMLMS_FacilityTypes_Init(
 BEGIN
     DECLARE v_Now VARCHAR(50) DEFAULT DATE_FORMAT(NOW(), '%c/%e/%Y %l:%i:%s %p');
     IF NOT EXISTS (SELECT 1 FROM EvroLorMLMS_FacilityTypes WHERE _ModuleID = p_ModuleID) THEN
-        INSERT INTO EvroLorMLMS_FacilityTypes (_ModuleID, FacilityTYpe, IsAffiliate, IsOther, CreatedByUser, CreatedDate)
+        INSERT INTO EvroLorMLMS_FacilityTypes (_ModuleID, FacilityType, IsAffiliate, IsOther, CreatedByUser, CreatedDate)
         VALUES
             (p_ModuleID, 'Primary', 0, 0, NULL, v_Now),
             (p_ModuleID, 'Affiliate', 1, 0, NULL, v_Now),
@@ -2319,7 +2319,7 @@ CREATE PROCEDURE EvroLorMLMS_StudentFacility_SelectByID(
     IN p_StudentID INT
 )
 BEGIN
-    SELECT ft.FacilityTYpe AS FacilityType,
+    SELECT ft.FacilityType AS FacilityType,
            COALESCE(ft.IsAffiliate, 0) AS IsAffiliate,
            COALESCE(ft.IsOther, 0) AS IsOther,
            (SELECT o.OtherFacilityName
