@@ -123,7 +123,7 @@ Public Class StudentTest
         End Set
     End Property
 
-    Private Const BUTTON_CAPTION_NEXT_QUESTION As String = "Next Question" ' 101714
+    Private Const BUTTON_CAPTION_NEXT_QUESTION As String = "Next Question"
     Private Const BUTTON_CAPTION_SUBMIT_ANSWER As String = "Submit Answer"
 
 
@@ -156,18 +156,13 @@ Public Class StudentTest
             gvQuestionsWithAnswers.DataBind()
 
 
-            ' 102514 dnn 5629
             LastAnswerStatus = New AnswerData
-            ' end of 102514 dnn 5629
 
-            ' 101714 dnn 5631
             ' build a randomized list of question for the test
             buildQuestionList(_infoCourse.CourseID,
                               _myInfo.CourseStudentId,
                               _infoCourse.NumQuestionsToAsk)
 
-            ' end of 101714 dnn 5631
-            ' 102514 dnn5629
             If loadNextQuestion() IsNot Nothing Then
                 btnSubmit.Text = BUTTON_CAPTION_SUBMIT_ANSWER
                 pnlInner.Visible = True
@@ -191,8 +186,6 @@ Public Class StudentTest
     End Sub
 
     Private Sub buildQuestionList(ByVal courseId As Integer, ByVal courseStudentId As Integer, ByVal numQuestionsToAsk As Integer)
-
-        ' 101714 dnn5631
 
         Dim listAnsweredQuestions As List(Of EvroLor.Modules.MightyLMS.SqlDataProvider.TestQuestionsInfo)
         Dim listUnAnsweredQuestions As List(Of EvroLor.Modules.MightyLMS.SqlDataProvider.TestQuestionsInfo)
@@ -238,10 +231,10 @@ Public Class StudentTest
         ' pick randomly from unanswered list for remainder of the questions
         LastAnswerStatus.QuestionList = New List(Of EvroLor.Modules.MightyLMS.SqlDataProvider.TestQuestionsInfo)
         While listUnAnsweredQuestions.Count > 0
-            Dim next_rand As Integer = random.Next(0, listUnAnsweredQuestions.Count)
-            LastAnswerStatus.QuestionList.Add(listUnAnsweredQuestions(next_rand))
+            Dim randomIndex As Integer = random.Next(0, listUnAnsweredQuestions.Count)
+            LastAnswerStatus.QuestionList.Add(listUnAnsweredQuestions(randomIndex))
             numRandomQuestionAdded += 1
-            listUnAnsweredQuestions.RemoveAt(next_rand)
+            listUnAnsweredQuestions.RemoveAt(randomIndex)
             If numRandomQuestionAdded = numRandomQuestions Then Exit While
         End While
 
@@ -281,12 +274,9 @@ Public Class StudentTest
 
     Protected Sub btnSubmit_Click(sender As Object, e As EventArgs) Handles btnSubmit.Click
 
-        ' 101714 dnn5365
-
         'decide what to do based on flag
         Select Case btnSubmit.Text
             Case BUTTON_CAPTION_NEXT_QUESTION
-                ' 101714 dnn case with constant put
                 ' set to get next question
                 lblMainMessage.Visible = True
                 lblMainMessage.Text = "Here is your next question..."
@@ -294,16 +284,13 @@ Public Class StudentTest
                 pnlCorrectAnswerMsg.Visible = False
                 lblCorrectAnswerMsg.Text = ""
                 btnSubmit.Text = BUTTON_CAPTION_SUBMIT_ANSWER
-                'end of 101714  dnn case with constant put
 
-                ' 102514 dnn5629
                 'If Last Question Answered Incorrectly, Display Next Question 
                 If loadNextQuestion() Is Nothing Then
                     'reached end of questions
                     handleLastQuestion()
                 End If
             Case BUTTON_CAPTION_SUBMIT_ANSWER
-                'end of 102514 dnn5629
 
                 'check if submitted answer was correct
                 checkAnswer()
@@ -340,7 +327,6 @@ Public Class StudentTest
         If answerInfo.IsCorrectAnswer Then
             ' if selected an *correct* answer
 
-            ' 101714 dnn5629
             'If Last Question Answered Incorrectly, Display Next Question 
             lblMainMessage.Visible = True
             lblMainMessage.Text = "That was the correct answer, here is your next question..."
@@ -352,16 +338,13 @@ Public Class StudentTest
             If loadNextQuestion() Is Nothing Then
                 'reached end of questions
                 handleLastQuestion()
-                ' 102514 done dnn5629
                 'done
                 Exit Sub
             End If
 
         Else
 
-            ' 101714 dnn5629
             'Last Question Answered Incorrectly
-            'end of 101714  dnn5629
 
             ' Show Correct Answer 
             lblMainMessage.Visible = True
@@ -388,13 +371,9 @@ Public Class StudentTest
                 Next
             End If
 
-            'end of 101714  dnn5629
-
-            ' 101714 dnn5629
             'no more answers are accepted
             optlstAnswers.Enabled = False
             btnSubmit.Text = BUTTON_CAPTION_NEXT_QUESTION
-            'end of 101714 dnn5629
 
         End If
 
@@ -420,27 +399,27 @@ Public Class StudentTest
     'navigator link set
     Private Sub handleLastQuestion()
 
-        Dim thisCourseStudentModuleInfo As SqlDataProvider.CourseStudentsInfo =
+        Dim thisCourseStudentInfo As SqlDataProvider.CourseStudentsInfo =
             SqlDataProvider.CourseStudentsController.CourseStudents_SelectByID(_myInfo.CourseStudentId)
         pnlInner.Visible = False
 
         Dim infoCourse As SqlDataProvider.CoursesInfo =
-                SqlDataProvider.CoursesController.Courses_SelectByID(thisCourseStudentModuleInfo._CourseID)
+                SqlDataProvider.CoursesController.Courses_SelectByID(thisCourseStudentInfo._CourseID)
 
         Dim listQuestionsCorrectlyAnswered As List(Of SqlDataProvider.TestQuestionsInfo) = SqlDataProvider.TestQuestionsController.TestQuestions_SelectCorrectlyAnswered(_myInfo.CourseStudentId)
         Dim hasPassed As Boolean = False
         'decide if passed
         If infoCourse._PassCriteriaTypeID = 1 Then 'percentage
-            Dim perentPassed As Single = Single.Parse(CStr(100)) * (Single.Parse(CStr(listQuestionsCorrectlyAnswered.Count)) / Single.Parse(CStr(infoCourse.NumQuestionsToAsk)))
-            If perentPassed >= Single.Parse(CStr(infoCourse.PassCriteriaValue)) Then
+            Dim percentPassed As Single = 100 * (CSng(listQuestionsCorrectlyAnswered.Count) / CSng(infoCourse.NumQuestionsToAsk))
+            If percentPassed >= CSng(infoCourse.PassCriteriaValue) Then
                 hasPassed = True
-                Dim msg As String = "You passed the Test with a grade of " + (perentPassed * 100.0).ToString("##0.00") + "%" +
-                    "<br><br>The minimum passing grade is " + Single.Parse(CStr(infoCourse.PassCriteriaValue)).ToString("##0.00") +
+                Dim msg As String = "You passed the Test with a grade of " + (percentPassed * 100.0).ToString("##0.00") + "%" +
+                    "<br><br>The minimum passing grade is " + CSng(infoCourse.PassCriteriaValue).ToString("##0.00") +
                     "%  correct answers." +
                     "<br><br>"
             Else
-                Dim msg As String = "You did not pass the Test - your grade was " + (perentPassed * 100.0).ToString("##0.00") + "%" +
-                                   "<br><br>The minimum passing grade is " + Single.Parse(CStr(infoCourse.PassCriteriaValue)).ToString("##0.00") +
+                Dim msg As String = "You did not pass the Test - your grade was " + (percentPassed * 100.0).ToString("##0.00") + "%" +
+                                   "<br><br>The minimum passing grade is " + CSng(infoCourse.PassCriteriaValue).ToString("##0.00") +
                                    "%  correct answers." +
                                    "<br><br>"
             End If
@@ -454,7 +433,7 @@ Public Class StudentTest
         End If
 
         'set new values
-        With thisCourseStudentModuleInfo
+        With thisCourseStudentInfo
             .DateCompleted = Date.Now().ToString()
             .IsTestCompleted = True
             .HasPassed = hasPassed
@@ -462,13 +441,13 @@ Public Class StudentTest
         End With
 
         'update with new values
-        SqlDataProvider.CourseStudentsController.CourseStudents_Update(thisCourseStudentModuleInfo)
+        SqlDataProvider.CourseStudentsController.CourseStudents_Update(thisCourseStudentInfo)
 
         'move on
         navigator.SetUserControlData(Page, New navigator.StudentTestResultsData(navigator.UserControlKeyType.StudentTestResults,
                 navigator.UserControlKeyType.StudentDashboard,
                 _myInfo.CourseStudentId,
-                thisCourseStudentModuleInfo._CourseID))
+                thisCourseStudentInfo._CourseID))
         Navigator.RedirectToUserControlByKey(navigator.UserControlKeyType.StudentTestResults)
     End Sub
 

@@ -87,7 +87,7 @@ Public Class StudentTestResults
             intQuestionCount += 1
 
             Dim myTestQuestion As TestQuestionsInfo = e.Row.DataItem
-            ' 20121217 set image based on the IsCorrectAnswer flag
+            ' set image based on the IsCorrectAnswer flag
             Dim imgResult As Image = e.Row.FindControl("imgResult")
 
             ' Only wrong answers change the image, so correct rows keep the template's image
