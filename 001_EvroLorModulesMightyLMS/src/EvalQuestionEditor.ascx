@@ -1,4 +1,4 @@
-<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="CKEditorProvider.ascx.vb" Inherits="EvroLor.Modules.MightyLMS.EvalQuestionEditor" %>
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="EvalQuestionEditor.ascx.vb" Inherits="EvroLor.Modules.MightyLMS.EvalQuestionEditor" %>
 <%@ Register TagPrefix="mlms" TagName="EvroLorLabel" Src="Pro-LightLabel.ascx" %>
 <mlms:EvroLorLabel ID="lblMainMessage" runat="server" />
 <asp:Panel ID="pnlMain" runat="server">

@@ -1,4 +1,4 @@
-<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="CKEditorProvider.ascx.vb" Inherits="EvroLor.Modules.MightyLMS.EvaluationEditor" %>
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="EvaluationEditor.ascx.vb" Inherits="EvroLor.Modules.MightyLMS.EvaluationEditor" %>
 <%@ Register TagPrefix="mlms" TagName="EvroLorLabel" Src="Pro-LightLabel.ascx" %>
 <%@ Register TagPrefix="mlms" TagName="EvalQuestionList" Src="EvalQuestionList.ascx" %>
 <mlms:EvroLorLabel ID="lblMainMessage" runat="server" />
