@@ -1,4 +1,4 @@
-<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="ascx.TestAnswerEditor.ascx.vb" Inherits="EvroLor.Modules.MightyLMS.TestAnswerEditor" %>
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="TestAnswerEditor.ascx.vb" Inherits="EvroLor.Modules.MightyLMS.TestAnswerEditor" %>
 <%@ Register TagPrefix="mlms" TagName="EvroLorLabel" Src="Pro-LightLabel.ascx" %>
 <mlms:EvroLorLabel ID="lblMainMessage" runat="server" />
 <asp:Panel ID="pnlMain" runat="server">

@@ -1,4 +1,4 @@
-<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="ascx.TestAnswerList.ascx.vb" Inherits="EvroLor.Modules.MightyLMS.TestAnswerList" %>
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="TestAnswerList.ascx.vb" Inherits="EvroLor.Modules.MightyLMS.TestAnswerList" %>
 <%@ Register TagPrefix="mlms" TagName="EvroLorLabel" Src="Pro-LightLabel.ascx" %>
 <mlms:EvroLorLabel ID="lblMainMessage" runat="server" />
 <asp:Panel ID="pnlMain" runat="server">

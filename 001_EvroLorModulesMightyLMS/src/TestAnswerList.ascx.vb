@@ -15,17 +15,17 @@ Public Class TestAnswerList
     ''' <summary>
     ''' Kept in view state so it survives postbacks. It reads as False until the host sets it.
     ''' </summary>
-    Const KEY_QUESTION_LIST_COURSE_HAS_STUDENTS As String = "TestAnswerListCourseHasStudents"
+    Const KEY_ANSWER_LIST_COURSE_HAS_STUDENTS As String = "TestAnswerListCourseHasStudents"
     Public Property CourseHasStudents() As Boolean
         Get
-            If Not ViewState(KEY_QUESTION_LIST_COURSE_HAS_STUDENTS) Is Nothing Then
-                Return Boolean.Parse(CStr(ViewState(KEY_QUESTION_LIST_COURSE_HAS_STUDENTS)))
+            If Not ViewState(KEY_ANSWER_LIST_COURSE_HAS_STUDENTS) Is Nothing Then
+                Return Boolean.Parse(CStr(ViewState(KEY_ANSWER_LIST_COURSE_HAS_STUDENTS)))
             Else
                 Return False
             End If
         End Get
         Set(ByVal value As Boolean)
-            ViewState(KEY_QUESTION_LIST_COURSE_HAS_STUDENTS) = value
+            ViewState(KEY_ANSWER_LIST_COURSE_HAS_STUDENTS) = value
         End Set
     End Property
 
@@ -78,12 +78,12 @@ Public Class TestAnswerList
 
     Protected Sub gvAnswerList_RowDataBound(sender As Object, e As GridViewRowEventArgs) Handles gvAnswerList.RowDataBound
         If e.Row.RowType = DataControlRowType.DataRow Then
-            Dim tAI As TestAnswersInfo = CType(e.Row.DataItem, TestAnswersInfo)
+            Dim testAnswer As TestAnswersInfo = CType(e.Row.DataItem, TestAnswersInfo)
             Dim imgButton As ImageButton = CType(e.Row.FindControl("imgbtnAnswerEdit"), ImageButton)
             If CourseHasStudents Then imgButton.Visible = False
             imgButton = CType(e.Row.FindControl("imgbtnAnswerDelete"), ImageButton)
             ' Returning false from confirm cancels the delete postback.
-            imgButton.Attributes.Add("onclick", "javascript:return confirm('Are you sure you want to delete Answer # " & tAI.TestAnswerNumber.ToString() & "?')")
+            imgButton.Attributes.Add("onclick", "javascript:return confirm('Are you sure you want to delete Answer # " & testAnswer.TestAnswerNumber.ToString() & "?')")
             If CourseHasStudents Then imgButton.Visible = False
         End If
     End Sub
