@@ -381,7 +381,7 @@ Partial Class Configuration
 
 #Region " Attributes "
 
-    Private _myInfo As navigator.CourseLInkEditorData
+    Private _myInfo As navigator.CourseLinkEditorData
 
     'Dotcom Licensing
     Protected ReadOnly Property LicenseKey() As String

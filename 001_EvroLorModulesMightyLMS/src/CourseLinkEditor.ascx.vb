@@ -21,7 +21,7 @@ Imports DotNetNuke.Services.Localization
 Public Class CourseLinkEditor
     Inherits MightyLMSModuleBase
 
-    Private _myInfo As navigator.CourseLInkEditorData
+    Private _myInfo As navigator.CourseLinkEditorData
 
 #Region " Page_Load "
 

@@ -261,17 +261,17 @@ Partial Public Class SysAdminDashboard
             Dim objRoleController = New RoleController
 
 
-            Dim rslt = roleHelper.CreateSecurtyRole(PortalSettings, objRoleController, "MightyLMS System Administrators", "MightyLMS System Administrators")
+            Dim rslt = roleHelper.CreateSecurityRole(PortalSettings, objRoleController, "MightyLMS System Administrators", "MightyLMS System Administrators")
 
             ' An already existing role counts as success, so this method can run again after a
             ' partial earlier run.
             If rslt = roleHelper.RoleCreationResult.created Or rslt = roleHelper.RoleCreationResult.notCreatedAlreadyExists Then
 
-                rslt = roleHelper.CreateSecurtyRole(PortalSettings, objRoleController, "MightyLMS Course Administrators", "MightyLMS Course Administrators")
+                rslt = roleHelper.CreateSecurityRole(PortalSettings, objRoleController, "MightyLMS Course Administrators", "MightyLMS Course Administrators")
 
                 If rslt = roleHelper.RoleCreationResult.created Or rslt = roleHelper.RoleCreationResult.notCreatedAlreadyExists Then
 
-                    rslt = roleHelper.CreateSecurtyRole(PortalSettings, objRoleController, "MightyLMS Students", "MightyLMS Students")
+                    rslt = roleHelper.CreateSecurityRole(PortalSettings, objRoleController, "MightyLMS Students", "MightyLMS Students")
 
                     If rslt = roleHelper.RoleCreationResult.created Or rslt = roleHelper.RoleCreationResult.notCreatedAlreadyExists Then
                         roleCreationResult = roleHelper.RoleCreationResult.created

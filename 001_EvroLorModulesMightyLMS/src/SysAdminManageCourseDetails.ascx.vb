@@ -298,7 +298,7 @@ Partial Public Class SysAdminManageCourseDetails
                             , .CreatedDate = Date.Now.ToString()}
                         CourseFilesController.CourseFiles_Insert(CI_CourseFile)
 
-                    Case FileUploadType.SupplemntalFile
+                    Case FileUploadType.SupplementalFile
                         ' First actually add the new Record 
                         Dim CI_CourseSuppFile As New CourseSuppFilesInfo() With {._CourseID = _myInfo.CourseId _
                             , .FileNumber = getNextCourseSuppFileNumber() _
@@ -354,8 +354,8 @@ Partial Public Class SysAdminManageCourseDetails
 
         lblCourseNumber.Text = myCourseInfo.CourseIDNumber
         lblCourseName.Text = myCourseInfo.CourseName
-        lblActive.Text = ParseYesNo(myCourseInfo.IsActive)
-        lblRetired.Text = ParseYesNo(myCourseInfo.IsRetired)
+        lblActive.Text = FormatYesNo(myCourseInfo.IsActive)
+        lblRetired.Text = FormatYesNo(myCourseInfo.IsRetired)
         ' RetirementDate is parsed with the current culture's rules. A value that is not a
         ' parseable date throws and stops the first load.
         lblRetirementDate.Text = Date.Parse(myCourseInfo.RetirementDate).ToShortDateString
@@ -414,8 +414,8 @@ Partial Public Class SysAdminManageCourseDetails
     '
     Protected Sub lnkbtnUploadSupplementalCourseFile_Click(sender As Object, e As EventArgs) Handles lnkbtnUploadSupplementalCourseFile.Click
         ' Request File Upload
-        SetUserControlData(Page, New UploadFileData(UserControlKeyType.FileUploader, UserControlKeyType.SysAdminManageCourseDetails, _myInfo.CourseUpdateMode, _myInfo.CourseId, FileUploadType.SupplemntalFile, False))
-        ' This matches the course file upload except for the SupplemntalFile type, which
+        SetUserControlData(Page, New UploadFileData(UserControlKeyType.FileUploader, UserControlKeyType.SysAdminManageCourseDetails, _myInfo.CourseUpdateMode, _myInfo.CourseId, FileUploadType.SupplementalFile, False))
+        ' This matches the course file upload except for the SupplementalFile type, which
         ' addFileRecord uses to choose the supplemental table.
         Navigator.RedirectToUserControlByKey(UserControlKeyType.FileUploader)
 
@@ -426,7 +426,7 @@ Partial Public Class SysAdminManageCourseDetails
     '
     Protected Sub lnkbtnAddLink_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lnkbtnAddLink.Click
         ' Launch the Course Link Editor to Add A New Link ("add")
-        SetUserControlData(Page, New CourseLInkEditorData(UserControlKeyType.CourseLinkEditor _
+        SetUserControlData(Page, New CourseLinkEditorData(UserControlKeyType.CourseLinkEditor _
                                                           , UserControlKeyType.SysAdminManageCourseDetails _
                                                           , _myInfo.CourseId _
                                                           , utility.CourseLinkUpdateMode.add _
@@ -730,7 +730,7 @@ Partial Public Class SysAdminManageCourseDetails
     ''' The request is refused here when students are registered, before AddNewQuestion repeats the
     ''' same check.
     ''' </summary>
-    Protected Sub TestQuestionsList1_AddTestQuestionRequest(sender As Object) Handles TestQuestionList1.AddTestQuestionRequest
+    Protected Sub TestQuestionList1_AddTestQuestionRequest(sender As Object) Handles TestQuestionList1.AddTestQuestionRequest
         ' Trying to add a new Test Question
         If _myInfo.CourseHasStudents = False Then
             ' Add a new Question to this Course! 
@@ -747,7 +747,7 @@ Partial Public Class SysAdminManageCourseDetails
     ''' The mode from TestQuestionList1 is passed on unchanged to the editor, together with the
     ''' course id and the student flag.
     ''' </summary>
-    Protected Sub TestQuestionsList1_EditTestQuestionRequest(sender As Object, questionUpdateMode As utility.QuestionUpdateMode, testQuestionId As Integer) Handles TestQuestionList1.EditTestQuestionRequest
+    Protected Sub TestQuestionList1_EditTestQuestionRequest(sender As Object, questionUpdateMode As utility.QuestionUpdateMode, testQuestionId As Integer) Handles TestQuestionList1.EditTestQuestionRequest
         ' Trying to edit or delete a Test Question.
 
         If _myInfo.CourseHasStudents = False Then

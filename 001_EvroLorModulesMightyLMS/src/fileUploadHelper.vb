@@ -11,7 +11,7 @@ Public Class fileUploadHelper
 
     Public Enum FileUploadType As Integer
         CourseFile
-        SupplemntalFile
+        SupplementalFile
     End Enum
 
     ''' <summary>

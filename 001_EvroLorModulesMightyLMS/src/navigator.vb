@@ -452,16 +452,16 @@ Public Class navigator
 
            Public Sub New(targetUserControlKey As UserControlKeyType, returnToUserControlKey As UserControlKeyType, evaluationUpdateMode As utility.EvaluationUpdateMode, evaluationId As Integer, evaluationIsAssignedToCourse As Boolean, evalQuestionUpdateMode As utility.EvalQuestionUpdateMode, evalQuestionId As Integer)
                MyBase.New(targetUserControlKey, returnToUserControlKey)
-               Me.evaluationUpdateMode = evaluationUpdateMode
+               Me.EvaluationUpdateMode = evaluationUpdateMode
                Me.EvaluationID = evaluationId
-               Me.EvaluationIsAssinedToCourse = evaluationIsAssignedToCourse
+               Me.EvaluationIsAssignedToCourse = evaluationIsAssignedToCourse
                Me.EvalQuestionUpdateMode = evalQuestionUpdateMode
                Me.EvalQuestionId = evalQuestionId
            End Sub
 
-           Public Property evaluationUpdateMode As utility.EvaluationUpdateMode
+           Public Property EvaluationUpdateMode As utility.EvaluationUpdateMode
            Public Property EvaluationID As Integer = -1
-           Public Property EvaluationIsAssinedToCourse As Boolean = False
+           Public Property EvaluationIsAssignedToCourse As Boolean = False
            Public Property EvalQuestionUpdateMode As utility.EvalQuestionUpdateMode
            Public Property EvalQuestionId As Integer = -1
        End Class
@@ -544,8 +544,8 @@ Public Class navigator
        '
        ' Course Link Editor UserControlData class
        '
-       Public Class CourseLInkEditorData
-           Inherits usercontroldata
+       Public Class CourseLinkEditorData
+           Inherits UserControlData
 
            Public Sub New(targetUserControlKey As UserControlKeyType, returnToUserControlKey As UserControlKeyType, courseId As Integer, courseLinkUpdateMode As utility.CourseLinkUpdateMode, courseLinkId As Integer)
                MyBase.New(targetUserControlKey, returnToUserControlKey)

@@ -14,7 +14,7 @@ Public Class roleHelper
 
     'Different roles used by the Module
     Public Const ROLE_MIGHTYLMS_STUDENTS As String = "MightyLMS Students"
-    Public Const ROLE_MIGTHYLMS_COURSEADMINISTRATORS As String = "MightyLMS Course Administrators"
+    Public Const ROLE_MIGHTYLMS_COURSEADMINISTRATORS As String = "MightyLMS Course Administrators"
     Public Const ROLE_MIGHTYLMS_SYSTEMADMINISTRATORS As String = "MightyLMS System Administrators"
 
     ''' <summary>
@@ -44,7 +44,7 @@ Public Class roleHelper
     ''' Never throws: exceptions are logged and reported as failed. A role that already exists under
     ''' this name in the portal is left unchanged.
     ''' </summary>
-    Public Shared Function CreateSecurtyRole(ByVal portalSettings As PortalSettings, _
+    Public Shared Function CreateSecurityRole(ByVal portalSettings As PortalSettings, _
                                              ByVal roleController As DotNetNuke.Security.Roles.RoleController, _
                                              ByVal roleName As String, _
                                              ByVal desc As String) As RoleCreationResult

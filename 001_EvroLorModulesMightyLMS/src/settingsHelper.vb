@@ -270,8 +270,8 @@ Public Class settingsHelper
         Return getSetting(tabModuleID, keyName, String.Empty)
     End Function
 
-    Public Shared Function GetTabModuleSetting(ByVal keyName As String, ByVal tabModuleID As Integer, ByVal defaulSettingValue As String) As String
-        Return getSetting(tabModuleID, keyName, defaulSettingValue)
+    Public Shared Function GetTabModuleSetting(ByVal keyName As String, ByVal tabModuleID As Integer, ByVal defaultSettingValue As String) As String
+        Return getSetting(tabModuleID, keyName, defaultSettingValue)
     End Function
 
     ''' <summary>

@@ -70,7 +70,7 @@ Public Class uploadFile
                 Select Case _myInfo.FileUploadType
                     Case fileUploadHelper.FileUploadType.CourseFile
                         lblUploadType.Text = "Click the Browse button to locate to the Course File that you wish to Upload to the Course named '<strong>" & _thisCourse.CourseName & "</strong>'."
-                    Case fileUploadHelper.FileUploadType.SupplemntalFile
+                    Case fileUploadHelper.FileUploadType.SupplementalFile
                         lblUploadType.Text = "Click the Browse button to locate to the Supplemental Course File that you wish to Upload to the Course named '" & _thisCourse.CourseName & "'."
                         ' Supplemental files offer no choice between a file and a URL, so the
                         ' file-type selector is hidden.

@@ -90,7 +90,7 @@ Public Class utility
     ''' Key names for values passed between the module's controls. A reader and a writer must use
     ''' the same constant.
     ''' </summary>
-    Public Const KEYNAME_COURSE_UDPATE_MODE As String = "CourseUpdateMode"
+    Public Const KEYNAME_COURSE_UPDATE_MODE As String = "CourseUpdateMode"
     Public Const KEYNAME_COURSE_ID As String = "CourseId"
     Public Const KEYNAME_QUESTION_INFO_PROVIDED As String = "QuestEditInfo"
     Public Const KEYNAME_QUESTION_UPDATE_MODE As String = "QuestUpdateMode"
@@ -256,7 +256,7 @@ Public Class utility
     ''' keeps the row from collapsing. For example, 3 gives &lt;tr&gt;&lt;td
     ''' colspan="3"&gt;&amp;nbsp;&lt;/td&gt;&lt;/tr&gt;.
     ''' </summary>
-    Public Shared Function addTableRowEmpy(cellCount As Integer) As String
+    Public Shared Function addTableRowEmpty(cellCount As Integer) As String
         Return "<tr><td colspan=""" + cellCount.ToString() + """>&nbsp;</td></tr>"
     End Function
     Public Shared Function addTableRowCell(cell As String) As String
@@ -424,7 +424,7 @@ Public Class utility
     ''' <summary>
     ''' The result is always the String "Yes" or "No", returned as Object.
     ''' </summary>
-    Public Shared Function ParseYesNo(value As Boolean) As Object
+    Public Shared Function FormatYesNo(value As Boolean) As Object
         If value = True Then
             Return "Yes"
         Else
