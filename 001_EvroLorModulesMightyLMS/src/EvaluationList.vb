@@ -72,21 +72,21 @@ Partial Public Class EvaluationList
     ''' </summary>
     Protected Sub gvEvaluationList_RowCommand(sender As Object, e As System.Web.UI.WebControls.GridViewCommandEventArgs) Handles gvEvaluationList.RowCommand
 
-        ' Convert the row index stored in the CommandArgument
+        ' Convert the evaluation ID stored in the CommandArgument
         ' property to an Integer.
-        Dim GroupId As Integer = CInt(e.CommandArgument.ToString())
+        Dim evaluationId As Integer = CInt(e.CommandArgument.ToString())
 
         ' Perform the toggle action indicated by the
         ' CommandName property value
         Select Case e.CommandName.ToLower
             Case "editevaluation"
-                editEvaluation(GroupId)
+                editEvaluation(evaluationId)
                 Exit Select
 
             Case "deleteevaluation"
                 ' Rebind only after a successful delete. A failed delete leaves the list as
                 ' shown, beside the warning.
-                If deleteEvaluation(GroupId) Then
+                If deleteEvaluation(evaluationId) Then
                     loadEvaluationList()
                 End If
                 Exit Select

@@ -82,20 +82,20 @@ Public Class ProfessionList
 	End Sub
 
 	Protected Sub gvProfessionList_RowCommand(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewCommandEventArgs) Handles gvProfessionList.RowCommand
-		Dim index As Integer
+		Dim professionId As Integer
 		Try
 			' CommandArgument is passed on as the Profession id, so the markup must bind it to
 			' the id. A non-numeric argument throws and is reported below.
-			index = CInt(e.CommandArgument.ToString())
+			professionId = CInt(e.CommandArgument.ToString())
 			' Command names are compared in lower case. Any name other than these two is
 			' ignored.
 			Select Case e.CommandName.ToLower
 				Case "editprofession"
-					editProfession(index)
+					editProfession(professionId)
 				Case "deleteprofession"
 					' The grid is reloaded only when the delete succeeded. On failure it stays
 					' as it is, and the warning stays on screen.
-					If deleteProfession(index) Then
+					If deleteProfession(professionId) Then
 						loadProfessionList()
 					End If
 			End Select

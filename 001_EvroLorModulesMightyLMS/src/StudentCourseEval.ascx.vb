@@ -104,9 +104,9 @@ Public Class StudentCourseEval
         Dim theButtonList As RadioButtonList
         Dim phButtonList As PlaceHolder
         If e.Row.RowType = DataControlRowType.DataRow Then
-            Dim infoER As EvalQuestionsInfo = CType(e.Row.DataItem, EvalQuestionsInfo)
+            Dim infoEvalQuestion As EvalQuestionsInfo = CType(e.Row.DataItem, EvalQuestionsInfo)
             phButtonList = CType(e.Row.FindControl("phButtonList"), PlaceHolder)
-            theButtonList = buildEvalAnswerButtonlist(infoER._EvaluationID, infoER.EvaluationQuestionID)
+            theButtonList = buildEvalAnswerButtonlist(infoEvalQuestion._EvaluationID, infoEvalQuestion.EvaluationQuestionID)
             phButtonList.Controls.Add(theButtonList)
         End If
     End Sub

@@ -105,8 +105,8 @@ Partial Public Class StudentDashboard
 
             Case "evalcourse"
 
-                Dim data2 As New navigator.StudentCourseEvalData(navigator.UserControlKeyType.StudentCourseEval, navigator.UserControlKeyType.StudentDashboard, courseStudentID, courseStudent._CourseID)
-                navigator.SetUserControlData(Me.Page, data2)
+                Dim data As New navigator.StudentCourseEvalData(navigator.UserControlKeyType.StudentCourseEval, navigator.UserControlKeyType.StudentDashboard, courseStudentID, courseStudent._CourseID)
+                navigator.SetUserControlData(Me.Page, data)
                 Navigator.RedirectToUserControlByKey(UserControlKeyType.StudentCourseEval)
 
             Case "unregcourse"

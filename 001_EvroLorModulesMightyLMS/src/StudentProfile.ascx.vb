@@ -384,9 +384,9 @@ Partial Public Class StudentProfile
     Private Sub addStudentToRole()
 
         Dim objRoleController As New DotNetNuke.Security.Roles.RoleController()
-        Dim objRoleString As DotNetNuke.Security.Roles.RoleInfo = objRoleController.GetRoleByName(Me.PortalId, "MightyLMS Students")
+        Dim objRole As DotNetNuke.Security.Roles.RoleInfo = objRoleController.GetRoleByName(Me.PortalId, "MightyLMS Students")
         ' Null.NullDate for both dates gives the role membership no start or expiry limit.
-        objRoleController.AddUserRole(Me.PortalId, Me.UserInfo.UserID, objRoleString.RoleID, DotNetNuke.Common.Utilities.Null.NullDate, DotNetNuke.Common.Utilities.Null.NullDate)
+        objRoleController.AddUserRole(Me.PortalId, Me.UserInfo.UserID, objRole.RoleID, DotNetNuke.Common.Utilities.Null.NullDate, DotNetNuke.Common.Utilities.Null.NullDate)
 
     End Sub
 

@@ -69,13 +69,13 @@ Partial Class StudentViewCourse
 
     Protected Sub gvCourseFileList_RowDataBound(sender As Object, e As System.Web.UI.WebControls.GridViewRowEventArgs) Handles gvCourseFileList.RowDataBound
         If e.Row.RowType = DataControlRowType.DataRow Then
-            Dim cfl As CourseFilesInfo = CType(e.Row.DataItem, CourseFilesInfo)
+            Dim courseFile As CourseFilesInfo = CType(e.Row.DataItem, CourseFilesInfo)
 
             Dim l As HyperLink = CType(e.Row.FindControl("lnkCourseFile"), HyperLink)
-            If Not cfl.IsExternalURL Then
-                l.NavigateUrl = fileUploadHelper.GetUploadFileLinkPath(PortalId) + cfl.WebFileSystemFileName
+            If Not courseFile.IsExternalURL Then
+                l.NavigateUrl = fileUploadHelper.GetUploadFileLinkPath(PortalId) + courseFile.WebFileSystemFileName
             Else
-                l.NavigateUrl = cfl.ExternalURL
+                l.NavigateUrl = courseFile.ExternalURL
             End If
             l.Attributes.Add("onclick", "javascript:document.getElementById('" + hfHasClickedCourse.ClientID + "').value='true';")
         End If

@@ -652,14 +652,14 @@ Partial Public Class SysAdminDashboard
                 Dim objCourse As CoursesInfo = CType(e.Row.DataItem, CoursesInfo)
 
                 'convert the dates for purposes of display
-                Dim formattedCourseStartDateValue = CType(e.Row.FindControl("lblCourseStartDate"), Label)
+                Dim lblStartDate = CType(e.Row.FindControl("lblCourseStartDate"), Label)
                 ' The control IDs lblCourseStartDate and lblCourseEndDate must match the grid
                 ' template. "d" is the short date pattern, so for example a start date of 5 March
                 ' 2021 in en-US shows as 3/5/2021.
-                formattedCourseStartDateValue.Text = Utility.FormatStringDateTime(objCourse.CourseStartDate, "d")
+                lblStartDate.Text = Utility.FormatStringDateTime(objCourse.CourseStartDate, "d")
 
-                Dim formattedCourseEndDateValue = CType(e.Row.FindControl("lblCourseEndDate"), Label)
-                formattedCourseEndDateValue.Text = Utility.FormatStringDateTime(objCourse.CourseEndDate, "d")
+                Dim lblEndDate = CType(e.Row.FindControl("lblCourseEndDate"), Label)
+                lblEndDate.Text = Utility.FormatStringDateTime(objCourse.CourseEndDate, "d")
 
             End If
 

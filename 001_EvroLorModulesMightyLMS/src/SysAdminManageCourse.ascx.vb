@@ -281,9 +281,9 @@ Partial Public Class SysAdminManageCourse
     ''' A null list or an empty list both count as no answered questions.
     ''' </summary>
     Private Function CourseHasQuestionsWithAnswers() As Boolean
-        Dim qw As List(Of TestQuestionsInfo) = TestQuestionsController.TestQuestions_SelectWithAnswersBy_CourseID(_myInfo.CourseId)
-        If qw IsNot Nothing Then
-            If qw.Count > 0 Then
+        Dim questionsWithAnswers As List(Of TestQuestionsInfo) = TestQuestionsController.TestQuestions_SelectWithAnswersBy_CourseID(_myInfo.CourseId)
+        If questionsWithAnswers IsNot Nothing Then
+            If questionsWithAnswers.Count > 0 Then
                 Return True
             Else
                 Return False
@@ -333,10 +333,10 @@ Partial Public Class SysAdminManageCourse
         End If
         txtDescription.Text = ""
         ddlCourseAdmin.SelectedIndex = -1
-        ' The first course type is selected before GetMaxAttendeesByCourseType so that the
+        ' The first course type is selected before setMaxAttendeesByCourseType so that the
         ' attendee default matches it.
         optlstType.SelectedIndex = 0
-        GetMaxAttendeesByCourseType()
+        setMaxAttendeesByCourseType()
         txtCEUs.Text = ""
         chooseCourseStart.SelectedDateAndTime = Date.Now
         chooseCourseEnd.SelectedDateAndTime = Date.Now
@@ -539,12 +539,12 @@ Partial Public Class SysAdminManageCourse
     End Sub
 
     Protected Sub optlstType_SelectedIndexChanged(sender As Object, e As EventArgs) Handles optlstType.SelectedIndexChanged
-        GetMaxAttendeesByCourseType()
+        setMaxAttendeesByCourseType()
     End Sub
     ''' <summary>
     ''' Runs whenever the type changes, and replaces whatever the user typed in Max. Attendees.
     ''' </summary>
-    Private Sub GetMaxAttendeesByCourseType()
+    Private Sub setMaxAttendeesByCourseType()
         'if no course type selected, set to 0 - force user to select a Course Type else
         'if selected CourseType.IsUnlimitedAttendees is TRUE then set Max Attendees to unlimited and disable.
         'else

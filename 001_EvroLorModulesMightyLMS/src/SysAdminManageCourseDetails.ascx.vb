@@ -533,7 +533,7 @@ Partial Public Class SysAdminManageCourseDetails
     Protected Sub gvSupplementalFileList_RowCommand(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewCommandEventArgs) Handles gvCourseSuppFileList.RowCommand
         ' Handle Delete, Up, and Down commands and any actions...
         ' First get the row command argument which is always the File Id
-        Dim courseFileId As Integer = CInt(e.CommandArgument.ToString)
+        Dim courseSuppFileId As Integer = CInt(e.CommandArgument.ToString)
         ' This grid and the course file grid both use the command name deletefile, compared in
         ' lower case.
         Select Case e.CommandName.ToLower
@@ -542,7 +542,7 @@ Partial Public Class SysAdminManageCourseDetails
                 ' The check is repeated here as well as in RowDataBound, so the delete is refused
                 ' even if the command arrives while the course has students.
                 If _myInfo.CourseHasStudents = False Then
-                    myCourseSuppFile = CourseSuppFilesController.CourseSuppFiles_SelectByID(courseFileId)
+                    myCourseSuppFile = CourseSuppFilesController.CourseSuppFiles_SelectByID(courseSuppFileId)
 
                     ' We have a record, If this File is stored on the server, delete the physical file from our disk space
                     Dim sNetFilePath As Object = myCourseSuppFile.WebFileSystemPath & myCourseSuppFile.WebFileSystemFileName
@@ -579,9 +579,9 @@ Partial Public Class SysAdminManageCourseDetails
                 End If
 
             Case "up"
-                reorderCourseSuppFiles(courseFileId, reorder.direction.up)
+                reorderCourseSuppFiles(courseSuppFileId, reorder.direction.up)
             Case "down"
-                reorderCourseSuppFiles(courseFileId, reorder.direction.down)
+                reorderCourseSuppFiles(courseSuppFileId, reorder.direction.down)
         End Select
     End Sub
     Protected Sub gvSupplementalFileList_RowDataBound(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewRowEventArgs) Handles gvCourseSuppFileList.RowDataBound

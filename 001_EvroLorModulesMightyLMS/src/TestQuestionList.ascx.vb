@@ -116,18 +116,18 @@ Public Class TestQuestionList
     ''' <summary>
     ''' Reads the whole course list, moves the one question, then writes every question back.
     ''' </summary>
-    Private Sub reorderQuestions(ByVal textQuestionId As Integer, ByVal direction As reorder.direction)
+    Private Sub reorderQuestions(ByVal testQuestionId As Integer, ByVal direction As reorder.direction)
         Dim lst As List(Of TestQuestionsInfo)
         lst = TestQuestionsController.TestQuestions_SelectBy_CourseID(CourseId)
 
-        reorder.ReorderTestQuestions(lst, textQuestionId, direction)
+        reorder.ReorderTestQuestions(lst, testQuestionId, direction)
 
         TestQuestionsController.TestQuestions_UpdateList(lst)
 
         ' Rebinds and reselects the moved question so it stays highlighted. Rows are matched
         ' by their lblTestQuestionID label.
         loadQuestionList()
-        gridViewHelper.selectGridViewRowByItemId(textQuestionId, Me.gvQuestionList, "lblTestQuestionID")
+        gridViewHelper.selectGridViewRowByItemId(testQuestionId, Me.gvQuestionList, "lblTestQuestionID")
     End Sub
 
     Private Sub loadQuestionForEdit(ByVal testQuestionId As Integer)
@@ -144,23 +144,23 @@ Public Class TestQuestionList
     Protected Sub gvQuestionList_RowCommand1(sender As Object, e As System.Web.UI.WebControls.GridViewCommandEventArgs) Handles gvQuestionList.RowCommand
         ' Parsed before the command name is checked, so every command raised by this grid must
         ' carry an integer argument.
-        Dim swQuestionId As Integer = CInt(e.CommandArgument.ToString)
+        Dim testQuestionId As Integer = CInt(e.CommandArgument.ToString)
 
         ' Lowercased so command names match regardless of case.
         Select Case e.CommandName.ToLower
             Case "editquestion"
-                loadQuestionForEdit(swQuestionId)
+                loadQuestionForEdit(testQuestionId)
                 Exit Sub
             Case "deletequestion"
-                deleteQuestion(swQuestionId)
+                deleteQuestion(testQuestionId)
                 ' Rebind so the deleted question drops out of the grid.
                 loadQuestionList()
                 Exit Sub
             Case "up"
-                reorderQuestions(swQuestionId, reorder.direction.up)
+                reorderQuestions(testQuestionId, reorder.direction.up)
                 Exit Sub
             Case "down"
-                reorderQuestions(swQuestionId, reorder.direction.down)
+                reorderQuestions(testQuestionId, reorder.direction.down)
                 Exit Sub
             Case Else
                 Exit Sub

@@ -96,24 +96,24 @@ Public Class sendMailHelper
     ''' Body is inserted as HTML without encoding, so any markup in it is rendered in the message.
     ''' </summary>
     Public Sub SendEmail()
-        Dim bGEM As String = "" 'used to store initial body table text
-        bGEM += "<table width=625>" 'begin bGEM table creation
-        bGEM += "<tr>"
+        Dim bodyTable As String = "" 'used to store initial body table text
+        bodyTable += "<table width=625>" 'begin body table creation
+        bodyTable += "<tr>"
 
-        bGEM += "<td>" + Body + "</td>"
-        bGEM += "</tr>"
-        bGEM += "</table>"
+        bodyTable += "<td>" + Body + "</td>"
+        bodyTable += "</tr>"
+        bodyTable += "</table>"
 
         'used to modify body variable and send the entire message to subscribers
-        Dim cbody As String = ""
-        cbody += "<!DOCTYPE HTML PUBLIC ""-//W3C//DTD HTML 4.0 Transitional//EN"">"
-        cbody += "<HTML><HEAD><TITLE></TITLE>"
-        cbody += "<META http-equiv=Content-Type content=""text/html; charset=utf-8"">"
-        cbody += "</HEAD><BODY>"
-        Dim cbody2 As String = "</BODY></HTML>"
+        Dim htmlStart As String = ""
+        htmlStart += "<!DOCTYPE HTML PUBLIC ""-//W3C//DTD HTML 4.0 Transitional//EN"">"
+        htmlStart += "<HTML><HEAD><TITLE></TITLE>"
+        htmlStart += "<META http-equiv=Content-Type content=""text/html; charset=utf-8"">"
+        htmlStart += "</HEAD><BODY>"
+        Dim htmlEnd As String = "</BODY></HTML>"
         ' Body is overwritten with the full wrapped document. A second SendEmail on the same
         ' instance wraps the already-wrapped body again.
-        Body = cbody + bGEM + cbody2
+        Body = htmlStart + bodyTable + htmlEnd
         'send email
         DotNetNuke.Services.Mail.Mail.SendMail(FromEmail, ToEmail, CCEmail, BCCEmail, DotNetNuke.Services.Mail.MailPriority.Normal, Subject, DotNetNuke.Services.Mail.MailFormat.Html, System.Text.Encoding.UTF8, Body, Attachment, smtpServer, smtpAuthentication, smtpUsername, smtpPassword)
     End Sub
