@@ -173,6 +173,6 @@ Partial Class CourseAdminDashboard
         '
         '  Redirect to Profession list
         '
-        Navigator.RedirectToUserControlByKey(navigator.UserControlKeyType.ProfessionList, "ReturnToUserControl=" & 1)
+        Navigator.RedirectToUserControlByKey(navigator.UserControlKeyType.ProfessionList, "ReturnToUserControl=" & navigator.UserControlKeyType.SysAdminDashboard)
     End Sub
 End Class
