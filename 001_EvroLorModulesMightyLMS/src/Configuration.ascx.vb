@@ -22,8 +22,7 @@ Partial Class Configuration
         Get
             ' Returns an empty collection, so this control adds no entries to the module
             ' action menu.
-            Dim Actions As New Entities.Modules.Actions.ModuleActionCollection
-            Return Actions
+            Return New Entities.Modules.Actions.ModuleActionCollection
         End Get
     End Property
 
@@ -94,7 +93,7 @@ Partial Class Configuration
                         utility.SetMessageLabel(fileUploadCertBkgdImageStatus, message, utility.MessageType.IsInfo)
                         fileUploadCertBkgdImageStatus.Visible = True
                         'update modulesetting with virtual filename
-                        modCtl.UpdateTabModuleSetting(TabModuleId, "MightyLmsCertBackgroundImage", virtualPath.ToString())
+                        modCtl.UpdateTabModuleSetting(TabModuleId, "MightyLmsCertBackgroundImage", virtualPath)
                     Else
                         message = "Background Image file size is too large"
                         utility.SetMessageLabel(fileUploadCertBkgdImageStatus, message, utility.MessageType.IsWarning)
@@ -263,7 +262,7 @@ Partial Class Configuration
                 txtCEUDescriptor.Text = settingsHelper.CEUDescriptor(TabModuleId)
                 txtSignatorProfessionalName.Text = settingsHelper.SignatorProfessionalName(TabModuleId)
                 txtSignatorTitle.Text = settingsHelper.SignatorTitle(TabModuleId)
-                txtBottomSpacing.Text = settingsHelper.BottomSpacing(TabModuleId).ToString().ToString()
+                txtBottomSpacing.Text = settingsHelper.BottomSpacing(TabModuleId).ToString()
                 txtEducatorInfo.Text = settingsHelper.EducatorInfo(TabModuleId)
                 txtLicenseKey.Text = settingsHelper.LicenseKey(TabModuleId)
                 ' On first display the licence is checked only when a key is stored and the

@@ -13,8 +13,6 @@ Partial Class CourseAdminDashboard
     Implements DotNetNuke.Entities.Modules.IActionable
 #Region "Page events"
     Protected Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim UserIsAuthenticated As Boolean = Me.Request.IsAuthenticated
-
         If Me.Request.QueryString("error") IsNot Nothing Then
             lblMessage.ForeColor = Drawing.Color.Red
             ' Only the query-string value is HTML-encoded because the label renders its text
@@ -23,7 +21,6 @@ Partial Class CourseAdminDashboard
             pnlMessage.Visible = True
         End If
 
-        Dim ShowMessage As String = Request.QueryString("ShowMessage")
         '
         ' Process only if the user is logged in
         '

@@ -98,11 +98,7 @@ Public Class StudentCEUs
 
     Private Function getAwardedCEUs() As String
 
-        Dim ceus As Single
-
-        ceus = facilityCreditHelper.StudentCreditsThisYearToDate(ModuleId, utility.StudentID)
-
-        Return CStr(ceus)
+        Return CStr(facilityCreditHelper.StudentCreditsThisYearToDate(ModuleId, utility.StudentID))
 
     End Function
 

@@ -72,7 +72,7 @@ Public Class StudentCourseEval
     Private Function buildEvalAnswerButtonlist(ByVal evaluationId As Integer, _
                                                ByVal evaluationQuestionId As Integer) As RadioButtonList
         Dim evalAnsButtonList As New RadioButtonList
-        evalAnsButtonList.ID = CStr(getButtonListId(evaluationQuestionId))
+        evalAnsButtonList.ID = getButtonListId(evaluationQuestionId)
         evalAnsButtonList.RepeatDirection = RepeatDirection.Horizontal
         evalAnsButtonList.RepeatLayout = System.Web.UI.WebControls.RepeatLayout.Table
         Dim infoEvalScaleValues As List(Of EvalScaleValuesInfo)
@@ -86,7 +86,7 @@ Public Class StudentCourseEval
         Return evalAnsButtonList
     End Function
 
-    Private Function getButtonListId(ByVal evalQuestionId As Integer) As Object
+    Private Function getButtonListId(ByVal evalQuestionId As Integer) As String
         ' isValidData and saveAnswers find each list by this ID, so all three must build it the
         ' same way; question 42 gives "optlstAnswers_eqid42".
         Return "optlstAnswers_eqid" & evalQuestionId.ToString
@@ -140,7 +140,7 @@ Public Class StudentCourseEval
                 ' Needs a label "lblEvaluationQuestionID" in the grid template holding the
                 ' question ID as an integer, or Integer.Parse throws.
                 evaluationQuestionId = Integer.Parse(CType(gvrEvalQuestion.FindControl("lblEvaluationQuestionID"), Label).Text)
-                Dim rblOptions As RadioButtonList = CType(CType(gvrEvalQuestion.FindControl("phButtonList"), PlaceHolder).FindControl(CStr(getButtonListId(evaluationQuestionId))), RadioButtonList)
+                Dim rblOptions As RadioButtonList = CType(CType(gvrEvalQuestion.FindControl("phButtonList"), PlaceHolder).FindControl(getButtonListId(evaluationQuestionId)), RadioButtonList)
                 ' SelectedIndex is -1 when nothing is picked; the loop keeps going, so one
                 ' unanswered row makes the whole form invalid.
                 If rblOptions.SelectedIndex < 0 Then
@@ -163,7 +163,7 @@ Public Class StudentCourseEval
         For Each gvrEvalQuestion As GridViewRow In gvEvalQuestions.Rows
             If gvrEvalQuestion.RowType = DataControlRowType.DataRow Then
                 evaluationQuestionId = Integer.Parse(CType(gvrEvalQuestion.FindControl("lblEvaluationQuestionID"), Label).Text)
-                Dim rblOptions As RadioButtonList = CType(CType(gvrEvalQuestion.FindControl("phButtonList"), PlaceHolder).FindControl(CStr(getButtonListId(evaluationQuestionId))), RadioButtonList)
+                Dim rblOptions As RadioButtonList = CType(CType(gvrEvalQuestion.FindControl("phButtonList"), PlaceHolder).FindControl(getButtonListId(evaluationQuestionId)), RadioButtonList)
                 ' SelectedValue is the EvaluationScaleID because of DataValueField; it is only
                 ' non-empty here because isValidData ran first.
                 evaluationScaleId = Integer.Parse(rblOptions.SelectedValue)

@@ -295,8 +295,7 @@ Partial Public Class SysAdminManageCourse
 
 
     Private Function CourseFileCount() As Integer
-        Dim aList As List(Of CourseFilesInfo) = CourseFilesController.CourseFiles_SelectBy_CourseID(_myInfo.CourseId)
-        Return aList.Count()
+        Return CourseFilesController.CourseFiles_SelectBy_CourseID(_myInfo.CourseId).Count
     End Function
 
 
@@ -467,7 +466,7 @@ Partial Public Class SysAdminManageCourse
     ''' </summary>
     Private Function isValidCourseInfo(ByRef valMessage As StringBuilder) As Boolean
         Dim isValid As Boolean = True
-        Dim isValidDate As Object = True
+        Dim isValidDate As Boolean = True
         valMessage = New StringBuilder()
         If optlstType.SelectedItem Is Nothing Then
             valMessage.Append("You must select a Course Type and ")

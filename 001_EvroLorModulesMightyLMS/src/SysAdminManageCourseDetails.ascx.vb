@@ -545,11 +545,11 @@ Partial Public Class SysAdminManageCourseDetails
                     myCourseSuppFile = CourseSuppFilesController.CourseSuppFiles_SelectByID(courseSuppFileId)
 
                     ' We have a record, If this File is stored on the server, delete the physical file from our disk space
-                    Dim sNetFilePath As Object = myCourseSuppFile.WebFileSystemPath & myCourseSuppFile.WebFileSystemFileName
+                    Dim sNetFilePath As String = myCourseSuppFile.WebFileSystemPath & myCourseSuppFile.WebFileSystemFileName
                     ' The stored path and file name are joined exactly as stored, so
                     ' WebFileSystemPath must end with a directory separator for the full path to
                     ' be right.
-                    Dim fiNetFileToBeDeleted As FileInfo = New FileInfo(CStr(sNetFilePath))
+                    Dim fiNetFileToBeDeleted As FileInfo = New FileInfo(sNetFilePath)
                     ' A missing file or a failed delete is only logged. The record is still
                     ' deleted below so the grid no longer lists it.
                     If fiNetFileToBeDeleted.Exists = True Then
@@ -626,8 +626,8 @@ Partial Public Class SysAdminManageCourseDetails
                     ' deleted.
                     If myCourseFile.IsExternalURL = False Then
                         ' We have a record, If this File is stored on the server, delete the physical file from our disk space
-                        Dim sNetFilePath As Object = myCourseFile.WebFileSystemPath & myCourseFile.WebFileSystemFileName
-                        Dim fiNetFileToBeDeleted As FileInfo = New FileInfo(CStr(sNetFilePath))
+                        Dim sNetFilePath As String = myCourseFile.WebFileSystemPath & myCourseFile.WebFileSystemFileName
+                        Dim fiNetFileToBeDeleted As FileInfo = New FileInfo(sNetFilePath)
                         If fiNetFileToBeDeleted.Exists = True Then
                             ' Delete this file
                             Try

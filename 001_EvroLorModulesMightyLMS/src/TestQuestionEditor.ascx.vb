@@ -97,8 +97,7 @@ Public Class TestQuestionEditor
 	''' numbers themselves are not read. For example, 4 questions give 5.
 	''' </summary>
 	Private Function getNextQuestionNumber() As Integer
-		Dim TestQuestions As List(Of TestQuestionsInfo) = TestQuestionsController.TestQuestions_SelectBy_CourseID(_myInfo.CourseID)
-		Return (TestQuestions.Count + 1)
+		Return TestQuestionsController.TestQuestions_SelectBy_CourseID(_myInfo.CourseID).Count + 1
 	End Function
 
 	Protected Sub btnAddUpdateQuestion_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddUpdateQuestion.Click

@@ -15,8 +15,7 @@ Public Class dnnHelper
 
         ' A new controller is created on each call, so nothing is cached here between lookups.
         Dim uc As New DotNetNuke.Entities.Users.UserController
-        Dim ui As DotNetNuke.Entities.Users.UserInfo = uc.GetUser(portalId, userId)
-        Return ui
+        Return uc.GetUser(portalId, userId)
 
     End Function
 

@@ -29,10 +29,10 @@ Public Class uiHelper
 
 		Dim scriptWriter As StringBuilder = New StringBuilder()
 
-		scriptWriter.Append("<SCRIPT language=""javascript"">" + Convert.ToString(ControlChars.Cr) + ControlChars.Lf)
+		scriptWriter.Append("<SCRIPT language=""javascript"">" + ControlChars.CrLf)
 		' The control is looked up by its rendered client ID.
-		scriptWriter.Append("document.getElementById('" + ctrl.ClientID + "').focus() " + Convert.ToString(ControlChars.Cr) + ControlChars.Lf)
-		scriptWriter.Append("</SCRIPT>" + Convert.ToString(ControlChars.Cr) + ControlChars.Lf)
+		scriptWriter.Append("document.getElementById('" + ctrl.ClientID + "').focus() " + ControlChars.CrLf)
+		scriptWriter.Append("</SCRIPT>" + ControlChars.CrLf)
 
 		' Because the key "focus" is fixed, only the first such script per page type is registered
 		' in a request.

@@ -142,11 +142,10 @@ Public Class uploadFile
             'as we go
             If fileUploaded(fromFileName, toPath, toFileName) Then
                 'a file was successfully uploaded, so capture it to be returned below
-                Dim _thisFileInfo As New FileUploadInfo(_myInfo.FileUploadType, fromFileName, toPath, toFileName, txtFileTitle.Text.Trim,
-                                txtFileDesc.Text.Trim, txtPlayerWidth.Text, txtPlayerHeight.Text)
                 ' The result is stored on _myInfo before GoBack so the control being returned
                 ' to can read it.
-                _myInfo.FileUploadData = _thisFileInfo
+                _myInfo.FileUploadData = New FileUploadInfo(_myInfo.FileUploadType, fromFileName, toPath, toFileName, txtFileTitle.Text.Trim,
+                                txtFileDesc.Text.Trim, txtPlayerWidth.Text, txtPlayerHeight.Text)
                 _myInfo.FileWasUploaded = True
                 GoBack()
 
@@ -172,8 +171,7 @@ Public Class uploadFile
         ' A file with no extension gives an empty string and is never permitted.
         If thisFileExt.Length > 0 Then
             'Let's see if this file type is permitted to be used.
-            Dim _extList = settingsHelper.AllowedCourseFileUploadExtList(TabModuleId)
-            Dim fileTypes() As String = _extList.Split(","c)
+            Dim fileTypes() As String = settingsHelper.AllowedCourseFileUploadExtList(TabModuleId).Split(","c)
             For i As Integer = 0 To fileTypes.Length - 1
                 ' Each list entry is trimmed, stripped of leading dots and lower-cased, so an
                 ' entry of " .PDF" matches "pdf". Only whole entries match, never partial
@@ -261,8 +259,7 @@ Public Class uploadFile
     End Sub
 
     Private Function getNextCourseFileNumber() As Integer
-        Dim allFiles As List(Of CourseFilesInfo) = CourseFilesController.CourseFiles_SelectBy_CourseID(_myInfo.CourseId)
-        Return allFiles.Count + 1
+        Return CourseFilesController.CourseFiles_SelectBy_CourseID(_myInfo.CourseId).Count + 1
     End Function
 
 #End Region
